@@ -1,0 +1,52 @@
+Partial Class ScheduleForm2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CodeBox As System.Windows.Forms.TextBox
+    Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents StatusLabel4 As System.Windows.Forms.Label
+    Friend WithEvents AccentLabel As System.Windows.Forms.Label
+    Friend WithEvents TreeContextMenu2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IconList2 As System.Windows.Forms.ImageList
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApplyButton2 As System.Windows.Forms.Button
+    Friend WithEvents SaveMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BottomSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NameColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ValueColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TypeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PathColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DateColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents AddMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloseMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CollapseMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrefsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GeneralTab As System.Windows.Forms.TabPage
+    Friend WithEvents FilterGroup2 As System.Windows.Forms.GroupBox
+    Friend WithEvents ResultsGrid2 As System.Windows.Forms.DataGridView
+    Friend WithEvents TitleColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CountColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ScoreColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents NotesColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents EnabledCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents RefreshMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents FolderTree As System.Windows.Forms.TreeView
+    Friend WithEvents MainSplitter As System.Windows.Forms.SplitContainer
+    Friend WithEvents ActionButton As System.Windows.Forms.Button
+    Friend WithEvents GridContextMenu2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FirstSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RedoSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class SearchForm
+
+    Inherits System.Windows.Forms.Form
+
+End Class
