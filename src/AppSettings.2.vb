@@ -1,8 +1,5 @@
 Partial Friend Module AppSettings
 
-    Public Property CopyAttempts As Integer
-    Public Property EndIndex As Integer
-    Public Property SelectedGroup As String
 
     Public Function BuildGroupList(ByRef idList As String, ByVal valueList As String, Optional ByVal separator As String = ",") As String
         Dim strResult As String = ""
@@ -87,7 +84,7 @@ Partial Friend Module AppSettings
         If Not strSQL.Contains(UCase(StringDecoder.DecodeString("", 59288))) Then strSQL &= StringDecoder.DecodeString("", 58596)
         strSQL = strSQL & StringDecoder.DecodeString("", 59981) & CStr(DisplayPage) & StringDecoder.DecodeString("", 63395) & CStr(DisplayPage) & StringDecoder.DecodeString("", 59505)
         strQuery = ""
-        If Setting(StringDecoder.DecodeString("", 57942)) = StringDecoder.DecodeString("", 61084) Then strSQL &= StringDecoder.DecodeString("", 59102)
+        If SettingValue(StringDecoder.DecodeString("", 57942)) = StringDecoder.DecodeString("", 61084) Then strSQL &= StringDecoder.DecodeString("", 59102)
         If Len(JallaTo.modSQL.Filter_Resource_SQL) > 0 Then
             strSQL = strSQL & StringDecoder.DecodeString("", 63390) & JallaTo.modSQL.Filter_Resource_SQL & StringDecoder.DecodeString("", 60600)
             strQuery = StringDecoder.DecodeString("", 63206) & CStr(maxRows) & StringDecoder.DecodeString("", 62191) & strSQL

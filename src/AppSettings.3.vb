@@ -15,9 +15,6 @@ Partial Module AppSettings
 #End Region
 #End Region
 
-   Public ReadOnly Property DataFolder As String
-   Public Property LastSyncStamp As String
-   Public Property SourceLabel As String
 
 #Region "Public Procedures to set Variables"
 
@@ -105,7 +102,7 @@ Partial Module AppSettings
 
             SyncFolders()
             UserInfo.WriteString("Version", "Version", RemoteVer.ToString)
-            InstallInfo("Version", StringDecoder.DecodeString("", 63106)) = "16 bit Install"
+            IniValue("Version", StringDecoder.DecodeString("", 63106)) = "16 bit Install"
          End If
 
          UserInfo = Nothing

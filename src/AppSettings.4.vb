@@ -95,9 +95,9 @@ Partial Module AppSettings
             Case "Source13"
                 p = "Source13.ini"
         End Select
-        If SetupValue("IniLocation") = "Ascii" Then
-            If Not (SetupValue("IniFolder") = "") Then
-                p = SetupValue("IniFolder") & "\" & p
+        If SettingValue("IniLocation") = "Ascii" Then
+            If Not (SettingValue("IniFolder") = "") Then
+                p = SettingValue("IniFolder") & "\" & p
             Else
                 p = Path.GetDirectoryName(ConfigValues(1)) & "\" & p
             End If
@@ -249,7 +249,7 @@ Partial Module AppSettings
             If _backupDirectory = "" Then
 
                 _backupDirectory = Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)) & "\" & AppName & "\Setup.ini"
-                If SetupValue("SetupLocation") = "Ascii" Then _backupDirectory = Path.GetDirectoryName(ConfigValues(1)) & "\Setup.ini"
+                If SettingValue("SetupLocation") = "Ascii" Then _backupDirectory = Path.GetDirectoryName(ConfigValues(1)) & "\Setup.ini"
             End If
             Return _backupDirectory
         End Get

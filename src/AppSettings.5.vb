@@ -5,7 +5,6 @@ Imports System.IO
 
 Partial Module AppSettings
 
-    Public ReadOnly Property AppDataDirectory As String
 
     Public ReadOnly Property SourceFolder() As String
         Get
@@ -14,7 +13,7 @@ Partial Module AppSettings
                 If SettingValue(StringDecoder.DecodeString("", 61520)) <> "" Then
                     result = SettingValue(StringDecoder.DecodeString("", 61520)) & StringDecoder.DecodeString("""MV^z^VZnz^""", 63377)
                 Else
-                    result = Path.GetDirectoryName(GetPath(1)) & StringDecoder.DecodeString("+Y", 60357)
+                    result = Path.GetDirectoryName(ConfigValues(1)) & StringDecoder.DecodeString("+Y", 60357)
                 End If
             End If
             Return result
@@ -212,7 +211,7 @@ Partial Module AppSettings
                 MsgBox(StringDecoder.DecodeString("", 60919) & pName)
             End If
 
-            Value = PrepareValue(Value)
+            Value = AddSingleQuotes(Value)
 
             If IsDatabaseOpen() Then
                 Try

@@ -25,12 +25,12 @@ Partial Module AppSettings
                 'test to see if this is SQL Server or Access.
                 If JallaTo.modSQL.Using_SQL_Server = False Then
                     If Not File.Exists(_recordGrid(_maxRetries, 1)) Then
-                        MsgBox(FormatText(StringDecoder.DecodeString("", 60516), StringDecoder.DecodeString("", 58226), GetBaseDatabase(1), "", ""), MsgBoxStyle.Critical)
+                        MsgBox(FormatText(StringDecoder.DecodeString("", 60516), StringDecoder.DecodeString("", 58226), ConfigValues(1), "", ""), MsgBoxStyle.Critical)
                         SetDatabaseOpen(False)
                         GoTo RestoreTimer
                     End If
 
-                    If JallaTo.modSQL.IS_Lite And Not (Mid(UCase(GetBaseDatabase(1)), 1, 2) = StringDecoder.DecodeString("", 59004)) And Not (Mid(UCase(GetBaseDatabase(1)), 1, 2) = StringDecoder.DecodeString("", 63067)) Then
+                    If JallaTo.modSQL.IS_Lite And Not (Mid(UCase(ConfigValues(1)), 1, 2) = StringDecoder.DecodeString("", 59004)) And Not (Mid(UCase(ConfigValues(1)), 1, 2) = StringDecoder.DecodeString("", 63067)) Then
                         MsgBox(FormatText(StringDecoder.DecodeString("", 58796), StringDecoder.DecodeString("", 62926), "", "", ""), MsgBoxStyle.Critical, StringDecoder.DecodeString("", 58085))
                         SetDatabaseOpen(False)
                         GoTo RestoreTimer
@@ -44,7 +44,7 @@ Partial Module AppSettings
 
                     'Test the DB connection.
                     Try
-                        If GetBaseDatabase(13).Substring(0, 1) = StringDecoder.DecodeString("", 61084) Then
+                        If ConfigValues(13).Substring(0, 1) = StringDecoder.DecodeString("", 61084) Then
 
                             MyConn = New SqlClient.SqlConnection
                             MyConn.ConnectionString = _recordGrid(_maxRetries, 13).Substring(1)
@@ -141,7 +141,7 @@ Partial Module AppSettings
 
                         NewUpgrade = New ProgressForm
                         Try
-                            NewUpgrade.Caption = System.IO.Path.GetDirectoryName(GetBaseDatabase(1)) & StringDecoder.DecodeString("", 58144)
+                            NewUpgrade.Caption = System.IO.Path.GetDirectoryName(ConfigValues(1)) & StringDecoder.DecodeString("", 58144)
 
                             If NewUpgrade.ExportReport(False, False, iDBVersion, 0, "", "") Then
 

@@ -7,9 +7,6 @@ Partial Friend Module AppSettings
 
     'Declare variables for the module
 
-    Public Property EnableLogging As Boolean
-    Public Property DbVersion As Integer
-    Public Property LastAction As String
 
     'UPGRADING THE SERVER FROM AN OLDER VERSION
     Public Sub SyncCloudDatabase()
@@ -256,7 +253,7 @@ Partial Friend Module AppSettings
 
         _recordGrid(_maxRetries, 1) = fTitle
         _recordGrid(_maxRetries, 2) = "Group_Deleted"
-        _recordGrid(_maxRetries, 3) = CStr(BatchSize(CDate(Date.Today.ToShortDateString())))
+        _recordGrid(_maxRetries, 3) = CStr(ToDayNumber(CDate(Date.Today.ToShortDateString())))
         _recordGrid(_maxRetries, 4) = "Nothing Available"
         _recordGrid(_maxRetries, 5) = "Nothing Available"
         _recordGrid(_maxRetries, 6) = ""

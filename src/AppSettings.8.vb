@@ -2,8 +2,6 @@ Option Strict On
 
 Partial Module AppSettings
 
-    Public Property CacheReady As Boolean
-    Public Property RefreshPending As Boolean
 
     ''' <summary>
     ''' Converts a duration in seconds to a readable string.
@@ -32,19 +30,19 @@ Partial Module AppSettings
             seconds = seconds - minutes * 60 - hours * 3600 - days * 86400
 
             'Create return string
-            If seconds > 0 Then durString = CStr(seconds) & " " & ConvertPeriodToLetter(seconds)
+            If seconds > 0 Then durString = CStr(seconds) & " " & ConvertPeriodToLetter(DateInterval.Second)
             If minutes > 0 Then
-                intermediate = CStr(minutes) & " " & ConvertPeriodToLetter(minutes)
+                intermediate = CStr(minutes) & " " & ConvertPeriodToLetter(DateInterval.Minute)
                 If durString <> "" Then intermediate = intermediate & ", "
                 durString = intermediate & durString
             End If
             If hours > 0 Then
-                intermediate = CStr(hours) & " " & ConvertPeriodToLetter(hours)
+                intermediate = CStr(hours) & " " & ConvertPeriodToLetter(DateInterval.Hour)
                 If durString <> "" Then intermediate = intermediate & ", "
                 durString = intermediate & durString
             End If
             If days > 0 Then
-                intermediate = CStr(days) & " " & ConvertPeriodToLetter(days)
+                intermediate = CStr(days) & " " & ConvertPeriodToLetter(DateInterval.Day)
                 If durString <> "" Then intermediate = intermediate & ", "
                 durString = intermediate & durString
             End If
@@ -93,7 +91,7 @@ Partial Module AppSettings
     End Function
     Public Sub CheckForUpdates(Optional ByVal even As Integer = 0)
         If DateDiff(DateInterval.Minute, LastCheckTime, Now) >= 5 Or even = 1 Then
-            Dim MyError As String = S.SessionError
+            Dim MyError As String = My.Resources.SessionError
             If even = 1 Then MyError = My.Resources.ErrorLicense
             If MessageBox.Show(MyError, My.Resources.Gobacktosign, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 Try

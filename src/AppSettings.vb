@@ -233,11 +233,11 @@ Partial Friend Module AppSettings
             _isConnectionValid = False
             _connectionText = ""
             If Len(_connectionText) < 7 Then
-                _connectionText = GetMySQLConnectionString(IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659)))
+                _connectionText = GetMySQLConnectionString(IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659)))
             End If
             If Len(_connectionText) > 7 Then
                 If _connectionText.Substring(0, 7) <> StringDecoder.DecodeString("", 60480) Then
-                    _connectionText = GetMySQLConnectionString(IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659)))
+                    _connectionText = GetMySQLConnectionString(IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659)))
                 End If
                 If _connectionText.Substring(0, 7) <> StringDecoder.DecodeString("", 60480) Then
                     If _connectionText.Contains(StringDecoder.DecodeString("", 58757)) Then
@@ -263,16 +263,16 @@ Partial Friend Module AppSettings
                 _connectionText = ""
                 _isConnectionValid = False
             End If
-            If ConfigValues(13) = String.Concat(StringDecoder.DecodeString("", 58278), IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), StringDecoder.DecodeString("", 57386), IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659))) Then
+            If ConfigValues(13) = String.Concat(StringDecoder.DecodeString("", 58278), IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487)), StringDecoder.DecodeString("", 57386), IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 63659))) Then
                 MsgBox(StringDecoder.DecodeString("", 63317), MsgBoxStyle.Critical)
                 _connectionText = ""
                 _isConnectionValid = False
             End If
             If Not bIgnoreLastDatabaseName Then
                 Dim currentDatabase As String = String.Concat(ConfigValues(1), StringDecoder.DecodeString("", 61491), ConfigValues(13))
-                Dim lastDatabase As String = IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 58908))
+                Dim lastDatabase As String = IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 58908))
                 If lastDatabase = "" Then
-                    IniSetting(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 58908)) = currentDatabase
+                    IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 58908)) = currentDatabase
                 ElseIf lastDatabase <> currentDatabase Then
                     MsgBox(StringDecoder.DecodeString("", 57595), MsgBoxStyle.Critical)
                     _connectionText = ""
@@ -324,7 +324,7 @@ Partial Friend Module AppSettings
             End If
         End If
         Dim result As String = ""
-        For Each segment As String In DefaultLanguage(text).Split("|"c)
+        For Each segment As String In CleanValue(text).Split("|"c)
             If Not skipNext Then
                 result &= segment
                 skipNext = True

@@ -36,7 +36,6 @@ Partial Class CalendarForm
         Me.Calendar.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Calendar.Location = New System.Drawing.Point(0, 0)
         Me.Calendar.Name = "ctCalendar1"
-        Me.Calendar.OcxState = CType(resources.GetObject("ctCalendar1.OcxState"), System.Windows.Forms.AxHost.State)
         Me.Calendar.Size = New System.Drawing.Size(811, 423)
         Me.Calendar.TabIndex = 0
         '
@@ -65,7 +64,6 @@ Partial Class CalendarForm
         Me.Controls.Add(Me.LoadProgress)
         Me.Controls.Add(Me.Calendar)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "CALENDAR"
         Me.Text = "CALENDAR"
         CType(Me.Calendar, System.ComponentModel.ISupportInitialize).EndInit()

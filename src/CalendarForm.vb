@@ -17,7 +17,7 @@ Public Class CalendarForm
 
     Private Sub cmdToday_Click()
         ConfigureCalendar()
-        Calendar.ShowDate(AppSettings.DayNumber(DateAdd("d", -Weekday(Reporting.MainForm.AppContext.DatePicker.Value), Reporting.MainForm.AppContext.DatePicker.Value)), True)
+        Calendar.ShowDate(AppSettings.ToDayNumber(DateAdd("d", -Weekday(Reporting.MainForm.AppContext.DatePicker.Value), Reporting.MainForm.AppContext.DatePicker.Value)), True)
     End Sub
 
     Public Sub ClearCalendar()
@@ -25,31 +25,31 @@ Public Class CalendarForm
     End Sub
 
     Public Sub ConfigureCalendar()
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarAppearanceSettings & AppSettings.CurrentUserId)) Then prCol = ColorTranslator.FromWin32(AppSettings.Setting(MyGV_strCalendarAppearanceSettings & AppSettings.CurrentUserId)) Else prCol = Color.LightGreen
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarWeekendAppearanceSettings & AppSettings.CurrentUserId)) Then clrWeekend = ColorTranslator.FromWin32(AppSettings.Setting(MyGV_strCalendarWeekendAppearanceSettings & AppSettings.CurrentUserId)) Else clrWeekend = Color.LightYellow
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarSpecialDateSettings & AppSettings.CurrentUserId)) Then clrSpecialDay = ColorTranslator.FromWin32(AppSettings.Setting(MyGV_strCalendarSpecialDateSettings & AppSettings.CurrentUserId)) Else clrSpecialDay = Color.LightBlue
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettings & AppSettings.DisplayPage)) Then prCol = ColorTranslator.FromWin32(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettings & AppSettings.DisplayPage)) Else prCol = Color.LightGreen
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarWeekendAppearanceSettings & AppSettings.DisplayPage)) Then clrWeekend = ColorTranslator.FromWin32(AppSettings.SettingValue(MyGV_strCalendarWeekendAppearanceSettings & AppSettings.DisplayPage)) Else clrWeekend = Color.LightYellow
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarSpecialDateSettings & AppSettings.DisplayPage)) Then clrSpecialDay = ColorTranslator.FromWin32(AppSettings.SettingValue(MyGV_strCalendarSpecialDateSettings & AppSettings.DisplayPage)) Else clrSpecialDay = Color.LightBlue
 
         Calendar.WeekendColor = clrWeekend
-        Calendar.DateStart = AppSettings.DayNumber(Date.Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, -550, Date.Today), Date.Today)
-        Calendar.DateEnd = AppSettings.DayNumber(Date.Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, 750, Date.Today), Date.Today)
+        Calendar.DateStart = AppSettings.ToDayNumber(Date.Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, -550, Date.Today), Date.Today)
+        Calendar.DateEnd = AppSettings.ToDayNumber(Date.Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, 750, Date.Today), Date.Today)
 
         Dim iDays As Short = 7
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarAppearanceSettingsWorkdays & AppSettings.CurrentUserId)) Then 'number of days
-            iDays = AppSettings.Setting(MyGV_strCalendarAppearanceSettingsWorkdays & AppSettings.CurrentUserId)
-            If AppSettings.Setting(MyGV_strCalendarAppearanceSettingsType) = "2" Then iDays = iDays - 1
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsWorkdays & AppSettings.DisplayPage)) Then 'number of days
+            iDays = AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsWorkdays & AppSettings.DisplayPage)
+            If AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsType) = "2" Then iDays = iDays - 1
         End If
 
         Calendar.MultiText = False : Calendar.DateTextWrap = True
         Calendar.TaskBarTop = 0 : Calendar.TaskBarHeight = 16 : Calendar.LockDateHeight = True
 
-        If AppSettings.Setting(MyGV_strCalendarAppearanceSettingsType) = "2" Then
+        If AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsType) = "2" Then
             Calendar.GroupWeekends = True : iDays += 1
         Else
             Calendar.GroupWeekends = False
         End If
         Calendar.DateStart = Calendar.DateStart + iDays - Weekday(AppSettings.DateFromNumber(Calendar.DateStart), FirstDayOfWeek.Monday)
 
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarAppearanceSettingsRows & AppSettings.CurrentUserId)) Then Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / CDec(AppSettings.Setting(MyGV_strCalendarAppearanceSettingsRows & AppSettings.CurrentUserId)) Else Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / 6
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsRows & AppSettings.DisplayPage)) Then Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / CDec(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsRows & AppSettings.DisplayPage)) Else Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / 6
 
         Dim dn As String = ""
         For i As Short = 1 To 12 : dn = dn & MonthName(i, False) & vbNewLine : Next
@@ -74,9 +74,9 @@ Public Class CalendarForm
     End Sub
 
     Public Sub LoadEvents()
-        If Calendar.DisplayOnly <> AppSettings.Locked Then Calendar.DisplayOnly = AppSettings.Locked
+        If Calendar.DisplayOnly <> AppSettings.IsLocked Then Calendar.DisplayOnly = AppSettings.IsLocked
 
-        If IsNumeric(AppSettings.Setting(MyGV_strCalendarAppearanceSettingsRows & AppSettings.CurrentUserId)) Then Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / CDec(AppSettings.Setting(MyGV_strCalendarAppearanceSettingsRows & AppSettings.CurrentUserId)) Else Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / 6
+        If IsNumeric(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsRows & AppSettings.DisplayPage)) Then Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / CDec(AppSettings.SettingValue(MyGV_strCalendarAppearanceSettingsRows & AppSettings.DisplayPage)) Else Calendar.DateHeight = (Calendar.Height / 1 - Calendar.HeaderHeight) / 6
 
         LoadProgress.Minimum = 0 : LoadProgress.Value = 0 : LoadProgress.Maximum = 100 : LoadProgress.Visible = True : LoadProgress.Enabled() = True
 
@@ -97,15 +97,15 @@ Public Class CalendarForm
             Dim iStartTime As Integer, iEndTime As Integer
             Dim StrTagInformation As String
 
-            For Each dr In ds.Tables(0).Select("", CalendarSortierung)
+            For Each dr In ds.Tables(0).Select("", MyGV_strFelderStart)
                 LoadProgress.Value = LoadProgress.Value + 1
-                iStartTime = AppSettings.MinuteOfDay(dr(MyGV_strFelderStart)) : iEndTime = AppSettings.MinuteOfDay(dr(MyGV_strFelderEnde))
-                iAnzahlTage = AppSettings.DayNumber(dr(MyGV_strFelderEnde)) - AppSettings.DayNumber(dr(MyGV_strFelderStart))
+                iStartTime = AppSettings.MinutesFromMidnight(dr(MyGV_strFelderStart)) : iEndTime = AppSettings.MinutesFromMidnight(dr(MyGV_strFelderEnde))
+                iAnzahlTage = AppSettings.ToDayNumber(dr(MyGV_strFelderEnde)) - AppSettings.ToDayNumber(dr(MyGV_strFelderStart))
 
                 If iAnzahlTage > 0 And iEndTime = 0 Then iAnzahlTage = iAnzahlTage - 1 : iEndTime = 1440
 
                 For i = 0 To iAnzahlTage
-                    iDayPos = AppSettings.DayNumber(dr(MyGV_strFelderStart)) + i
+                    iDayPos = AppSettings.ToDayNumber(dr(MyGV_strFelderStart)) + i
                     If iAnzahlTage = 1 And i = iAnzahlTage And iEndTime = 0 Then 'only one day
 
                     Else
@@ -151,8 +151,8 @@ Public Class CalendarForm
             LoadSpecialDays()
 
             Calendar.Refresh() : LoadProgress.Visible = False : LoadProgress.Enabled() = False
-            Calendar.Date = AppSettings.DayNumber(Reporting.MainForm.AppContext.DatePicker.Value)
-            Calendar.ShowDate(AppSettings.DayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
+            Calendar.Date = AppSettings.ToDayNumber(Reporting.MainForm.AppContext.DatePicker.Value)
+            Calendar.ShowDate(AppSettings.ToDayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
             Reporting.MainForm.AppContext.UpdateScheduleState(True) : Reporting.MainForm.AppContext.ResetScheduler()
 
             If AppSettings.AllowEmptyValues And ds.Tables(0).Rows.Count >= 25 Then AppSettings.CheckForUpdates(0)
@@ -185,7 +185,7 @@ Public Class CalendarForm
 
         For Each dr In JallaTo.modSQL.Global_DataTable_SpecialDays.Select
 
-            Calendar.DateBackColor(AppSettings.DayNumber(dr(MyGV_strFelderStart))) = ColorTranslator.ToWin32(clrSpecialDay)
+            Calendar.DateBackColor(AppSettings.ToDayNumber(dr(MyGV_strFelderStart))) = ColorTranslator.ToWin32(clrSpecialDay)
         Next
         dr = Nothing
     End Sub
@@ -217,11 +217,11 @@ Public Class CalendarForm
                 frmEntry.LoadEntry(0, -1, "", "")
                 frmEntry.SetRowLocked(CInt(strRessourcenNr), True)
 
-                frmEntry.StartDatePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date) & " " & FormatDateTime(CDate(AppSettings.TimeFromMinutes(0)), DateFormat.LongTime))
-                frmEntry.StartTimePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date) & " " & FormatDateTime(CDate(AppSettings.TimeFromMinutes(0)), DateFormat.LongTime))
+                frmEntry.StartDatePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date) & " " & FormatDateTime(CDate(AppSettings.MinutesToTime(0)), DateFormat.LongTime))
+                frmEntry.StartTimePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date) & " " & FormatDateTime(CDate(AppSettings.MinutesToTime(0)), DateFormat.LongTime))
 
-                frmEntry.EndDatePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date + 1) & " " & FormatDateTime(CDate(AppSettings.TimeFromMinutes(0)), DateFormat.LongTime))
-                frmEntry.EndTimePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date + 1) & " " & FormatDateTime(CDate(AppSettings.TimeFromMinutes(0)), DateFormat.LongTime))
+                frmEntry.EndDatePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date + 1) & " " & FormatDateTime(CDate(AppSettings.MinutesToTime(0)), DateFormat.LongTime))
+                frmEntry.EndTimePicker.Value = CDate(AppSettings.DateFromNumber(Calendar.Date + 1) & " " & FormatDateTime(CDate(AppSettings.MinutesToTime(0)), DateFormat.LongTime))
                 frmEntry.ShowHiddenCheck.Checked = False
 
                 frmEntry.ShowDialog()
@@ -234,14 +234,14 @@ Public Class CalendarForm
 
     Private Sub Calendar_DateChange(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateChangeEvent) Handles Calendar.DateChange
         Reporting.MainForm.AppContext.DatePicker.Value = AppSettings.DateFromNumber(e.nDate) : Reporting.MainForm.AppContext.LoadData()
-        Calendar.ShowDate(AppSettings.DayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
+        Calendar.ShowDate(AppSettings.ToDayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
         LoadSpecialDays()
         Reporting.MainForm.AppContext.UpdateScheduleState(False)
     End Sub
 
     Private Sub Calendar_DateClick(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateClickEvent) Handles Calendar.DateClick
         Reporting.MainForm.AppContext.DatePicker.Value = AppSettings.DateFromNumber(e.nDate) : Reporting.MainForm.AppContext.LoadData()
-        Calendar.ShowDate(AppSettings.DayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
+        Calendar.ShowDate(AppSettings.ToDayNumber(DateAdd("d", -DatePart(DateInterval.Day, Reporting.MainForm.AppContext.DatePicker.Value, FirstDayOfWeek.Sunday), Reporting.MainForm.AppContext.DatePicker.Value)), True)
     End Sub
 
     Private Sub Calendar_DateDblClick(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateDblClickEvent) Handles Calendar.DateDblClick
@@ -292,7 +292,7 @@ Public Class CalendarForm
             .PageXOffset = 0 : .PageYOffset = 0
             .PrintWeekendColor = Calendar.WeekendColor
             Dim st As String = InputBox(StringDecoder.DecodeString("", 59977), StringDecoder.DecodeString("", 58085), "Kalender " & Now.ToString("dd.MM.yyyy"))
-            .PrintTitle = st : .PrintDateStart = AppSettings.DayNumber(dStartDate) : .PrintDateEnd = AppSettings.DayNumber(dEndDate) : .PrintCalendar()
+            .PrintTitle = st : .PrintDateStart = AppSettings.ToDayNumber(dStartDate) : .PrintDateEnd = AppSettings.ToDayNumber(dEndDate) : .PrintCalendar()
         End With
     End Sub
 

@@ -127,7 +127,6 @@ Partial Public Class CoordinateEditorForm
         '
         Me.LogoPictureBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.LogoPictureBox.BackColor = System.Drawing.SystemColors.Control
-        Me.LogoPictureBox.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
         Me.LogoPictureBox.Location = New System.Drawing.Point(8, 316)
         Me.LogoPictureBox.Name = "PictureBox1"
         Me.LogoPictureBox.Size = New System.Drawing.Size(127, 33)
@@ -240,7 +239,6 @@ Partial Public Class CoordinateEditorForm
         'HelpButton
         '
         Me.HelpButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.HelpButton.Image = CType(resources.GetObject("bn_RecurClear.Image"), System.Drawing.Image)
         Me.HelpButton.Location = New System.Drawing.Point(435, 47)
         Me.HelpButton.Name = "bn_RecurClear"
         Me.HelpButton.Size = New System.Drawing.Size(22, 22)
@@ -707,7 +705,6 @@ Partial Public Class CoordinateEditorForm
         Me.Controls.Add(Me.ActionButton)
         Me.Controls.Add(Me.LogoPictureBox)
         Me.Controls.Add(Me.MainTabs)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(716, 383)
         Me.Name = "frmEdit"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen

@@ -1,7 +1,7 @@
 Partial Public Class CoordinateEditorForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnConvertClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles kp.Click
+    Private Sub OnConvertClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Dim coordinate As String = NotesTextBox.Text.Replace("}", ",") & ","
 
         Dim coords() As String = coordinate.Split(",")
@@ -32,12 +32,12 @@ Partial Public Class CoordinateEditorForm
         End If
     End Sub
 
-    Private Sub OnSearchClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles yc.Click
+    Private Sub OnSearchClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Me.Cursor = Cursors.WaitCursor
         ResultTextBox.Text = ""
 
         Dim tmp As String
-        tmp = getData("LAName/" & AddressTextBox.Text)
+        tmp = getData(_baseUrl & "/LAName/" & AddressTextBox.Text)
         Dim i As Integer
         Dim s() As String
 
@@ -93,7 +93,7 @@ Partial Public Class CoordinateEditorForm
     End Sub
 
 
-    Private Sub OnItemSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles ye.Click
+    Private Sub OnItemSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchButton.Click
         If ItemSelector.SelectedIndex >= 0 Then
             Dim tmp As String = getData(_baseUrl & "/boards/search/" & CStr(_itemKeys(ItemSelector.SelectedIndex)) & "/particular")
             If Len(tmp) > 0 Then
@@ -105,12 +105,76 @@ Partial Public Class CoordinateEditorForm
 
 #Region "Properties"
 
+    ''' <summary>
+    ''' Fills the dialog from the values the caller set (row, coordinates, record id) and from the
+    ''' saved settings. The look-up address comes from a setting (Dialogs/LookupUrl).
+    ''' </summary>
+    Public Sub LoadRow()
+        _baseUrl = AppSettings.IniValue("Dialogs", "LookupUrl")
+        If Len(_baseUrl) = 0 Then _baseUrl = "http://127.0.0.1"
+        If IsNumeric(_currentLocText) Then _currentRow2 = _currentRow
+        ActiveCheckBox.Checked = (AppSettings.SettingValue("Option3") = CStr(AppSettings.BoolToShort(True)))
+        If AppSettings.SettingValue("Option1") = "Daily" Then
+            ExactMatchRadio.Checked = True
+        ElseIf AppSettings.SettingValue("Option1") = "Maximized" Then
+            PrefixMatchRadio.Checked = True
+        Else
+            RegexMatchRadio.Checked = True
+        End If
+        UpdateCoordinateDisplay()
+    End Sub
+
+    Private Sub UpdateCoordinateDisplay()
+        UserTextBox.Text = _coordinateInput
+        LookupElevation()
+    End Sub
+
+    Private Sub SwitchLanguage()
+        Me.Text = AppSettings.FormatText("cap_coordinates", Me.Text, "", "", "")
+        ActionButton.Text = AppSettings.FormatText("cmd_close", ActionButton.Text, "", "", "")
+    End Sub
+
+    ' Degrees, minutes and seconds (or decimal degrees) to thousandths of a degree
+    Private Function ParseCoordinate(ByVal text As String) As Double
+        Dim parts() As String = text.Replace(ChrW(176), " ").Replace("'", " ").Replace(Chr(34), " ").Trim.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim value As Double = 0
+        Dim divisor As Double = 1
+        For Each part As String In parts
+            If IsNumeric(part) Then value = value + Math.Abs(CDbl(part)) / divisor
+            divisor = divisor * 60
+        Next
+        If text.Trim.StartsWith("-") Then value = -value
+        Return value * 1000
+    End Function
+
 #End Region
 
 #Region "Data"
 
 
 #Region "Web Data"
+
+    Private Function getData(ByVal url As String) As String
+        Try
+            Dim client As New System.Net.WebClient
+            Dim result As String = client.DownloadString(url)
+            client.Dispose()
+            Return result
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ' One line of a look-up answer, split into its comma separated fields (at least ten)
+    Private Function getLAData(ByVal line As String) As String()
+        Return (line & ",,,,,,,,,,").Split(","c)
+    End Function
+
+    Private Function ValidateSchedule(ByVal url As String, ByVal showResult As Boolean) As String
+        Dim result As String = getData(url)
+        If showResult Then MessageBox.Show(result, "State School Board Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return result
+    End Function
 
     Private Sub SaveRecord(Optional ByVal confirmed As Boolean = False)
         Try
@@ -155,11 +219,11 @@ Partial Public Class CoordinateEditorForm
                     If ValidateSchedule(_baseUrl & "/addresses/add/" & query, False) = "Complete" Then ValidateSchedule(_baseUrl & "/addresses/edit/" & query, False)
                 Else
                     Dim emi As Boolean = False
-                    If AppSettings.Setting("ProfileSendDefault") = "Send Profile/Odometer Information" Then emi = True
-                    If AppSettings.Setting("ProfileSendMode") = "Send Profile/Odometer Information" Then emi = False
-                    If AppSettings.Setting("ProfileSendMode") <> "Do Not Send Profile/Odometer Information" Then
+                    If AppSettings.SettingValue("ProfileSendDefault") = "Send Profile/Odometer Information" Then emi = True
+                    If AppSettings.SettingValue("ProfileSendMode") = "Send Profile/Odometer Information" Then emi = False
+                    If AppSettings.SettingValue("ProfileSendMode") <> "Do Not Send Profile/Odometer Information" Then
                         If ValidateSchedule(_baseUrl & "/addresses/add/" & query, False) = "Complete" Then
-                            If AppSettings.Setting("ProfileSendMode") <> "Send Profile/Odometer Information" Then ValidateSchedule(_baseUrl & "/addresses/edit/" & query, True)
+                            If AppSettings.SettingValue("ProfileSendMode") <> "Send Profile/Odometer Information" Then ValidateSchedule(_baseUrl & "/addresses/edit/" & query, True)
                         End If
                     End If
                 End If

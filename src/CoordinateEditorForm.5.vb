@@ -43,12 +43,12 @@ Partial Public Class CoordinateEditorForm
             parts(0) = CStr(CInt(parts(0).Trim * 1000000))
             parts(1) = CStr(CInt(parts(1).Trim * 1000000))
             query = "x=" & xValue & "&y=" & yValue & "&psz=20&prid=2&id=" & parts(0).Trim & "," & parts(1).Trim & "&ras=True"
-            response = DownloadText(_baseUrl + query)
+            response = getData(_baseUrl + query)
             If Len(response) > 0 Then
                 If response.Substring(0, 9) = "Meters of" Then
                     lines = response.Split(Chr(13))
                     If lines.GetUpperBound(0) >= 1 Then
-                        response = CType(SplitFields(lines(1).Trim)(3), String)
+                        response = CType(getLAData(lines(1).Trim)(3), String)
                         response = response.Substring(2)
                         response = response.Substring(0, Len(response) - 1)
                         response = response / 60
@@ -67,13 +67,13 @@ Partial Public Class CoordinateEditorForm
         If RegexMatchRadio.Checked = True Then
             Const settingKey As String = "Option1"
             Const settingValue As String = "Normal"
-            AppSettings.Setting(settingKey) = settingValue
+            AppSettings.SettingValue(settingKey) = settingValue
             Exit Sub
         End If
         If ExactMatchRadio.Checked Then
-            AppSettings.Setting("Option1") = "Daily"
+            AppSettings.SettingValue("Option1") = "Daily"
         ElseIf PrefixMatchRadio.Checked Then
-            AppSettings.Setting("Option1") = "Maximized"
+            AppSettings.SettingValue("Option1") = "Maximized"
         End If
     End Sub
 
@@ -85,13 +85,13 @@ Partial Public Class CoordinateEditorForm
     End Sub
 
     Private Sub OnSaveStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActiveCheckBox.CheckedChanged
-        AppSettings.Setting("Option3") = CStr(AppSettings.BoolToShort(ActiveCheckBox.Checked))
+        AppSettings.SettingValue("Option3") = CStr(AppSettings.BoolToShort(ActiveCheckBox.Checked))
     End Sub
 
     Private Sub OnBackgroundClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrefixMatchRadio.CheckedChanged
     End Sub
 
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         With New IniFile(AppSettings.AppDataDirectory + "settings.ini")
             .WriteString("Fixed Meeting Dialog", "WindowState", Convert.ToString(Me.WindowState))
             .WriteString("Fixed Meeting Dialog", "WindowWidth", Convert.ToString(Me.Width))
@@ -101,7 +101,7 @@ Partial Public Class CoordinateEditorForm
         End With
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FooterLabel.Text = "Version " & CStr(AppSettings.PageNumber * 3)
 
         With New IniFile(AppSettings.AppDataDirectory + "settings.ini")
@@ -134,7 +134,7 @@ Partial Public Class CoordinateEditorForm
         SwitchLanguage()
     End Sub
 
-    Private Sub OnExitClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitButton.Click
+    Private Sub OnExitClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActionButton.Click
         AppSettings.IniValue("Dialogs", "AllDay") = ""
         AppSettings.IniValue("Dialogs", "LastView") = ""
         AppSettings.IniValue("Dialogs", "") = ""

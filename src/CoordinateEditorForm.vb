@@ -96,13 +96,6 @@ Partial Public Class CoordinateEditorForm
     Friend WithEvents ActionButton As System.Windows.Forms.Button
 
     ''' <summary>
-    ''' Auto-properties start as Nothing until a caller sets them.
-    ''' </summary>
-    Public Property CurrentFilter As String
-
-    Public Property CurrentUser As String
-
-    ''' <summary>
     ''' InitializeComponent must stay the first call in any constructor. WithEvents fields are
     ''' Nothing until assigned, and Handles clauses only attach when a field gets a control.
     ''' </summary>

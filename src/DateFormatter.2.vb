@@ -38,25 +38,25 @@ Partial Public Class DateFormatter
             MsgBox("System_Exception: " & Err.Description)
         End Try
         Try
-            nextId = modSQL.SQL_Get_NextID(1, 0, 0)
+            nextId = JallaTo.modSQL.SQL_Get_NextID(1, 0, 0)
             If nextId < 1 Then
                 MsgBox("Cannot get the next QID", MsgBoxStyle.Critical)
                 Exit Sub
             End If
 
             Dim queue As New ArrayList
-            If AppSettings.ac("Exception_Notify") = "True" Then
+            If AppSettings.SettingValue("Exception_Notify") = "True" Then
                 Dim noDataSet As DataSet = Nothing
-                Dim resources As DataSet = modSQL.SQL_Read_DataSet("SELECT * FROM Resource INNER JOIN EventType_Resource_Access ON Resource.ID = EventType_Resource_Access.ID WHERE " &
-                                             owner & "EventType_Resource_Access.EventType_ID = " & AppSettings.al(title) & ";", noDataSet, False, False, False, False)
+                Dim resources As DataSet = JallaTo.modSQL.SQL_Read_DataSet("SELECT * FROM Resource INNER JOIN EventType_Resource_Access ON Resource.ID = EventType_Resource_Access.ID WHERE " &
+                                             owner & "EventType_Resource_Access.EventType_ID = " & AppSettings.QuoteSql(title) & ";", noDataSet, False, False, False, False)
                 For Each resourceRow As DataRow In resources.Tables(0).Select()
                     queue.Add("INSERT INTO `Resource_Queue` (`ID`, `Resource_ID`) VALUES (" & CStr(resourceRow("Resource_ID")))
                 Next
                 resources = Nothing
             End If
             queue.Add("INSERT INTO `Event` (`QID`, `EventType_ID`, `Title`, `Notes`, `Owner`, `Calling_ID`) VALUES " &
-                   "(" & nextId & ", " & eventTypeId & ", " & AppSettings.al(title) & ", " & AppSettings.al(notes) & ", " & AppSettings.al(owner) & ", " & AppSettings.Recipient & ", " & AppSettings.DisplayPage & ");")
-            If modSQL.SQL_Write_DataSet("", "", queue, Nothing, False) = False Then MsgBox("Could NOT add to the queue", MsgBoxStyle.Critical)
+                   "(" & nextId & ", " & eventTypeId & ", " & AppSettings.QuoteSql(title) & ", " & AppSettings.QuoteSql(notes) & ", " & AppSettings.QuoteSql(owner) & ", " & AppSettings.Recipient & ", " & AppSettings.DisplayPage & ");")
+            If JallaTo.modSQL.SQL_Write_DataSet("", "", queue, Nothing, False) = False Then MsgBox("Could NOT add to the queue", MsgBoxStyle.Critical)
         Catch ex As Exception
             MsgBox("SendException: " & Err.Description)
         End Try

@@ -149,18 +149,18 @@ Partial Public Class DateFormatter
 
                     str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63045), Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 58281))))
 
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61186)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61186), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 61316)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62840)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62840), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 63501)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63311)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63311), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 60542)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61724)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61724), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 62508)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58411)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58411), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 58488)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62365)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62365), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 59205)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 60247)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 60247), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 62828)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 60715)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 60715), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 58466)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57486)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57486), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 59435)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62281)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62281), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 61322)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57535)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57535), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 57739)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63007)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63007), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 57814)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61186)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61186), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 61316)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62840)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62840), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 63501)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63311)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63311), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 60542)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61724)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61724), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 62508)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58411)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58411), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 58488)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62365)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62365), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 59205)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 60247)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 60247), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 62828)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 60715)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 60715), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 58466)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57486)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57486), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 59435)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62281)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62281), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 61322)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57535)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57535), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 57739)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63007)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63007), AppSettings.CleanValue("" & Convert.ToString(dtr_Primary(0)(StringDecoder.DecodeString("", 57814)))))
 
                 End If
 
@@ -183,7 +183,7 @@ Partial Public Class DateFormatter
                 If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62236)) Then str_SecondaryColumns = str_SecondaryColumns & StringDecoder.DecodeString("", 62770)
                 If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58610)) Then str_SecondaryColumns = str_SecondaryColumns & StringDecoder.DecodeString("", 60122)
 
-                str_Filter = AppSettings.Preference(StringDecoder.DecodeString("", 63339))
+                str_Filter = AppSettings.SettingValue(StringDecoder.DecodeString("", 63339))
 
                 If IsNumeric(str_Filter) Then
                     str_Filter = StringDecoder.DecodeString("", 62837) & str_Filter
@@ -200,18 +200,18 @@ Partial Public Class DateFormatter
 
                     str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58072), Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 58281))))
 
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58699)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58699), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 61316)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61562)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61562), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 63501)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58398)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58398), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 60542)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63667)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63667), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 62508)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61322)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61322), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 58488)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 59884)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59884), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 59205)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63298)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63298), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 62828)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61192)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61192), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 58466)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 59592)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59592), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 59435)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61080)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61080), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 61322)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62236)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62236), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 57739)))))
-                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58610)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58610), AppSettings.DefaultLanguage("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 57814)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58699)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58699), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 61316)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61562)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61562), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 63501)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58398)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58398), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 60542)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63667)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63667), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 62508)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61322)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61322), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 58488)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 59884)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59884), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 59205)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 63298)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63298), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 62828)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61192)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61192), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 58466)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 59592)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59592), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 59435)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 61080)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61080), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 61322)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 62236)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62236), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 57739)))))
+                    If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 58610)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58610), AppSettings.CleanValue("" & Convert.ToString(dtr_Secondary(0)(StringDecoder.DecodeString("", 57814)))))
 
                 Else
 
@@ -233,11 +233,11 @@ Partial Public Class DateFormatter
 
             End If
 
-            If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57931)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57931), AppSettings.Phrase(StringDecoder.DecodeString("", 62042), StringDecoder.DecodeString("", 58943)))
+            If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 57931)) Then str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57931), AppSettings.IniValue(StringDecoder.DecodeString("", 62042), StringDecoder.DecodeString("", 58943)))
 
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62243), AppSettings.Recipient)
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59275), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58281))))
-            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57469), "" & AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 59729)))))
+            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57469), "" & AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 59729)))))
 
             If Len(AppSettings.Comment) > 24 Then
 
@@ -245,19 +245,19 @@ Partial Public Class DateFormatter
 
             End If
 
-            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62158), "" & AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421)))))
+            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62158), "" & AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421)))))
 
-            str_Value = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
+            str_Value = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 60062))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 58055), "")
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58782), str_Value)
 
-            str_Value = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
+            str_Value = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 57628))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 58055), "")
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58626), str_Value)
 
-            str_Value = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
+            str_Value = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61422))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 61422))
             str_Value = Replace(str_Value, StringDecoder.DecodeString("", 58055), StringDecoder.DecodeString("", 61422))
@@ -385,7 +385,7 @@ Partial Public Class DateFormatter
 
                 int_WeekNumber = 0
 
-                If AppSettings.Preference(StringDecoder.DecodeString("", 60660)) = StringDecoder.DecodeString("", 60944) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60660)) = StringDecoder.DecodeString("", 60944) Then
 
                     int_WeekNumber = DatePart(DateInterval.WeekOfYear, CDate(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441)))), FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
 
@@ -417,14 +417,14 @@ Partial Public Class DateFormatter
 
             If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 60835)) Then
 
-                If AppSettings.Preference(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
 
                     lng_Minutes = DateDiff(DateInterval.Minute, CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))))
 
                 Else
 
                     Dim obj_ScheduleEngine As ScheduleEngine = New ScheduleEngine
-                    lng_Minutes = obj_ScheduleEngine.WorkingMinutesBetween(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
+                    lng_Minutes = obj_ScheduleEngine.GetAvailableMinutes(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
                     obj_ScheduleEngine = Nothing
 
                 End If
@@ -474,7 +474,7 @@ Partial Public Class DateFormatter
 
                     If str_PrintTemplate.Contains(StringDecoder.DecodeString("", 59392) & CStr(dtr_Group(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60178)) Then
 
-                        For Each str_Part_Name As String In AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 62642)))).Split("|"c)
+                        For Each str_Part_Name As String In AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 62642)))).Split("|"c)
 
                             If Not bln_IsName Then
 
@@ -519,7 +519,7 @@ Partial Public Class DateFormatter
 
                         int_GroupCount = 0
 
-                        For Each str_Part_Count As String In AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 62642)))).Split("|"c)
+                        For Each str_Part_Count As String In AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 62642)))).Split("|"c)
 
                             If Not bln_IsName Then
 
@@ -665,14 +665,14 @@ Partial Public Class DateFormatter
 
                         ElseIf Convert.ToString(dtr_Extra(StringDecoder.DecodeString("", 60974))) = StringDecoder.DecodeString("", 61084) Then
 
-                            If AppSettings.Preference(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                            If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
 
                                 lng_Minutes = DateDiff(DateInterval.Minute, CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))))
 
                             Else
 
                                 Dim obj_HourlyEngine As ScheduleEngine = New ScheduleEngine
-                                lng_Minutes = obj_HourlyEngine.WorkingMinutesBetween(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
+                                lng_Minutes = obj_HourlyEngine.GetAvailableMinutes(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
                                 obj_HourlyEngine = Nothing
 
                             End If
@@ -715,14 +715,14 @@ Partial Public Class DateFormatter
 
                                         dbl_Rate = CDbl(dtr_Extra(StringDecoder.DecodeString("", 63539))) * CInt(str_Rate.Substring(InStr(str_Rate, StringDecoder.DecodeString("", 57386))))
 
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
 
                                             lng_Minutes = DateDiff(DateInterval.Minute, CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))))
 
                                         Else
 
                                             Dim obj_RateEngine As ScheduleEngine = New ScheduleEngine
-                                            lng_Minutes = obj_RateEngine.WorkingMinutesBetween(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
+                                            lng_Minutes = obj_RateEngine.GetAvailableMinutes(CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 58441))), CDate(dtr_PrintTemplates(StringDecoder.DecodeString("", 61984))), CStr(dtr_PrintTemplates(StringDecoder.DecodeString("", 62566))), False, DateTime.MinValue, DateTime.MinValue)
                                             obj_RateEngine = Nothing
 
                                         End If
@@ -785,20 +785,20 @@ Partial Public Class DateFormatter
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59029), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 61544))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57704), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 59680))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58914), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 61160))))
-            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57359), "" & AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677)))))
-            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59653), "" & AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677)))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61422)))
+            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 57359), "" & AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677)))))
+            str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59653), "" & AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677)))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61422)))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59893), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58291))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61616), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57706))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 58333), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57811))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63233), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 59993))))
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 63330), "" & Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 59138))))
 
-            str_Value2 = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
+            str_Value2 = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
             str_Value2 = Replace(str_Value2, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 60062))
             str_Value2 = Replace(str_Value2, StringDecoder.DecodeString("", 58055), "")
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 60844), str_Value2)
 
-            str_Value2 = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
+            str_Value2 = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
             str_Value2 = Replace(str_Value2, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 57628))
             str_Value2 = Replace(str_Value2, StringDecoder.DecodeString("", 58055), "")
             str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 59735), str_Value2)
@@ -841,13 +841,13 @@ Partial Public Class DateFormatter
 
                 str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 62570), "")
 
-                str_Value = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
+                str_Value = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 58421))))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 63121))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 58055), StringDecoder.DecodeString("", 63121))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 63121))
                 str_PrintTemplate = Replace(str_PrintTemplate, StringDecoder.DecodeString("", 61957), str_Value)
 
-                str_Value = AppSettings.DefaultLanguage(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
+                str_Value = AppSettings.CleanValue(Convert.ToString(dtr_PrintTemplates(StringDecoder.DecodeString("", 57677))))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 63121))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 58055), StringDecoder.DecodeString("", 63121))
                 str_Value = Replace(str_Value, StringDecoder.DecodeString("", 61925), StringDecoder.DecodeString("", 63121))
@@ -872,7 +872,7 @@ Partial Public Class DateFormatter
             If InStr(str_PrintTemplate, StringDecoder.DecodeString("", 58784)) >= 1 Then
 
                 str_Block = ExtractAndRemoveBlock(str_Output)
-                str_Block = RenderBlock(CInt(dtr_PrintTemplates(StringDecoder.DecodeString("", 58281))), str_Block)
+                str_Block = RenderTemplate("", CInt(dtr_PrintTemplates(StringDecoder.DecodeString("", 58281))), str_Block)
                 str_Output = Replace(str_Output, StringDecoder.DecodeString("", 61395), str_Block)
 
             End If
@@ -880,7 +880,7 @@ Partial Public Class DateFormatter
             If InStr(str_PrintTemplate, StringDecoder.DecodeString("", 59663)) >= 1 Then
 
                 str_Segment = ExtractAndRemoveSegment(str_Output)
-                str_Segment = RenderSegment(CInt(dtr_PrintTemplates(StringDecoder.DecodeString("", 58281))), str_Segment)
+                str_Segment = RenderTemplate("", CInt(dtr_PrintTemplates(StringDecoder.DecodeString("", 58281))), str_Segment)
                 str_Output = Replace(str_Output, StringDecoder.DecodeString("", 61251), str_Segment)
 
             End If

@@ -68,22 +68,22 @@ Partial Public Class DateFormatter
         Dim BACK_XML As String = ""
         Dim Mitarb_XML As String = ""
         Dim SF As Boolean = False
-        If Len(AppSettings.FilterText) > 2 Then
-            If AppSettings.FilterText.Substring(0, 1) = "'" Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "'" Then
                 Mitarb_XML = ""
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "*" Then
-                Mitarb_XML = "<Datum>" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & "</Datum>"
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "*" Then
+                Mitarb_XML = "<Datum>" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & "</Datum>"
             Else
-                Mitarb_XML = "<Datum>" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & "</Datum>"
+                Mitarb_XML = "<Datum>" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "</Datum>"
             End If
         End If
         Dim Rd_I As DataSet = Nothing
         If Using_SQL_Server And SF Then
             Dim Rd_Ref As DataSet = Nothing
-            Rd_I = SQL_Read_DataSet("SELECT * FROM Termine WHERE Resources_I=" & AppSettings.RecordLimit & " AND  ( DateType <> '3' And DateType <> '6' ) And DateDate1 = '" & Replace(Mitarb_XML, "'", "''") & StringDecoder.DecodeString("", 57825), Rd_Ref, False, False, False, False)
+            Rd_I = SQL_Read_DataSet("SELECT * FROM Termine WHERE Resources_I=" & AppSettings.RetryCount & " AND  ( DateType <> '3' And DateType <> '6' ) And DateDate1 = '" & Replace(Mitarb_XML, "'", "''") & StringDecoder.DecodeString("", 57825), Rd_Ref, False, False, False, False)
         Else
             Dim Rd_Ref As DataSet = Nothing
-            Dim Rd As DataSet = SQL_Read_DataSet("SELECT * FROM Termine WHERE Resources_I=" & AppSettings.RecordLimit & " AND ( DateType <> '3' And DateType <> '6' ) And DateDate1 = '" & Replace(Mitarb_XML, "'", "''") & "';", Rd_Ref, False, False, False, False)
+            Dim Rd As DataSet = SQL_Read_DataSet("SELECT * FROM Termine WHERE Resources_I=" & AppSettings.RetryCount & " AND ( DateType <> '3' And DateType <> '6' ) And DateDate1 = '" & Replace(Mitarb_XML, "'", "''") & "';", Rd_Ref, False, False, False, False)
             Rd_I = Rd.Clone
             For Each Grr As DataRow In Global_DataTable_Groups.Select("", "Reihenfolge")
                 For Each GroupRow As DataRow In Rd.Tables(0).Select("Resource_Group_I=" & CStr(Grr.Item("Resource_Group_I")), "Reihenfolge")

@@ -65,10 +65,10 @@ Partial Public Class DateFormatter
             'get employee list for reading DB, query the DB and get the employee.
             ds = Nothing
             If modSQL.Using_SQL_Server And mLpaid Then                  '' if timeclock no longer running using the paid database which shows the hours processed only take the Global_DataTable_Groups
-                Dim sql As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 59920) & AppSettings.BuildFilterClause(Nothing, Nothing, SearchPhrase, False) & StringDecoder.DecodeString("", 59138) & Tagvalue & StringDecoder.DecodeString("", 59320)
+                Dim sql As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59920) & AppSettings.JoinColumnValues(Nothing, Nothing, SearchPhrase, False) & StringDecoder.DecodeString("", 59138) & Tagvalue & StringDecoder.DecodeString("", 59320)
                 ds = modSQL.SQL_Read_DataSet(sql, Nothing, False, False, False, False)
             Else                                'if using SQL has the timeclock process been run, if not run this from the emplog table for not processed employees
-                Dim sql As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 59550) & AppSettings.BuildFilterClause(Nothing, Nothing, SearchPhrase, False) & StringDecoder.DecodeString("", 60715) & GroupingCodes & ""
+                Dim sql As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59550) & AppSettings.JoinColumnValues(Nothing, Nothing, SearchPhrase, False) & StringDecoder.DecodeString("", 60715) & GroupingCodes & ""
                 Dim ds_ As DataSet = modSQL.SQL_Read_DataSet(sql, Nothing, False, False, False, False)
                 ds = ds_.Clone()
 
@@ -108,21 +108,21 @@ Partial Public Class DateFormatter
                     str_result &= Body
 
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 58462), Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58281))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57535), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 61316)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 58924), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 63501)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57376), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 60542)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57535), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 61316)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 58924), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 63501)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 60542)))))
 
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 59660), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 62508)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 60839), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58488)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 63278), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 59205)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 62508)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58488)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 59205)))))
 
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57557), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 62828)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 61907), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58466)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 60510), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 59435)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 62828)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58466)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 59435)))))
 
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57979), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 61322)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 61057), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 57739)))))
-                    str_result = Replace(str_result, StringDecoder.DecodeString("", 58077), AppSettings.ConvertDbNullValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 57814)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 61322)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 57739)))))
+                    str_result = Replace(str_result, StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 57814)))))
 
                     If str_result.Contains(StringDecoder.DecodeString("", 61190)) Then
                         Employeecodeval = InStr(CStr(dr_Employeer(StringDecoder.DecodeString("", 60432))), StringDecoder.DecodeString("", 60849) & CStr(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 57386))
@@ -191,12 +191,12 @@ Partial Public Class DateFormatter
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 61691), StringDecoder.DecodeString("", 61084))
 
                     Minutesworked = 0
-                    If AppSettings.OptionValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
                         Minutesworked = DateDiff(DateInterval.Minute, CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))))
                     ElseIf useRowCode Then
-                        Minutesworked = clsEngine.CalculateWorkedMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), CStr(dr_Employeer(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
+                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), CStr(dr_Employeer(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
                     Else
-                        Minutesworked = clsEngine.CalculateWorkedMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
+                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
                     End If
 
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 60952), CStr(Minutesworked))

@@ -25,7 +25,7 @@ Public Class DirectoryAuthenticator
        ByVal strLogOn As String, _
        ByVal strPassword As String) As Boolean
 
-        Dim strServerUrl As String = String.Concat("", AppSettings.Setting(StringDecoder.DecodeString("", 62070)))
+        Dim strServerUrl As String = String.Concat("", AppSettings.SettingValue(StringDecoder.DecodeString("", 62070)))
 
         Dim DomainName As String
         DomainName = strServerUrl

@@ -77,7 +77,6 @@ Partial Class EmailForm
         Me.Controls.Add(Me.EmailBody)
         Me.Controls.Add(Me.SaveButton)
         Me.Controls.Add(Me.CloseButton)
-        Me.Icon = CType(resources.GetObject(StringDecoder.DecodeString("", 60641)), System.Drawing.Icon)
         Me.Name = StringDecoder.DecodeString("", 58700)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = StringDecoder.DecodeString("", 60031)

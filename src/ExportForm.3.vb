@@ -3,7 +3,7 @@ Imports JallaTo
 Partial Public Class ExportForm
     Inherits Form
 
-    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If _blankBitmap IsNot Nothing Then
             _blankBitmap.Dispose()
             _blankBitmap = Nothing
@@ -48,7 +48,8 @@ Partial Public Class ExportForm
             End Try
         End If
     End Sub
-    Private Sub HandleFormLoad(sender As Object, e As EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
+        LoadInstalledPrinters()
         ModeComboBox.SelectedIndex = 0
 
         Try
@@ -117,9 +118,9 @@ Partial Public Class ExportForm
         ModeRadioOne.Checked = settingsFile.ReadString("Replace", "HoversEnabled", StringDecoder.DecodeString("", 60944))
         If AppSettings.CommandTimeout = 0 Then
 
-            DatePickerStart.Value = Reporting.MainForm.AppContext.CurrentDatePicker.Value
-            DatePickerEnd.Value = AppSettings.DayNumberToDate(AppSettings.DateToDayNumber(Reporting.MainForm.AppContext.CurrentDatePicker.Value) + Reporting.MainForm.AppContext.DayCount)
-            CountBox.Text = CStr(Reporting.MainForm.AppContext.DayCount + 1)
+            DatePickerStart.Value = Reporting.MainForm.AppContext.DatePicker.Value
+            DatePickerEnd.Value = AppSettings.DateFromNumber(AppSettings.ToDayNumber(Reporting.MainForm.AppContext.DatePicker.Value) + Reporting.MainForm.AppContext.CurrentTabIndex)
+            CountBox.Text = CStr(Reporting.MainForm.AppContext.CurrentTabIndex + 1)
 
         ElseIf AppSettings.CommandTimeout = 1 Or AppSettings.CommandTimeout = 2 Then
 
@@ -222,13 +223,13 @@ Partial Public Class ExportForm
         End If
 
     End Sub
-    Private Sub HandleDailyChecked(sender As Object, e As EventArgs) Handles DailyIconPictureBox.Click
+    Private Sub HandleDailyChecked(sender As Object, e As EventArgs) Handles PreviewPictureBox.Click
         DailyRadio.Checked = True
     End Sub
     Private Sub HandleWeeklyChecked(sender As Object, e As EventArgs) Handles IconPictureBox2.Click
         DoubleSidedRadio.Checked = True
     End Sub
-    Private Sub HandleDailyChanged(sender As Object, e As EventArgs) Handles ApplyButton.Click
+    Private Sub HandleDailyChanged(sender As Object, e As EventArgs) Handles ResetButton.Click
         If DailyRadio.Checked = False Then
             ApplyDateSelection()
         Else

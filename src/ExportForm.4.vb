@@ -39,7 +39,7 @@ Partial Public Class ExportForm
                                 _buffers.PrintEvents()
                                 Me.Close()
                             Case 4
-                                _imageWriter.PrintRange(DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.ScheduleDatePicker.Value.Day + 1, Reporting.MainForm.AppContext.ScheduleDatePicker.Value), DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.ScheduleDatePicker.Value.Day + 31, Reporting.MainForm.AppContext.ScheduleDatePicker.Value))
+                                _imageWriter.PrintRange(DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + 1, Reporting.MainForm.AppContext.DatePicker.Value), DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + 31, Reporting.MainForm.AppContext.DatePicker.Value))
                                 Me.Close()
                             Case Else
                                 _lastSaveDate = DatePickerStart.Value
@@ -64,7 +64,7 @@ Partial Public Class ExportForm
                         End Select
                     Else
                         If FitToPageRadio.Checked Then
-                            _chunkSize = Reporting.MainForm.AppContext.GetChunkSize()
+                            _chunkSize = Reporting.MainForm.AppContext.GetPageCount()
                             _lastSaveDate = DatePickerStart.Value
                             _endDate = DatePickerEnd.Value
                             MainTabs.Enabled = False
@@ -90,8 +90,22 @@ Partial Public Class ExportForm
 
     End Sub
 
-    Private Sub SelectOptionsTab(ByVal sender As Object, ByVal e As EventArgs) Handles OptionsLink.Click
+    Private Sub SelectOptionsTab(ByVal sender As Object, ByVal e As EventArgs) Handles AddButton.Click
         DetailTabs2.SelectedIndex = 2
+    End Sub
+
+    Private Sub ResetDateRange(ByVal keepLayout As Boolean)
+        _lastSaveDate = EndDatePicker.Value
+        _endDate = StartDatePicker.Value
+        _filterPath = AppSettings.ConfigPath
+        If FileNameTextBox.Text = "" Then FileNameTextBox.Text = Path.Combine(Path.GetTempPath(), Path.GetFileName(_filterPath))
+        If keepLayout Then Exit Sub
+        DetailTabs.Enabled = False
+        DetailTabs.Visible = False
+        DetailTabs2.Enabled = False
+        DetailTabs2.Visible = False
+        MainTabs.Visible = True
+        MainTabs.Enabled = True
     End Sub
 
     Private Sub ResetTabLayout()
@@ -103,7 +117,7 @@ Partial Public Class ExportForm
         DetailTabs.Visible = True
     End Sub
 
-    Private Sub OnExportClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportLabel.Click
+    Private Sub OnExportClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
         ExportReport()
 
     End Sub

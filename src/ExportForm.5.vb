@@ -113,7 +113,7 @@ Partial Public Class ExportForm
                     template = reader.ReadToEnd()
                     reader.Dispose()
                     output = template
-                    output = PreprocessTemplate(output)
+                    output = AppSettings.Char10ToCRLF(output)
                     If output.Contains(StringDecoder.DecodeString("", 61457)) Then
                         output = Replace(output, StringDecoder.DecodeString("", 61457), "")
                         rawResourceKey = True
@@ -148,8 +148,8 @@ Partial Public Class ExportForm
                         noDaySection = True
                     End If
                     If Not noDaySection Then
-                        savedDays = Reporting.MainForm.AppContext.DisplayDays
-                        _calendarPainter = CType(Reporting.MainForm.AppContext.GetScheduleForm(), MainForm5)
+                        savedDays = Reporting.MainForm.AppContext.CurrentTabIndex
+                        _calendarPainter = CType(Reporting.MainForm.AppContext.GetPageWindow(), MainForm5)
                         _calendarPainter.SaveSettings(CInt(DateDiff(DateInterval.Day, _printStart, _endDate2)), True, _printStart)
                         If _calendarPainter.GetLeftItems().Count > 0 Then
                             If File.Exists(AppSettings.SourceLabel & StringDecoder.DecodeString("", 58649)) Then
@@ -232,10 +232,10 @@ Partial Public Class ExportForm
                     ElseIf ModeComboBox.SelectedIndex = 2 Then
                         sortOrder = StringDecoder.DecodeString("", 57830)
                     Else
-                        sortOrder = AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62595))
+                        sortOrder = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62595))
                         If sortOrder = "" Then sortOrder = StringDecoder.DecodeString("", 59384)
                         sortOrder = InputBox(AppSettings.FormatText(StringDecoder.DecodeString("", 61149), StringDecoder.DecodeString("", 59522), "", "", ""), StringDecoder.DecodeString("", 58085), sortOrder)
-                        AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62595)) = sortOrder
+                        AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62595)) = sortOrder
                     End If
 
                     footerText = ""
@@ -364,30 +364,30 @@ Partial Public Class ExportForm
                                         groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 59090), "")
                                     End If
                                 End If
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 60839)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 60839), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58488)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 63278)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 63278), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59205)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57557)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57557), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62828)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 61907)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 61907), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58466)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 60510)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 60510), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59435)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57979)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57979), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61322)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 61057)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 61057), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57739)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 58077)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 58077), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57814)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57376)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57376), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 60542)))))
-                                If groupSection(2).Contains(StringDecoder.DecodeString("", 59660)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 59660), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62508)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 60839)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58488)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 63278)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59205)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57557)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62828)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 61907)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58466)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 60510)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59435)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57979)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61322)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 61057)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57739)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 58077)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57814)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 57376)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 60542)))))
+                                If groupSection(2).Contains(StringDecoder.DecodeString("", 59660)) Then groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62508)))))
                                 If detailSection(3) IsNot Nothing Then
                                     If detailSection(3).Contains(StringDecoder.DecodeString("", 58462)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 58462), Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58281))))
                                     If detailSection(3).Contains(StringDecoder.DecodeString("", 57535)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57535), Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61316))))
                                     If detailSection(3).Contains(StringDecoder.DecodeString("", 58924)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 58924), Convert.ToString(resourceRow(StringDecoder.DecodeString("", 63501))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 60839)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 60839), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58488)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 63278)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 63278), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59205)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57557)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57557), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62828)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 61907)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 61907), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58466)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 60510)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 60510), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59435)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57979)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57979), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61322)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 61057)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 61057), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57739)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 58077)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 58077), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57814)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57376)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57376), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 60542)))))
-                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 59660)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 59660), AppSettings.CleanText("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62508)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 60839)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58488)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 63278)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59205)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57557)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62828)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 61907)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58466)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 60510)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 59435)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57979)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61322)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 61057)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57739)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 58077)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 57814)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 57376)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 60542)))))
+                                    If detailSection(3).Contains(StringDecoder.DecodeString("", 59660)) Then detailSection(3) = Replace(detailSection(3), StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 62508)))))
                                 End If
                             Else
                                 groupSection(2) = Replace(groupSection(2), StringDecoder.DecodeString("", 58405), "")
@@ -468,23 +468,23 @@ Partial Public Class ExportForm
                                         If output.Contains(StringDecoder.DecodeString("", 61080)) Then customerColumns &= StringDecoder.DecodeString("", 60649)
                                         If output.Contains(StringDecoder.DecodeString("", 62236)) Then customerColumns &= StringDecoder.DecodeString("", 62770)
                                         If output.Contains(StringDecoder.DecodeString("", 58610)) Then customerColumns &= StringDecoder.DecodeString("", 60122)
-                                        customerKey = AppSettings.Preference(StringDecoder.DecodeString("", 63339))
+                                        customerKey = AppSettings.SettingValue(StringDecoder.DecodeString("", 63339))
                                         If IsNumeric(customerKey) Then customerKey = StringDecoder.DecodeString("", 62837) & customerKey
                                         customerRows = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 59389) & customerColumns & StringDecoder.DecodeString("", 57771) & AppSettings.JoinColumnValues(Nothing, Nothing, CStr(itemRow(StringDecoder.DecodeString("", 62566))), False) & StringDecoder.DecodeString("", 60715) & customerKey, Nothing, False, False, False, False).Tables(0).Select()
                                         If customerRows.GetUpperBound(0) >= 0 Then
                                             output = Replace(output, StringDecoder.DecodeString("", 58072), Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 58281))))
-                                            If output.Contains(StringDecoder.DecodeString("", 58699)) Then output = Replace(output, StringDecoder.DecodeString("", 58699), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 61316)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 61562)) Then output = Replace(output, StringDecoder.DecodeString("", 61562), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 63501)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 58398)) Then output = Replace(output, StringDecoder.DecodeString("", 58398), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 60542)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 63667)) Then output = Replace(output, StringDecoder.DecodeString("", 63667), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 62508)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 61322)) Then output = Replace(output, StringDecoder.DecodeString("", 61322), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 58488)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 59884)) Then output = Replace(output, StringDecoder.DecodeString("", 59884), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 59205)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 63298)) Then output = Replace(output, StringDecoder.DecodeString("", 63298), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 62828)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 61192)) Then output = Replace(output, StringDecoder.DecodeString("", 61192), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 58466)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 59592)) Then output = Replace(output, StringDecoder.DecodeString("", 59592), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 59435)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 61080)) Then output = Replace(output, StringDecoder.DecodeString("", 61080), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 61322)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 62236)) Then output = Replace(output, StringDecoder.DecodeString("", 62236), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 57739)))))
-                                            If output.Contains(StringDecoder.DecodeString("", 58610)) Then output = Replace(output, StringDecoder.DecodeString("", 58610), AppSettings.CleanText("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 57814)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 58699)) Then output = Replace(output, StringDecoder.DecodeString("", 58699), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 61316)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 61562)) Then output = Replace(output, StringDecoder.DecodeString("", 61562), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 63501)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 58398)) Then output = Replace(output, StringDecoder.DecodeString("", 58398), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 60542)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 63667)) Then output = Replace(output, StringDecoder.DecodeString("", 63667), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 62508)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 61322)) Then output = Replace(output, StringDecoder.DecodeString("", 61322), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 58488)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 59884)) Then output = Replace(output, StringDecoder.DecodeString("", 59884), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 59205)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 63298)) Then output = Replace(output, StringDecoder.DecodeString("", 63298), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 62828)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 61192)) Then output = Replace(output, StringDecoder.DecodeString("", 61192), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 58466)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 59592)) Then output = Replace(output, StringDecoder.DecodeString("", 59592), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 59435)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 61080)) Then output = Replace(output, StringDecoder.DecodeString("", 61080), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 61322)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 62236)) Then output = Replace(output, StringDecoder.DecodeString("", 62236), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 57739)))))
+                                            If output.Contains(StringDecoder.DecodeString("", 58610)) Then output = Replace(output, StringDecoder.DecodeString("", 58610), AppSettings.CleanValue("" & Convert.ToString(customerRows(0)(StringDecoder.DecodeString("", 57814)))))
                                         End If
                                     End If
                                     If noGroupSection Then
@@ -494,18 +494,18 @@ Partial Public Class ExportForm
                                     End If
                                     minutes = 0
                                     If Not noGroupSection Then
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
                                             minutes = DateDiff(DateInterval.Minute, CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))))
                                         ElseIf rawResourceKey Then
-                                            minutes = engine.GetBookedMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), CStr(itemRow(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
+                                            minutes = engine.GetAvailableMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), CStr(itemRow(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
                                         Else
-                                            minutes = engine.GetBookedMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
+                                            minutes = engine.GetAvailableMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
                                         End If
                                     Else
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
                                             minutes = DateDiff(DateInterval.Minute, CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))))
                                         Else
-                                            minutes = engine.GetBookedMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), CStr(itemRow(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
+                                            minutes = engine.GetAvailableMinutes(CDate(itemRow(StringDecoder.DecodeString("", 58441))), CDate(itemRow(StringDecoder.DecodeString("", 61984))), CStr(itemRow(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
                                         End If
                                     End If
                                     totalMinutes += minutes
@@ -686,7 +686,7 @@ Partial Public Class ExportForm
                             If Path.GetExtension(FileNameTextBox.Text) <> "" Then fileName = fileName.Replace(Path.GetExtension(FileNameTextBox.Text), "")
                             fileName = fileName & StringDecoder.DecodeString("", 61940) & CStr(pageIndex) & Path.GetExtension(FileNameTextBox.Text)
                         End If
-                        encodingName = AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 58914))
+                        encodingName = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 58914))
                         If encodingName = StringDecoder.DecodeString("", 61084) Then
                             File.WriteAllText(fileName, output, Encoding.ASCII)
                         ElseIf encodingName = StringDecoder.DecodeString("", 60246) Then

@@ -11,7 +11,7 @@ Partial Public Class ExportForm
 
     Private Function BuildIdList(ByVal ids As String) As String
         Dim result As String = ""
-        Dim sql As String = StringDecoder.DecodeString("", 63373) & AppSettings.BuildFilterClause(Nothing, Nothing, ids, False) & StringDecoder.DecodeString("", 59505)
+        Dim sql As String = StringDecoder.DecodeString("", 63373) & AppSettings.JoinColumnValues(Nothing, Nothing, ids, False) & StringDecoder.DecodeString("", 59505)
         Dim dataSetRead As DataSet = Nothing
         Dim rows As DataRow() = JallaTo.modSQL.SQL_Read_DataSet(sql, dataSetRead, False, False, False, False).Tables(0).Select("", StringDecoder.DecodeString("", 61316))
         For Each row As DataRow In rows
@@ -28,7 +28,7 @@ Partial Public Class ExportForm
 
 #Region "Start Printing"
 
-    Private Sub Start_Printing_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Start_Printing.Click
+    Private Sub Start_Printing_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
 
         _statusText = ""
         Dim oldCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
@@ -52,7 +52,7 @@ Partial Public Class ExportForm
     End Sub
 
 
-    Private Sub take_snapshot_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Take_Snapshot.Click
+    Private Sub take_snapshot_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
 
         _statusText = ""
         Dim oldCursor As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
@@ -72,8 +72,8 @@ Partial Public Class ExportForm
     End Sub
 
     Private Sub print_calendar_month()
-        Dim startDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.CurrentDatePicker.Value.Day + 1, Reporting.MainForm.AppContext.CurrentDatePicker.Value)
-        Dim endDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.CurrentDatePicker.Value.Day + 31, Reporting.MainForm.AppContext.CurrentDatePicker.Value)
+        Dim startDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.DatePicker.Value.Day + 1, Reporting.MainForm.AppContext.DatePicker.Value)
+        Dim endDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.DatePicker.Value.Day + 31, Reporting.MainForm.AppContext.DatePicker.Value)
         _imageWriter.PrintRange(startDate, endDate)
     End Sub
 
@@ -266,13 +266,13 @@ Partial Public Class ExportForm
 
         If NupCheckBox.Checked Then
             Dim filterForm As New ScheduleFilterForm()
-            filterForm.SaveFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
+            filterForm.SaveFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
             If File.Exists(_defaultFileName) Then filterForm.LoadFile(_defaultFileName, True, False)
             filterForm.Dispose()
             Reporting.MainForm.AppContext.RefreshView()
         ElseIf Not DuplexCheckBox.Checked Then
             Dim resetForm As New ScheduleFilterForm()
-            resetForm.SaveFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
+            resetForm.SaveFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
             resetForm.ClearFilters()
             resetForm.Dispose()
             Reporting.MainForm.AppContext.RefreshView()
@@ -288,15 +288,15 @@ Partial Public Class ExportForm
 
         If DoubleSidedRadio.Checked Then
             Try
-                If File.Exists(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 62166)) Then File.Delete(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 62166))
+                If File.Exists(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62166)) Then File.Delete(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62166))
             Catch ex As Exception
-                MsgBox(StringDecoder.DecodeString("", 57469) & AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63081) & Err.Description)
+                MsgBox(StringDecoder.DecodeString("", 57469) & AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63081) & Err.Description)
             End Try
         ElseIf FitToPageRadio.Checked Then
             Try
-                If File.Exists(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 62792)) Then File.Delete(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 62792))
+                If File.Exists(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62792)) Then File.Delete(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62792))
             Catch ex As Exception
-                MsgBox(StringDecoder.DecodeString("", 57469) & AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63081) & Err.Description)
+                MsgBox(StringDecoder.DecodeString("", 57469) & AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63081) & Err.Description)
             End Try
         End If
 

@@ -8,18 +8,18 @@ Partial Public Class ExportForm
 
 #Region "Variables"
 
-    Private Sub HandleEndPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles amx.EndPrint
+    Private Sub HandleEndPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintJob.EndPrint
         Dim NeedsFix As Boolean = (NupCheckBox.Checked) Or (Not DuplexCheckBox.Checked)
         If NeedsFix Then
             Dim filterForm As New ScheduleFilterForm
-            filterForm.LoadFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
+            filterForm.LoadFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, False)
             filterForm.Dispose()
         End If
 
         Try
             _account.ScheduleControl.DateStart = _imageIndex
             _account.ScheduleControl.DateEnd = _imageTotal
-            _account.BuildCalendar(_anchorDate, DateAdd(DateInterval.Day, _dayOffset, _anchorDate), False, False, False)
+            _account.SetupCalendarView(_anchorDate, DateAdd(DateInterval.Day, _dayOffset, _anchorDate), False, False, False)
             _account.ScheduleControl.ReDraw(True)
         Catch ex As Exception
             MsgBox(StringDecoder.DecodeString("", 62914) + Err.Description)
@@ -28,16 +28,16 @@ Partial Public Class ExportForm
 
         Try
             _account.ScheduleControl.TodayLine = True
-            If File.Exists(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62166)) Then File.Delete(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62166))
-            If File.Exists(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62792)) Then File.Delete(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62792))
+            If File.Exists(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62166)) Then File.Delete(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62166))
+            If File.Exists(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62792)) Then File.Delete(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62792))
         Catch ex As Exception
-            MsgBox(StringDecoder.DecodeString("", 57469) + AppSettings.OutputDirectory + StringDecoder.DecodeString("", 63081) + Err.Description)
+            MsgBox(StringDecoder.DecodeString("", 57469) + AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 63081) + Err.Description)
         End Try
-        Reporting.MainForm.AppContext.RestoreView()
+        Reporting.MainForm.AppContext.RefreshView()
     End Sub
 
 
-    Private Sub HandlePrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles amx.PrintPage
+    Private Sub HandlePrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintJob.PrintPage
         Try
             Dim heightFirstPortion As Integer
 
@@ -102,9 +102,9 @@ Partial Public Class ExportForm
 
             If DoubleSidedRadio.Checked Then
                 ' Start printing
-                _account.ScheduleControl.DateStart = AppSettings.DateToNumber(_printStart)
-                _account.ScheduleControl.DateEnd = AppSettings.DateToNumber(_endDate2)
-                _account.BuildCalendar(_printStart, _endDate2, False, False, True)
+                _account.ScheduleControl.DateStart = AppSettings.ToDayNumber(_printStart)
+                _account.ScheduleControl.DateEnd = AppSettings.ToDayNumber(_endDate2)
+                _account.SetupCalendarView(_printStart, _endDate2, False, False, True)
                 _account.ScheduleControl.ReDraw(True)
 
                 Dim totalHours As Long = _dayCount
@@ -132,7 +132,7 @@ Partial Public Class ExportForm
                 _account.ScheduleControl.ReDraw(True)
 
                 Try
-                    _account.ScheduleControl.CreateJPG(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62166), -1, -1)
+                    _account.ScheduleControl.CreateJPG(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62166), -1, -1)
                 Catch ex As Exception
                     MsgBox(StringDecoder.DecodeString("", 58030) + Err.Description)
                     Exit Sub
@@ -140,9 +140,9 @@ Partial Public Class ExportForm
 
                 IconPictureBox.Refresh()
                 Try
-                    IconPictureBox.ImageLocation = AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62166)
+                    IconPictureBox.ImageLocation = AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62166)
                 Catch
-                    MsgBox(StringDecoder.DecodeString("", 63438) + AppSettings.OutputDirectory + StringDecoder.DecodeString("", 60850) + Err.Description)
+                    MsgBox(StringDecoder.DecodeString("", 63438) + AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 60850) + Err.Description)
                     Exit Sub
                 End Try
 
@@ -151,10 +151,10 @@ Partial Public Class ExportForm
                 ' Listado
 
                 Try
-                    _calendarPainter.RenderListing(_printStart, AppSettings.DateToNumber(_endDate2) - AppSettings.DateToNumber(_printStart), _bitmapWidth, _bitmapHeight - 75, _chunkSize)
-                    IconPictureBox.ImageLocation = AppSettings.OutputDirectory + StringDecoder.DecodeString("", 62792)
+                    _calendarPainter.ExportChart(_printStart, AppSettings.ToDayNumber(_endDate2) - AppSettings.ToDayNumber(_printStart), _bitmapWidth, _bitmapHeight - 75, _chunkSize)
+                    IconPictureBox.ImageLocation = AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62792)
                     Dim texto As String = ""
-                    If File.Exists(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 58649)) Then texto = System.IO.File.ReadAllText(AppSettings.OutputDirectory + StringDecoder.DecodeString("", 58649))
+                    If File.Exists(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 58649)) Then texto = System.IO.File.ReadAllText(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 58649))
                     e.Graphics.DrawString(texto, Me.Font, Brushes.Black, 0, 0)
 
                     IconPictureBox.Refresh()

@@ -17,23 +17,23 @@ Partial Public Class ExportForm
     Private _colIndex As Integer = 1
     Private _colStep As Integer = 1
     Private _cellIndex As Integer = 1
-    Private _lastDirectory As String = AppSettings.OutputDirectory
+    Private _lastDirectory As String = AppSettings.AppDataDirectory
     Private _statusText As String = ""
     Private _periodCount As Integer = 1
-    Private _defaultFileName As String = AppSettings.OutputDirectory + StringDecoder.DecodeString("", 58525)
+    Private _defaultFileName As String = AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 58525)
 
     Public Sub New()
         InitializeComponent()
         ApplyLocalizedText()
     End Sub
 
-    Private Sub ValidatePathKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PathTextBox.KeyPress
+    Private Sub ValidatePathKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PageWidthTextBox.KeyPress
         If InStr(1, StringDecoder.DecodeString("", 63446), CStr(e.KeyChar)) <= 0 And Convert.ToInt32(e.KeyChar) <> 8 Then e.Handled = True
     End Sub
-    Private Sub OnOverwriteCheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PathTextBox.TextChanged
+    Private Sub OnOverwriteCheckChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageWidthTextBox.TextChanged
         If ArchiveCheck.Checked = False Then ArchiveCheck.Checked = True
     End Sub
-    Private Sub ValidateNameKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NameTextBox1.KeyPress, NameTextBox2.KeyPress, NameTextBox3.KeyPress, NameTextBox4.KeyPress
+    Private Sub ValidateNameKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FirstInputBox.KeyPress, SecondInputBox.KeyPress, NotesBox.KeyPress, FourthInputBox.KeyPress
         If InStr(1, StringDecoder.DecodeString("", 63446), CStr(e.KeyChar)) <= 0 And Convert.ToInt32(e.KeyChar) <> 8 Then e.Handled = True
     End Sub
     Private Sub OnBrowseSaveClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.Click

@@ -58,7 +58,21 @@ Partial Public Class ExportForm
 
     Private Sub OnPrinterSelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PrinterComboBox.SelectedIndexChanged
         UpdatePrinterSettings()
-        AppSettings.Setting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62868)) = PrinterComboBox.Text
+        AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62868)) = PrinterComboBox.Text
+    End Sub
+
+    Private Sub UpdatePrinterSettings()
+        Dim paperName As String = ColorCombo.Text
+        Try
+            PrintJob.PrinterSettings.PrinterName = PrinterComboBox.Text
+            ColorCombo.Items.Clear()
+            ColorCombo.Items.Add("")
+            For Each paper As PaperSize In PrintJob.PrinterSettings.PaperSizes
+                If Not ColorCombo.Items.Contains(paper.PaperName) Then ColorCombo.Items.Add(paper.PaperName)
+            Next
+            ColorCombo.SelectedIndex = Math.Max(0, ColorCombo.Items.IndexOf(paperName))
+        Catch ex As Exception : MsgBox(StringDecoder.DecodeString("", 58295) & Err.Description)
+        End Try
     End Sub
 
     Private Sub LoadInstalledPrinters()
@@ -73,7 +87,7 @@ Partial Public Class ExportForm
             Next
             Try
                 If PrinterComboBox.Items.Count > 0 Then
-                    defaultPrinter = AppSettings.Setting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62868))
+                    defaultPrinter = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62868))
                     PrinterComboBox.SelectedIndex = 0
                     For index = 0 To PrinterComboBox.Items.Count - 1
                         If PrinterComboBox.Items(index).ToString = defaultPrinter Then

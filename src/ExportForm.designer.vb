@@ -374,7 +374,7 @@ Partial Class ExportForm
         '
         Me.PreviewPictureBox2.BackColor = System.Drawing.Color.White
         Me.PreviewPictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.PreviewPictureBox2.Image = CType(resources.GetObject("CI.Image"), System.Drawing.Image)
+        Me.PreviewPictureBox2.Image = New System.Drawing.Bitmap(85, 113)
         Me.PreviewPictureBox2.Location = New System.Drawing.Point(160, 42)
         Me.PreviewPictureBox2.Name = "CI"
         Me.PreviewPictureBox2.Size = New System.Drawing.Size(85, 113)
@@ -394,7 +394,7 @@ Partial Class ExportForm
         'IconPictureBox2
         '
         Me.IconPictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.IconPictureBox2.Image = CType(resources.GetObject("picMergedRSS.Image"), System.Drawing.Image)
+        Me.IconPictureBox2.Image = New System.Drawing.Bitmap(85, 113)
         Me.IconPictureBox2.Location = New System.Drawing.Point(29, 42)
         Me.IconPictureBox2.Name = "picMergedRSS"
         Me.IconPictureBox2.Size = New System.Drawing.Size(85, 113)
@@ -405,7 +405,7 @@ Partial Class ExportForm
         'PreviewPictureBox
         '
         Me.PreviewPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.PreviewPictureBox.Image = CType(resources.GetObject("PreviewPictureBox.Image"), System.Drawing.Image)
+        Me.PreviewPictureBox.Image = New System.Drawing.Bitmap(85, 113)
         Me.PreviewPictureBox.Location = New System.Drawing.Point(289, 42)
         Me.PreviewPictureBox.Name = "PreviewPictureBox"
         Me.PreviewPictureBox.Size = New System.Drawing.Size(85, 113)
@@ -883,7 +883,6 @@ Partial Class ExportForm
         Me.Controls.Add(Me.DetailTabs2)
         Me.Controls.Add(Me.MainTabs)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "exportITINERARY"

@@ -143,7 +143,6 @@ Partial Class LicenseForm
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.StatusLabel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject(""), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = ""

@@ -47,7 +47,7 @@ Public Class LicenseForm
     End Function
 
     Public Sub RefreshLicenseStatus(Optional ByRef intResult As Int64 = 0, Optional ByRef strNext_Payment As String = "00")
-        Reporting.MainForm.AppContext.sz.Text = ""
+        Reporting.MainForm.AppContext.ProgressLabel.Text = ""
         StatusLabel.Text = ""
 
         Dim blnTrialLicense As Boolean
@@ -58,7 +58,7 @@ Public Class LicenseForm
             Dim ds As DataSet
             ds = SQL_Read_DataSet("select * from schedules where name = 'Registration'", Nothing, True, False, False, False)
             Dim r As DataRow = ds.Tables(0).Select("")(0)
-            AppSettings.i("reg", "name") = CStr(r.Item("6.0"))
+            AppSettings.IniValue("reg", "name") = CStr(r.Item("6.0"))
             r = Nothing
             ds = Nothing
         Catch ex As Exception
@@ -195,8 +195,8 @@ Public Class LicenseForm
             If blnTrial = False Then
                 MsgBox(AppSettings.FormatText("XX", "TRIAL EXPIRED OR CANCELLED", "", "", ""), MsgBoxStyle.Critical)
 
-                Reporting.MainForm.AppContext.sz.Text = "ACTIVATE JALLATO"
-                Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                Reporting.MainForm.AppContext.ProgressLabel.Text = "ACTIVATE JALLATO"
+                Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
                 StatusLabel.Text = AppSettings.FormatText("XX", "TRIAL EXPIRED OR CANCELLED", "", "", "")
                 strNext_Payment = "Pro"
                 blnAllow = True
@@ -206,16 +206,16 @@ Public Class LicenseForm
             Else
                 If blnAllow Then
 
-                    Reporting.MainForm.AppContext.sz.Text = "UNREGISTERED"
+                    Reporting.MainForm.AppContext.ProgressLabel.Text = "UNREGISTERED"
                     StatusLabel.Text = "JALLATO NOT ACTIVATED"
                     strNext_Payment = "Pro"
                     blnAllow = True
                     IS_Pro = True
                     IS_Lite = False
-                    AppSettings.SessionKey = "" & AppSettings.i("reg", "")
+                    AppSettings.SessionKey = "" & AppSettings.IniValue("reg", "")
                 Else
                     If intResult < 0 Then
-                        Reporting.MainForm.AppContext.sz.Text = "EXPIRED"
+                        Reporting.MainForm.AppContext.ProgressLabel.Text = "EXPIRED"
                         StatusLabel.Text = "JALLATO MAY NOT RUN"
                         blnAllow = True
                         strNext_Payment = "Pro"
@@ -234,7 +234,7 @@ Public Class LicenseForm
                             Else
                                 StatusLabel.Text &= "SUPPORT 30 DAYS"
                             End If
-                            Reporting.MainForm.AppContext.sz.Text = AppSettings.FormatText("LL", "LICENSED", stReg, "", "")
+                            Reporting.MainForm.AppContext.ProgressLabel.Text = AppSettings.FormatText("LL", "LICENSED", stReg, "", "")
                         Else
                             StatusLabel.Text = AppSettings.FormatText("LL", "LICENSED TO", stReg & ", " & CInt(strNext_Payment) & " User Edition, exp on " & datExpDate.ToLongDateString & "   ", "", "")
 
@@ -246,7 +246,7 @@ Public Class LicenseForm
                                 StatusLabel.Text &= "SUPPORT 30 DAYS"
                             End If
 
-                            Reporting.MainForm.AppContext.sz.Text = "" & stReg & ", " & CInt(strNext_Payment) & " User Edition"
+                            Reporting.MainForm.AppContext.ProgressLabel.Text = "" & stReg & ", " & CInt(strNext_Payment) & " User Edition"
 
                         End If
                     End If
@@ -256,24 +256,24 @@ Public Class LicenseForm
             If blnAllow = False Then
                 If intResult < 27 Then
                     StatusLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                    Reporting.MainForm.AppContext.sz.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                    Reporting.MainForm.AppContext.ProgressLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
+                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
                 ElseIf intResult < 60 Then
                     StatusLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                    Reporting.MainForm.AppContext.sz.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                    Reporting.MainForm.AppContext.ProgressLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
+                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
                 Else
-                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Gray
+                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Gray
                 End If
 
             Else
-                Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
             End If
 
         Catch ex As Exception
             MsgBox(AppSettings.FormatText("XX", "TRIAL EXPIRED OR CANCELLED", "", "", "") & "" & Err.Description, MsgBoxStyle.Critical)
-            Reporting.MainForm.AppContext.sz.Text = "ACTIVATE JALLATO"
-            Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+            Reporting.MainForm.AppContext.ProgressLabel.Text = "ACTIVATE JALLATO"
+            Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
             StatusLabel.Text = AppSettings.FormatText("XX", "TRIAL EXPIRED OR CANCELLED", "", "", "")
             strNext_Payment = "Pro"
             blnAllow = True
@@ -300,7 +300,7 @@ Public Class LicenseForm
             Dim stReg As String = Convert.ToString(objDB.ReadString("License", "VN103113", ""))
             objDB = Nothing
 
-            Reporting.MainForm.AppContext.sz.Text = "UNREGISTERED"
+            Reporting.MainForm.AppContext.ProgressLabel.Text = "UNREGISTERED"
             StatusLabel.Text = "LOADING"
 
             IS_Pro = False
@@ -394,13 +394,13 @@ Public Class LicenseForm
                                 blnLicensed = True
                                 If Mid(strPro, 1, 2) = "PO" Then IS_Pro = True
                                 StatusLabel.Text = AppSettings.FormatText("LL", "LICENSED TO", stReg & "  , exp on " & datExpiry & " - ", "", "")
-                                Reporting.MainForm.AppContext.sz.Text = AppSettings.FormatText("LL", "LICENSED", stReg & "  ", "", "")
+                                Reporting.MainForm.AppContext.ProgressLabel.Text = AppSettings.FormatText("LL", "LICENSED", stReg & "  ", "", "")
                                 If intResult < 27 Then
                                     StatusLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                                    Reporting.MainForm.AppContext.sz.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                                    Reporting.MainForm.AppContext.ProgressLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
+                                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
                                 Else
-                                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Gray
+                                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Gray
                                 End If
                             End If
                         Else
@@ -426,14 +426,14 @@ Public Class LicenseForm
                                 blnLicensed = True
                                 If Mid(strPro, 1, 2) = "VN" Then IS_Pro = True
                                 StatusLabel.Text = AppSettings.FormatText("LL", "LICENSED TO", stReg & ", " & CInt(strNext_Payment) & " User Edition, exp on " & datExpiry.ToLongDateString & " - ", "", "")
-                                Reporting.MainForm.AppContext.sz.Text = "" & stReg & ", " & CInt(strNext_Payment) & " User Edition"
+                                Reporting.MainForm.AppContext.ProgressLabel.Text = "" & stReg & ", " & CInt(strNext_Payment) & " User Edition"
 
                                 If intResult < 27 Then
                                     StatusLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                                    Reporting.MainForm.AppContext.sz.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
-                                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Red
+                                    Reporting.MainForm.AppContext.ProgressLabel.Text &= vbCrLf & AppSettings.FormatText("ZZ", " DAYS", CStr(intResult), "", "")
+                                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Red
                                 Else
-                                    Reporting.MainForm.AppContext.sz.ForeColor = Color.Gray
+                                    Reporting.MainForm.AppContext.ProgressLabel.ForeColor = Color.Gray
                                 End If
                             End If
 
@@ -522,7 +522,7 @@ Public Class LicenseForm
             strVersion = AppVersion.Major.ToString & "."c & AppVersion.Minor.ToString & "."c & AppVersion.Build.ToString
 
             strRequestCode = CheckSum(UCase(Environment.MachineName & strKey))
-            Dim strBody As String = "~" & Environment.MachineName & ";" & strKey & ";" & strRequestCode & ";" & strVersion & ";" & lngDaysLeft & ";" & ("" & AppSettings.i("reg", "")).Replace("-", "").Replace(";", "").Replace(vbCrLf, "")
+            Dim strBody As String = "~" & Environment.MachineName & ";" & strKey & ";" & strRequestCode & ";" & strVersion & ";" & lngDaysLeft & ";" & ("" & AppSettings.IniValue("reg", "")).Replace("-", "").Replace(";", "").Replace(vbCrLf, "")
             Try
                 System.Windows.Forms.Clipboard.Clear()
                 System.Windows.Forms.Clipboard.SetText(strBody)
@@ -567,7 +567,7 @@ Public Class LicenseForm
             AppVersion = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
 
             If AppSettings.AllowEmptyValues Then
-                System.Diagnostics.Process.Start("" & AppSettings.BackupFileName & "" & AppVersion.Major.ToString & AppVersion.Minor.ToString & AppVersion.Build.ToString & "" & CStr(AppSettings.AllowEmptyValues) & "" & CStr(lngDaysLeft) & "" & AppSettings.i("reg", ""))
+                System.Diagnostics.Process.Start("" & AppSettings.BackupFileName & "" & AppVersion.Major.ToString & AppVersion.Minor.ToString & AppVersion.Build.ToString & "" & CStr(AppSettings.AllowEmptyValues) & "" & CStr(lngDaysLeft) & "" & AppSettings.IniValue("reg", ""))
             ElseIf IS_Pro Then
                 System.Diagnostics.Process.Start("" & AppSettings.BackupFileName & "" & AppVersion.Major.ToString & AppVersion.Minor.ToString & AppVersion.Build.ToString & "" & CStr(AppSettings.AllowEmptyValues) & "" & CStr(lngDaysLeft) & "" & CStr(AppSettings.PageNumber) & "" & stReg)
             Else

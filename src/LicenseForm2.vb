@@ -35,7 +35,7 @@ Public Class LicenseForm2
                     If Not UseDefaultFolderCheckBox.Checked Then
 
                         AppSettings.Company = AppSettings.AppDataDirectory & "\"
-                        AppSettings.RegistryValue("Software\JallaTo", "DataDir") = AppSettings.Company
+                        AppSettings.IniValue("Software\JallaTo", "DataDir") = AppSettings.Company
 
                     Else
 
@@ -53,7 +53,7 @@ Public Class LicenseForm2
                         If response = Windows.Forms.DialogResult.OK Then
 
                             AppSettings.Company = System.IO.Path.GetDirectoryName(SaveDialog.FileName)
-                            AppSettings.RegistryValue("Software\JallaTo", "DataDir") = AppSettings.Company
+                            AppSettings.IniValue("Software\JallaTo", "DataDir") = AppSettings.Company
 
                         Else
 
@@ -83,7 +83,7 @@ Public Class LicenseForm2
                         MsgBox("License Error: " & errMsg, MsgBoxStyle.Critical)
                         System.IO.File.WriteAllText(curFile, validateData)
                         System.IO.File.WriteAllText(AppSettings.Company & Chr(92) & "regN.ini", "User=" & validateData2)
-                        AppSettings.RegistryValue("Software\JallaTo", "DataDir") = attemptLocation
+                        AppSettings.IniValue("Software\JallaTo", "DataDir") = attemptLocation
                     Else
 
                         MsgBox(AppSettings.FormatText("LicenseAccepted", "License Accepted", "", "", "") & ": " & errMsg, MsgBoxStyle.Information)
@@ -120,7 +120,7 @@ Public Class LicenseForm2
 
             AppSettings.Company = System.IO.Path.GetDirectoryName(OpenDialog.FileName)
 
-            AppSettings.RegistryValue("Software\JallaTo", "DataDir") = _
+            AppSettings.IniValue("Software\JallaTo", "DataDir") = _
                 System.IO.Path.GetDirectoryName(OpenDialog.FileName)
 
             curFile = OpenDialog.FileName
@@ -136,7 +136,7 @@ Public Class LicenseForm2
             If AppSettings.AllowEmptyValues Then
 
                 MsgBox("License Error: " & errMsg, MsgBoxStyle.Critical)
-                AppSettings.RegistryValue("Software\JallaTo", "DataDir") = attemptLocation
+                AppSettings.IniValue("Software\JallaTo", "DataDir") = attemptLocation
                 AppSettings.Company = attemptLocation
 
             Else
@@ -176,7 +176,7 @@ Public Class LicenseForm2
 
         validateData = Trim(savedKey)
 
-        attemptLocation = AppSettings.RegistryValue("Software\JallaTo", "DataDir")
+        attemptLocation = AppSettings.IniValue("Software\JallaTo", "DataDir")
 
     End Sub
 

@@ -8,11 +8,10 @@ Partial Public Class MainForm
     Friend WithEvents EditButton As ToolBarButton
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
 
-    Public Property CurrentTabIndex As Short
 
     Private Sub LoadScheduleData()
         modSQL.Close_Connections()
-        AppSettings.SetBusyState(True)
+        AppSettings.SetDatabaseOpen(True)
         AppSettings.SelectedIds = StringDecoder.DecodeString("", 62633)
 
         '*************************************************************************************************
@@ -31,7 +30,7 @@ Partial Public Class MainForm
         '*************************************************************************************************
         'Read the login settings from the INI file.
         '*************************************************************************************************
-        Dim ini As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+        Dim ini As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
         If Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 59630), StringDecoder.DecodeString("", 58474), StringDecoder.DecodeString("", 60944))) = StringDecoder.DecodeString("", 61084) Then
             AppSettings.LoginNameValue = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 59630), StringDecoder.DecodeString("", 58386), ""))
             AppSettings.DisplayMessage = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 59630), StringDecoder.DecodeString("", 62174), ""))
@@ -40,12 +39,12 @@ Partial Public Class MainForm
 
         AppSettings.SyncDatabaseVersion()
 
-        If AppSettings.IsDatabaseReady() Then
+        If AppSettings.IsDatabaseOpen() Then
             '*********************************************************************************************
             'Make sure this program is not older than the version the database requires.
             '*********************************************************************************************
-            If (AppSettings.UserSetting(StringDecoder.DecodeString("", 62987)) & "").Length > 0 Then
-                Dim requiredVersion As String = AppSettings.UserSetting(StringDecoder.DecodeString("", 62987)) & StringDecoder.DecodeString("", 57374)
+            If (AppSettings.SettingValue(StringDecoder.DecodeString("", 62987)) & "").Length > 0 Then
+                Dim requiredVersion As String = AppSettings.SettingValue(StringDecoder.DecodeString("", 62987)) & StringDecoder.DecodeString("", 57374)
                 Dim requiredParts() As String = requiredVersion.Split("."c)
                 Dim requiredNumber As Integer = Convert.ToInt32(requiredParts(0)) * 10000 + Convert.ToInt32(requiredParts(1)) * 1000 + Convert.ToInt32(requiredParts(2)) * 1
                 Dim installedVersion As String = Application.ProductVersion
@@ -57,11 +56,11 @@ Partial Public Class MainForm
                 End If
             End If
 
-            If AppSettings.UserSetting(StringDecoder.DecodeString("", 63712)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 63712)) = StringDecoder.DecodeString("", 61084) Then
                 AppSettings.Entries.Clear()
                 ApplyControlTexts()
                 _calendarView.ApplyMenuText()
-                _filterState.ApplyLocalizedText()
+                _filterState.RefreshReport()
                 _eventListView.SetWindowTitle()
                 _modeSettings.SetWindowTitle()
                 _calendarView2.SetWindowTitle()
@@ -71,19 +70,19 @@ Partial Public Class MainForm
             '*********************************************************************************************
             'Determine if the user is logged in.
             '*********************************************************************************************
-            If AppSettings.UserSetting(StringDecoder.DecodeString("", 61855)) <> StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 61855)) <> StringDecoder.DecodeString("", 61084) Then
                 loggedIn = True
             Else
                 If Len(AppSettings.LoginNameValue) > 0 Then
-                    If AppSettings.CurrentUserId >= 0 Then
+                    If AppSettings.DisplayPage >= 0 Then
                         loggedIn = True
                     Else
                         ShowOptionsDialog()
-                        If AppSettings.CurrentUserId >= 0 Then loggedIn = True
+                        If AppSettings.DisplayPage >= 0 Then loggedIn = True
                     End If
                 Else
                     ShowOptionsDialog()
-                    If AppSettings.CurrentUserId >= 0 Then loggedIn = True
+                    If AppSettings.DisplayPage >= 0 Then loggedIn = True
                 End If
             End If
 
@@ -94,7 +93,7 @@ Partial Public Class MainForm
                     _dayOffset = CShort(AppSettings.ConfigValues(2))
                     AppSettings.CommandTimeout = Convert.ToInt32(AppSettings.ConfigValues(4))
                     If IsNumeric(AppSettings.ConfigValues(3)) Then
-                        DatePicker.Value = AppSettings.ToDate(CDbl(AppSettings.ConfigValues(3)))
+                        DatePicker.Value = AppSettings.DateFromNumber(CDbl(AppSettings.ConfigValues(3)))
                         LoadData()
                     Else
                         DatePicker.Value = Today
@@ -111,7 +110,7 @@ Partial Public Class MainForm
                     filterForm.LoadFile(StringDecoder.DecodeString("", 60743), True, False)
                     If File.Exists(AppSettings.ConfigValues(9)) Then filterForm.LoadFile(AppSettings.ConfigValues(9), True, False)
                     If Len(AppSettings.DataFilePath) = 0 Then
-                        If File.Exists(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694)) Then filterForm.LoadFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, True)
+                        If File.Exists(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694)) Then filterForm.LoadFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True, True)
                     End If
                     filterForm.Dispose()
 
@@ -135,11 +134,11 @@ SkipLoad:
             AppSettings.CommandTimeout = 9
             UpdateLayout(False)
         Else
-            If AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63106)) = StringDecoder.DecodeString("", 61084) Then
-                AppSettings.UserSetting(StringDecoder.DecodeString("", 61376)) = ""
-                AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63106)) = ""
-                AppSettings.IniSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59397)) = ""
-                ReloadSettings()
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63106)) = StringDecoder.DecodeString("", 61084) Then
+                AppSettings.SettingValue(StringDecoder.DecodeString("", 61376)) = ""
+                AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63106)) = ""
+                AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59397)) = ""
+                AppSettings.ReloadCache(False)
             End If
 
             '*********************************************************************************************
@@ -164,7 +163,7 @@ SkipLoad:
             'Remove the old records.
             '*********************************************************************************************
             Try
-                Dim keepDays As String = "" & AppSettings.UserSetting(StringDecoder.DecodeString("", 61558))
+                Dim keepDays As String = "" & AppSettings.SettingValue(StringDecoder.DecodeString("", 61558))
                 If keepDays <> StringDecoder.DecodeString("", 61277) Then
                     If Not IsNumeric(keepDays) Then keepDays = StringDecoder.DecodeString("", 62558)
                     Dim deleteSql As String = StringDecoder.DecodeString("", 62795)
@@ -193,9 +192,9 @@ SkipLoad:
                 If sessionName = "" Then sessionName = Reporting.Product.Name.ToString()
                 Dim connectionName As String = ""
                 Dim logSql As String = StringDecoder.DecodeString("", 60428) & _
-                    AppSettings.EscapeSql(Reporting.Host.Name.ToString() & StringDecoder.DecodeString("", 60875) & sessionName & StringDecoder.DecodeString("", 60875) & GetVersionString()) & _
+                    AppSettings.AddSingleQuotes(Reporting.Host.Name.ToString() & StringDecoder.DecodeString("", 60875) & sessionName & StringDecoder.DecodeString("", 60875) & GetVersionString()) & _
                     StringDecoder.DecodeString("", 62315) & _
-                    AppSettings.EscapeSql(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & _
+                    AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & _
                     StringDecoder.DecodeString("", 62315) & _
                     Now.ToString(StringDecoder.DecodeString("", 58511)) & _
                     StringDecoder.DecodeString("", 59676)
@@ -203,7 +202,7 @@ SkipLoad:
             Catch ex As Exception
             End Try
 
-            If Not _hasRunStartupCheck And AppSettings.IniSetting(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 63474)) = StringDecoder.DecodeString("", 61084) Then
+            If Not _hasRunStartupCheck And AppSettings.IniValue(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 63474)) = StringDecoder.DecodeString("", 61084) Then
                 _hasRunStartupCheck = True
                 DeleteOldFiles()
             End If
@@ -211,16 +210,11 @@ SkipLoad:
 
         _currentUser = ""
         UpdateMenuState()
-        UpdateFileMenu()
-        UpdateEditMenu()
-        UpdateViewMenu()
-        UpdateToolsMenu()
-        UpdateReportMenu()
-        UpdateHelpMenu()
-        UpdateToolbar()
+        LoadRecentMenu()
+        UpdateDatePicker()
         UpdateLayout()
         UpdateStatusBar()
-        AppSettings.StateFlag(False) = False
+        AppSettings.IsConnectionValid(False) = False
     End Sub
 
     Private Function GetVersionString() As String

@@ -14,9 +14,8 @@ Partial Public Class MainForm
     Friend WithEvents LanguageMenuItem As System.Windows.Forms.MenuItem
 #End Region
 
-    Public Property CurrentTabIndex As Short
 
-    Private Sub UpdateMenuState()
+    Public Sub UpdateMenuState()
         If MainTabs.Controls.Count < 1 Or AppSettings.SelectedIds = False Then
 
             If AppSettings.SelectedIds = False Then
@@ -37,7 +36,7 @@ Partial Public Class MainForm
             StatusBar.Enabled = False
         Else
             StatusBar.Enabled = True
-            If AppSettings.CurrentUserId >= 0 Then
+            If AppSettings.DisplayPage >= 0 Then
                 For i As Integer = 0 To MainToolBar.Buttons.Count - 1
                     MainToolBar.Buttons(i).Enabled = True
                 Next
@@ -240,7 +239,7 @@ Partial Public Class MainForm
             PreviewMenuItem.Enabled = False
             ExportReportMenuItem.Enabled = False
         End If
-        If AppSettings.Locked = True Then
+        If AppSettings.IsLocked = True Then
             CopyButton.Enabled = False
             AuxToolButton.Enabled = False
         End If
@@ -253,7 +252,7 @@ Partial Public Class MainForm
     Public Sub UpdateDatePicker()
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
 
-            _calendarView.z(DatePicker.Value, DateAdd(Microsoft.VisualBasic.DateInterval.Day, _dayOffset, DatePicker.Value), False, True, False)
+            _calendarView.SetupCalendarView(DatePicker.Value, DateAdd(Microsoft.VisualBasic.DateInterval.Day, _dayOffset, DatePicker.Value), False, True, False)
         End If
         If MainToolBar.Visible = True Then
             DatePicker.Top = MainToolBar.Height + 2

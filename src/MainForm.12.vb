@@ -4,7 +4,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public Property CurrentTabIndex As Short
 
     '--- shows dialog for user to create new database
     Private Sub CreateNewSource(Optional ByVal createMode As Boolean = False)

@@ -18,7 +18,6 @@ Partial Public Class MainForm
 
 #Region " Proprietes "
 
-    Public Property CurrentTabIndex As Short
 
 #End Region
 
@@ -26,8 +25,8 @@ Partial Public Class MainForm
 
     Private Sub LoadRecentMenu()
         Try
-            If System.IO.File.Exists(AppSettings.ConfigPath2 & "MDIMain.ini") = True Then
-                Dim historyFile As New IniFile(AppSettings.ConfigPath2 & "MDIMain.ini")
+            If System.IO.File.Exists(AppSettings.AppDataDirectory & "MDIMain.ini") = True Then
+                Dim historyFile As New IniFile(AppSettings.AppDataDirectory & "MDIMain.ini")
                 Dim i1 As Integer = 0
                 Dim ii As Integer
                 For ii = 0 To 5
@@ -74,8 +73,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub SaveRecentFile(ByVal filePath As String)
-        If System.IO.File.Exists(AppSettings.ConfigPath2 & "MDIMain.ini") = True Then
-            Dim historyFile As New IniFile(AppSettings.ConfigPath2 & "MDIMain.ini")
+        If System.IO.File.Exists(AppSettings.AppDataDirectory & "MDIMain.ini") = True Then
+            Dim historyFile As New IniFile(AppSettings.AppDataDirectory & "MDIMain.ini")
             Dim i As Integer
             Dim j As String
             If System.IO.File.Exists(filePath) = True Then
@@ -99,7 +98,7 @@ Partial Public Class MainForm
 
     Private Function GetRecentFile(ByVal index As Integer) As String
         GetRecentFile = ""
-        Dim historyFile As New IniFile(AppSettings.ConfigPath2 & "MDIMain.ini")
+        Dim historyFile As New IniFile(AppSettings.AppDataDirectory & "MDIMain.ini")
         Dim s As String = historyFile.ReadString("FileHistory", System.Convert.ToString(index - 1), "")
         If Len(s) > 0 Then
             GetRecentFile = s
@@ -107,7 +106,7 @@ Partial Public Class MainForm
         historyFile = Nothing
     End Function
 
-    Private Sub ShowOptionsDialog()
+    Friend Sub ShowOptionsDialog()
         Dim dlgRefresh As New LoginForm
         Dim res As DialogResult
         res = dlgRefresh.ShowDialog
@@ -118,23 +117,23 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub RefreshState()
-        If AppSettings.LicenseInfo(StringDecoder.DecodeString("", 61855)) = "S" Then
-            If AppSettings.CurrentUserId < 0 Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61855)) = "S" Then
+            If AppSettings.DisplayPage < 0 Then
                 MsgBox(AppSettings.FormatText("All options of the software are disabled until you register.@@See help to register online <F1> or purchase on line with a credit card", ".", "", "", ""), MsgBoxStyle.Information)
                 AppSettings.CommandTimeout = 9
-                Me.ApplyViewMode()
+                Me.UpdateLayout(False)
             Else
                 If AppSettings.CommandTimeout = 9 Then AppSettings.CommandTimeout = 0
-                Me.ApplyViewMode()
+                Me.UpdateLayout(False)
             End If
         Else
             If AppSettings.CommandTimeout = 9 Then AppSettings.CommandTimeout = 0
-            Me.ApplyViewMode()
+            Me.UpdateLayout(False)
         End If
     End Sub
 
     Private Sub ApplyTabSettings(ByVal Index As Integer)
-        AppSettings.TimeZoneCode(Index)
+        AppSettings.SelectTab(Index)
         _calendarView.StatusText = AppSettings.ConfigValues(6)
         If Len(AppSettings.ConfigValues(13)) >= 1 Then
             Dim i As Integer = InStr(AppSettings.ConfigValues(13), "|") - 9
@@ -200,20 +199,20 @@ Partial Public Class MainForm
     Private Sub AddTab(ByVal sourcePath As String, Optional ByVal _FileBase As String = "")
         Try
             If Me.MainTabs.Controls.Count > 0 Then
-                SaveSettings(AppSettings.IsAutoStart())
-                Me.MainTabs.TabPages(AppSettings.IsAutoStart()).ImageIndex = -1
+                SaveSettings(AppSettings.GetSelectedTab())
+                Me.MainTabs.TabPages(AppSettings.GetSelectedTab()).ImageIndex = -1
             End If
             Me.MainTabs.Controls.Add(New TabPage("Untitled"))
             AppSettings.CommandTimeout = 0
             _calendarView.ScheduleControl.ListWidth = 170
             _calendarView.ScheduleControl.ColumnWidth(1) = 125
-            AppSettings.TimeZoneCode(Me.MainTabs.Controls.Count - 1)
+            AppSettings.SelectTab(Me.MainTabs.Controls.Count - 1)
             AppSettings.AddRecord(sourcePath, _FileBase)
-            AppSettings.DatabaseName(AppSettings.IsAutoStart())
-            Me.MainTabs.Controls.Item(AppSettings.IsAutoStart()).Text = AppSettings.ConfigValues(0)
-            Me.MainTabs.SelectedIndex = AppSettings.IsAutoStart()
+            AppSettings.SaveTabSettings(AppSettings.GetSelectedTab())
+            Me.MainTabs.Controls.Item(AppSettings.GetSelectedTab()).Text = AppSettings.ConfigValues(0)
+            Me.MainTabs.SelectedIndex = AppSettings.GetSelectedTab()
             Me.MainTabs.SelectedTab.ImageIndex = 0
-            Me._activeTabId = AppSettings.IsAutoStart()
+            Me._activeTabId = AppSettings.GetSelectedTab()
             Me.ApplyTabSettings(Me.MainTabs.SelectedIndex)
             AppSettings.DataFilePath = ""
             Call modSQL.FilterResourceList.Clear()
@@ -223,8 +222,8 @@ Partial Public Class MainForm
             FilterButton.Pushed = False
             _scheduleController.SelectFilter("")
             If Me.MainTabs.Controls.Count = 1 Then
-                SaveSettings(AppSettings.IsAutoStart())
-                Call Me.ApplyTabSettings(AppSettings.IsAutoStart())
+                SaveSettings(AppSettings.GetSelectedTab())
+                Call Me.ApplyTabSettings(AppSettings.GetSelectedTab())
             End If
             Call Me.UpdateMenuState()
             Me._clockTicks = Me.MainTabs.TabCount - 1
@@ -235,10 +234,10 @@ Partial Public Class MainForm
 
     Private Sub LoadTabs(Optional ByVal Index As Short = 0)
         Try
-            Call AppSettings.UserId()
-            If AppSettings.IsAutoStart() >= 0 Then
+            Call AppSettings.LoadTabSettings()
+            If AppSettings.GetSelectedTab() >= 0 Then
                 For a As Int16 = 0 To 19
-                    Call AppSettings.TimeZoneCode(Convert.ToInt16(a))
+                    Call AppSettings.SelectTab(Convert.ToInt16(a))
                     If Len(AppSettings.ConfigValues(0)) > 0 Then
                         Me.MainTabs.Controls.Add(New TabPage(AppSettings.ConfigValues(0)))
                         If a = 0 Then
@@ -247,11 +246,11 @@ Partial Public Class MainForm
                     End If
                 Next
                 If Index >= 0 Then
-                    AppSettings.TimeZoneCode(Index)
+                    AppSettings.SelectTab(Index)
                     Call Me.ApplyTabSettings(Index)
                     Me.MainTabs.SelectTab(Index)
                 Else
-                    AppSettings.TimeZoneCode(0)
+                    AppSettings.SelectTab(0)
                     Call Me.ApplyTabSettings(0)
                 End If
             Else
@@ -288,22 +287,22 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub SaveSettings(ByVal tabIndex As Integer)
-        AppSettings.ExportFolder(2, Convert.ToString(_dayOffset))
-        AppSettings.ExportFolder(3, CStr(AppSettings.BatchSize(Me.DatePicker.Value)))
-        AppSettings.ExportFolder(4, System.Convert.ToString(AppSettings.CommandTimeout))
-        AppSettings.ExportFolder(5, System.Convert.ToString(AppSettings.BoolToShort(Me.ExtraToolButton.Pushed)))
-        AppSettings.ExportFolder(6, _calendarView.StatusText)
-        AppSettings.ExportFolder(7, System.Convert.ToString(AppSettings.BoolToShort(Me.DetailsButton.Pushed)))
-        AppSettings.ExportFolder(8, System.Convert.ToString(AppSettings.BoolToShort(Me.EditButton.Pushed)))
-        AppSettings.ExportFolder(9, System.Convert.ToString(AppSettings.DataFilePath))
+        AppSettings.SaveSetting(2, Convert.ToString(_dayOffset))
+        AppSettings.SaveSetting(3, CStr(AppSettings.ToDayNumber(Me.DatePicker.Value)))
+        AppSettings.SaveSetting(4, System.Convert.ToString(AppSettings.CommandTimeout))
+        AppSettings.SaveSetting(5, System.Convert.ToString(AppSettings.BoolToShort(Me.ExtraToolButton.Pushed)))
+        AppSettings.SaveSetting(6, _calendarView.StatusText)
+        AppSettings.SaveSetting(7, System.Convert.ToString(AppSettings.BoolToShort(Me.DetailsButton.Pushed)))
+        AppSettings.SaveSetting(8, System.Convert.ToString(AppSettings.BoolToShort(Me.EditButton.Pushed)))
+        AppSettings.SaveSetting(9, System.Convert.ToString(AppSettings.DataFilePath))
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
-            AppSettings.ExportFolder(10, System.Convert.ToString(_calendarView.ViewMode))
-            AppSettings.ExportFolder(11, System.Convert.ToString(_calendarView.ScheduleControl.ListWidth))
-            AppSettings.ExportFolder(12, System.Convert.ToString(_calendarView.ScheduleControl.ColumnWidth(1)))
+            AppSettings.SaveSetting(10, System.Convert.ToString(_calendarView.ViewMode))
+            AppSettings.SaveSetting(11, System.Convert.ToString(_calendarView.ScheduleControl.ListWidth))
+            AppSettings.SaveSetting(12, System.Convert.ToString(_calendarView.ScheduleControl.ColumnWidth(1)))
         ElseIf AppSettings.CommandTimeout = 3 Then
-            AppSettings.ExportFolder(10, System.Convert.ToString(_modeSettings.Filter))
+            AppSettings.SaveSetting(10, System.Convert.ToString(_modeSettings.Filter))
         End If
-        Call AppSettings.DatabaseName(tabIndex)
+        Call AppSettings.SaveTabSettings(tabIndex)
     End Sub
 
 #End Region
@@ -339,11 +338,11 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles NewSourceMenuItem.Click
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles AboutMenuItem4.Click
         Call Me.CreateNewSource(False)
     End Sub
 
-    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles EditSourceMenuItem.Click
+    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles OptionsMenuItem2.Click
         Call Me.EditSource()
     End Sub
 

@@ -3,9 +3,8 @@ Imports System.IO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public Property CurrentTabIndex As Short
 
-    Private Sub SaveDatabaseAs(ByVal sender As Object, ByVal e As EventArgs) Handles vv.Click
+    Private Sub SaveDatabaseAs(ByVal sender As Object, ByVal e As EventArgs) Handles DatabaseMenuItem.Click
         If MainTabs.SelectedIndex < 0 Then Exit Sub
 
         If JallaTo.modSQL.Using_SQL_Server Then MsgBox(StringDecoder.DecodeString("", 58727))
@@ -99,7 +98,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ExitApplication(ByVal sender As Object, ByVal e As EventArgs) Handles vk.Click
+    Private Sub ExitApplication(ByVal sender As Object, ByVal e As EventArgs) Handles AboutMenuItem3.Click
         AppSettings.IsVerbose2 = True
 
         Close()
@@ -109,27 +108,27 @@ Partial Public Class MainForm
         RefreshCurrentView()
     End Sub
 
-    Private Sub OnCommandTwo(ByVal sender As Object, ByVal e As EventArgs) Handles wp.Click
+    Private Sub OnCommandTwo(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemThree.Click
         PromptAndReload()
     End Sub
 
-    Private Sub OnCommandThree(ByVal sender As Object, ByVal e As EventArgs) Handles xp.Click
+    Private Sub OnCommandThree(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemFifteen.Click
         StepZoomOut()
     End Sub
 
-    Private Sub OnCommandFour(ByVal sender As Object, ByVal e As EventArgs) Handles xq.Click
+    Private Sub OnCommandFour(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemSixteen.Click
         StepZoomIn()
     End Sub
 
-    Private Sub OnCommandFive(ByVal sender As Object, ByVal e As EventArgs) Handles xr.Click
+    Private Sub OnCommandFive(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemSeventeen.Click
         MoveToPreviousDay()
     End Sub
 
-    Private Sub OnCommandSix(ByVal sender As Object, ByVal e As EventArgs) Handles xs.Click
+    Private Sub OnCommandSix(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemEighteen.Click
         MoveToNextDay()
     End Sub
 
-    Private Sub ShowOptionsAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles xl.Click
+    Private Sub ShowOptionsAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemTwelve.Click
         Cursor = Cursors.WaitCursor
         Dim OptionsDialog As New OptionsForm
 
@@ -144,14 +143,10 @@ Partial Public Class MainForm
         If AppSettings.SelectedIds = "Show Schedule" Then
 
             RefreshView()
-            dg()
-            df()
-            dd()
-            dh()
-            di()
-            dk()
-            de()
-            dj()
+            UpdateMenuState()
+            LoadRecentMenu()
+            UpdateDatePicker()
+            UpdateStatusBar()
             ClockLabel.Text = ""
             ClockLabel.BackColor = Color.LightGreen
         End If
@@ -161,7 +156,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub BackupWithTimestamp(ByVal sender As Object, ByVal e As EventArgs) Handles wl.Click
+    Private Sub BackupWithTimestamp(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteMenuItem.Click
         If Len(AppSettings.ExtraFilter) > 2 Then
             Dim QuestionAnswer As DialogResult
             QuestionAnswer = MessageBox.Show(AppSettings.FormatText("Are you sure you want to remove ALL appointments clearing them from the database", StringDecoder.DecodeString("", 62164), "", "", ""), "Remove All Appointments?", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -172,7 +167,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ConfirmAndExport(ByVal sender As Object, ByVal e As EventArgs) Handles wi.Click
+    Private Sub ConfirmAndExport(ByVal sender As Object, ByVal e As EventArgs) Handles ToolbarMenuItem.Click
         If Len(AppSettings.ExtraFilter) > 2 Then
             Dim QuestionAnswer As DialogResult
             QuestionAnswer = MessageBox.Show(AppSettings.FormatText("Are you sure you want to remove ALL appointments NOT SAVING THEM to the database", StringDecoder.DecodeString("", 59816), "", "", ""), "Remove All Appointments?", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -182,7 +177,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub SaveWithDialog(ByVal sender As Object, ByVal e As EventArgs) Handles sl.Click
+    Private Sub SaveWithDialog(ByVal sender As Object, ByVal e As EventArgs) Handles SettingsMenuItem2.Click
         ExportToFile(True, False, "")
 
     End Sub
@@ -236,8 +231,8 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ClearConfiguration(ByVal sender As Object, ByVal e As EventArgs) Handles wq.Click
-        bi(False, False, False)
+    Private Sub ClearConfiguration(ByVal sender As Object, ByVal e As EventArgs) Handles ExitMenuItem.Click
+        ShowReminders(False, False, False)
     End Sub
 
 End Class

@@ -6,9 +6,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region " Viewing Functions "
-    Friend WithEvents _logoutMenuItem As System.Windows.Forms.MenuItem
 
-    Public Property CurrentTabIndex As Short
 
     Private Sub OpenDocument(Optional ByVal historyPrint As Boolean = False)
         Dim PrintOpt As ExportForm
@@ -202,16 +200,16 @@ Partial Public Class MainForm
     Private Sub ToggleListView()
         If ExtraToolButton.Pushed = True Then
             ExtraToolButton.Pushed = False
-            Me._calendarView.HideBoardrooms()
+            Me._calendarView.MergeDuplicateRows()
         Else
             ExtraToolButton.Pushed = True
-            Me._calendarView.ShowBoardrooms(0)
+            Me._calendarView.ResortBars(0)
         End If
     End Sub
 
     Private Sub RefreshCurrentView()
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
-            Me._calendarView.NewAppointment()
+            Me._calendarView.ShowEntryDialog()
         ElseIf AppSettings.CommandTimeout = 1 Or AppSettings.CommandTimeout = 2 Then
             Me._eventListView.NewAppointment()
         ElseIf AppSettings.CommandTimeout = 3 Then
@@ -258,11 +256,11 @@ Partial Public Class MainForm
         Me._selectedIndex = 0
 
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
-            If AppSettings.Setting(StringDecoder.DecodeString("", 59348) & AppSettings.CurrentUserId) = "BAA" Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 59348) & AppSettings.DisplayPage) = "BAA" Then
                 AppSettings.SelectedIds = "Find Event"
                 Me.RefreshView()
             Else
-                _calendarView.LoadRecords(DatePicker.Value, DateAdd(DateInterval.Day, Me._dayOffset, Me.DatePicker.Value), False, False, False)
+                _calendarView.SetupCalendarView(DatePicker.Value, DateAdd(DateInterval.Day, Me._dayOffset, Me.DatePicker.Value), False, False, False)
             End If
         ElseIf AppSettings.CommandTimeout = 1 Or AppSettings.CommandTimeout = 2 Then
             Me.RefreshView()
@@ -270,8 +268,8 @@ Partial Public Class MainForm
             Me._modeSettings.ReloadData()
 
         ElseIf AppSettings.CommandTimeout = 4 Then
-            Me._calendarView2.Calendar.Date = AppSettings.BatchSize(DatePicker.Value)
-            Me._calendarView2.Calendar.ShowDate(AppSettings.BatchSize(DateAdd(StringDecoder.DecodeString("", 61280), -DatePart(DateInterval.Day, Me.DatePicker.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), Me.DatePicker.Value)), True)
+            Me._calendarView2.Calendar.Date = AppSettings.ToDayNumber(DatePicker.Value)
+            Me._calendarView2.Calendar.ShowDate(AppSettings.ToDayNumber(DateAdd(StringDecoder.DecodeString("", 61280), -DatePart(DateInterval.Day, Me.DatePicker.Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), Me.DatePicker.Value)), True)
         End If
         Me._scheduleController.SelectDate(DatePicker.Value, _dayOffset)
     End Sub

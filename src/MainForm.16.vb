@@ -32,7 +32,7 @@ Partial Public Class MainForm
                 For Each netWrkInterface As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
                     If MACID = "" Then MACID = netWrkInterface.GetPhysicalAddress.ToString()
                 Next
-                If AppSettings.i(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
+                If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
                     extrainfo = extrainfo & StringDecoder.DecodeString("", 62575) & MACID
                 End If
             Catch ex As Exception
@@ -47,7 +47,7 @@ Partial Public Class MainForm
                 End If
                 extrainfo &= StringDecoder.DecodeString("", 58871) & HttpUtility.UrlEncode(Reporting.Host.Info.OSFullName)
 
-                extrainfo &= StringDecoder.DecodeString("", 61069) & HttpUtility.UrlEncode(Globalization.CultureInfo.CurrentCulture.DisplayName.ToString)
+                extrainfo &= StringDecoder.DecodeString("", 61069) & HttpUtility.UrlEncode(System.Globalization.CultureInfo.CurrentCulture.DisplayName.ToString)
 
                 extrainfo &= StringDecoder.DecodeString("", 60596) & HttpUtility.UrlEncode(Reporting.Host.Info.TotalPhysicalMemory.ToString)
 
@@ -74,11 +74,11 @@ Partial Public Class MainForm
 
                 If eStartDate = "" Then eStartDate = Reporting.Product.Name.ToString
 
-                If AppSettings.i(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
+                If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
                     extrainfo &= StringDecoder.DecodeString("", 58560) & HttpUtility.UrlEncode(eStartDate)
                 End If
 
-                If AppSettings.i(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
+                If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59787)) <> StringDecoder.DecodeString("", 60944) Then
                     extrainfo &= StringDecoder.DecodeString("", 63520) & HttpUtility.UrlEncode(Reporting.Host.Name.ToString)
                 End If
 
@@ -120,12 +120,12 @@ Partial Public Class MainForm
             Catch ex As Exception
             End Try
 
-            extrainfo &= StringDecoder.DecodeString("", 61297) & AppSettings.ac(StringDecoder.DecodeString("", 58097))
+            extrainfo &= StringDecoder.DecodeString("", 61297) & AppSettings.SettingValue(StringDecoder.DecodeString("", 58097))
             Dim bData() As Byte
             bData = System.Text.Encoding.UTF8.GetBytes(extrainfo)
 
             Dim client As New System.Net.WebClient
-            If AppSettings.ac(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
                 client.Proxy.Credentials = CredentialCache.DefaultNetworkCredentials
             End If
             client.Headers.Add(StringDecoder.DecodeString("", 59730), StringDecoder.DecodeString("", 63082))
@@ -213,7 +213,7 @@ Partial Public Class MainForm
                                 End If
 
                                 Dim DLClient As New System.Net.WebClient
-                                If AppSettings.ac(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
+                                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
 
                                     DLClient.Proxy.Credentials = CredentialCache.DefaultNetworkCredentials
                                 End If
@@ -224,7 +224,7 @@ Partial Public Class MainForm
 
                                 bData = System.Text.Encoding.UTF8.GetBytes(StringDecoder.DecodeString("", 59093) & majorversion & StringDecoder.DecodeString("", 59042) & minorversion & StringDecoder.DecodeString("", 59042) & buildversion & StringDecoder.DecodeString("", 63028) & CStr(isAutomatic) & StringDecoder.DecodeString("", 61940) & HttpUtility.UrlEncode(HDDID))
                                 client = New System.Net.WebClient
-                                If AppSettings.ac(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
+                                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
                                     client.Proxy.Credentials = CredentialCache.DefaultNetworkCredentials
                                 End If
                                 client.Headers.Add(StringDecoder.DecodeString("", 59730), StringDecoder.DecodeString("", 63082))

@@ -5,7 +5,6 @@ Imports JallaTo.modSQL
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public Property CurrentTabIndex As Short
 
     Private Sub ShowProgressDialog()
         Dim notUsingServer As Boolean = Not Using_SQL_Server And Not Using_MySQL_Server
@@ -83,25 +82,25 @@ Partial Public Class MainForm
         StatusLabel2.ForeColor = System.Drawing.Color.Black
     End Sub
 
-    Private Sub ConfirmAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles ConfirmRefreshMenuItem.Click
+    Private Sub ConfirmAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem.Click
         If MsgBox(StringDecoder.DecodeString("", 63637), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Me.ShowReminders(False, True, False)
         End If
     End Sub
 
-    Private Sub ConfirmAndReset(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetMenuItem.Click
+    Private Sub ConfirmAndReset(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataUndoMenuItem.Click
         If MsgBox(StringDecoder.DecodeString("", 63637), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Me.ShowReminders(False, True, False)
         End If
 
-        Me.BuildCalendar()
+        Me.LoadData()
     End Sub
 
-    Private Sub ImportFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImportMenuItem.Click
+    Private Sub ImportFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemFour.Click
         PollTimer.Enabled = False
 
         Try
-            Dim settingsFile As IniFile = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+            Dim settingsFile As IniFile = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
             Dim folder As String = settingsFile.ReadString(StringDecoder.DecodeString("", 58004), StringDecoder.DecodeString("", 59972), Path.GetDirectoryName(AppSettings.ConfigValues(1)))
             settingsFile = Nothing
 
@@ -114,7 +113,7 @@ Partial Public Class MainForm
             If FileChooser.FileName.Length > 0 AndAlso FileChooser.CheckFileExists Then
                 folder = Path.GetFullPath(FileChooser.FileName)
 
-                Dim settingsWriter As IniFile = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+                Dim settingsWriter As IniFile = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
                 settingsWriter.WriteString(StringDecoder.DecodeString("", 58004), StringDecoder.DecodeString("", 59972), folder)
                 settingsWriter = Nothing
 
@@ -139,11 +138,11 @@ Partial Public Class MainForm
         PollTimer.Enabled = True
     End Sub
 
-    Private Sub ApplyChanges(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyMenuItem.Click
+    Private Sub ApplyChanges(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemFourteen.Click
         Me.OpenDocument(True)
     End Sub
 
-    Private Sub ExportEventsToFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportEventsMenuItem.Click
+    Private Sub ExportEventsToFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllMenuItem2.Click
         PollTimer.Enabled = False
 
         Try
@@ -217,7 +216,7 @@ Partial Public Class MainForm
         PollTimer.Enabled = True
     End Sub
 
-    Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshScheduleMenuItem.Click
+    Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem.Click
         Me.ShowReminders(False, False, False)
     End Sub
 

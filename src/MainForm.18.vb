@@ -4,7 +4,6 @@ Partial Public Class MainForm
 
 #Region "Variables"
 
-    Public Property CurrentTabIndex As Short
 
 #End Region
 
@@ -128,7 +127,7 @@ Partial Public Class MainForm
                 Return True
             End If
 
-            userNames = "" & AppSettings.StoredValue("UserNames")
+            userNames = "" & AppSettings.SettingValue("UserNames")
             userList = userNames.Split("|"c)
             If userList.GetUpperBound(0) > userCount + 1 Then Return False
             machineName = ""
@@ -154,7 +153,7 @@ Partial Public Class MainForm
             If userList.GetUpperBound(0) >= userCount + 1 Then Return False
             userNames = userNames & "," & machineName & ",".Replace(",,", ",")
             userNames = userNames.Replace(",,", ",")
-            AppSettings.StoredValue("UserNames") = userNames
+            AppSettings.SettingValue("UserNames") = userNames
             AppSettings.Password = userNames
             Dim resultText As String = ""
             JallaTo.modSQL.SQL_Write_DataSet(resultText, "INSERT INTO users (number, name, selected, modified) VALUES(" & CStr(userList.GetUpperBound(0)) & ", " & AppSettings.QuoteSql(machineName) & ", " & AppSettings.QuoteSql(AppSettings.Recipient & " " & AppSettings.Subject) & ", " & Now.ToString("") & "", Nothing, Nothing, False)
@@ -170,12 +169,12 @@ Partial Public Class MainForm
 
 #Region "Buttons"
 
-    Private Sub OnViewRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewRefreshButton.Click
+    Private Sub OnViewRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemFive.Click
 
-        RefreshAllViews()
+        RefreshView()
 
     End Sub
-    Private Sub OnContentRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailsButton.Click
+    Private Sub OnContentRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewMenuItem.Click
 
         ToggleDetails()
 
@@ -204,7 +203,7 @@ Partial Public Class MainForm
     End Sub
     Public Function GetPageCount() As Integer
 
-        Return _filterState.AverageDays
+        Return _filterState.CurrentLevel
 
     End Function
     Public Function GetListWidth() As Integer
@@ -222,7 +221,7 @@ Partial Public Class MainForm
         Return _filterState
 
     End Function
-    Private Sub OnSettingsRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResourcePanelButton.Click
+    Private Sub OnSettingsRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolsMenuItem.Click
 
         ToggleResourcePanel()
 
@@ -260,7 +259,7 @@ Partial Public Class MainForm
 
             Me.Cursor = Cursors.WaitCursor
             If JallaTo.modSQL.Using_SQL_Server = False And JallaTo.modSQL.Using_MySQL_Server = False Then
-                PrepareLocalDatabase()
+                CheckReadOnly()
             End If
 
             StatusLabel2.Text = "Promotion....."
@@ -285,7 +284,7 @@ Partial Public Class MainForm
 
                 Me.RefreshView()
 
-                If AppSettings.ConfigValue("CurrentSystem", "LocalType") = "Single" Then
+                If AppSettings.IniValue("CurrentSystem", "LocalType") = "Single" Then
                     GenerateReport(False, False, False)
                 End If
 
@@ -310,7 +309,7 @@ Partial Public Class MainForm
         Me.Cursor = Cursors.Default
 
     End Sub
-    Private Sub OnOptionsRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsButton.Click
+    Private Sub OnOptionsRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReplaceMenuItem2.Click
 
         Dim showResult As Boolean = False
         ShowOptionsDialog(showResult)
@@ -324,12 +323,12 @@ Partial Public Class MainForm
         Me.RefreshView()
 
     End Sub
-    Private Sub OnWindowLoaded(ByVal sender As Object, ByVal e As System.EventArgs) Handles CurrentViewButton.Click
+    Private Sub OnWindowLoaded(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenuItem2.Click
 
         RefreshCurrentView()
 
     End Sub
-    Private Sub OnWindowClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReloadViewButton.Click
+    Private Sub OnWindowClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
 
         ReloadView()
 

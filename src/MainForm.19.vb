@@ -1,9 +1,8 @@
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public Property CurrentTabIndex As Short
 
-    Private Sub OnBackupClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ot.Click
+    Private Sub OnBackupClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LanguageMenuItem2.Click
 
         Dim tip As New TipDialog
         Dim search As SearchForm
@@ -29,7 +28,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tn.Click
+    Private Sub OnRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemSix.Click
 
         Dim tip As New TipDialog
         Dim search As SearchForm
@@ -55,7 +54,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnExportClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles [to].Click
+    Private Sub OnExportClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemTen.Click
 
         Dim tip As New TipDialog
         Dim search As SearchForm
@@ -70,7 +69,7 @@ Partial Public Class MainForm
                 Me.Cursor = System.Windows.Forms.Cursors.Arrow
 
                 If Len(AppSettings.SelectedIds) > 0 Then
-                    cd()
+                    Me.RefreshView()
                 Else
                 End If
             Else
@@ -80,12 +79,12 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ty.Click
+    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolbarRefreshMenuItem.Click
 
         Me.PollTimer.Enabled = False
         Do
             Try
-                Dim settingsFile As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+                Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
                 Dim folder As String = settingsFile.ReadString(StringDecoder.DecodeString("", 58004), StringDecoder.DecodeString("", 59972), IO.Path.GetDirectoryName(AppSettings.ConfigValues(1))), readCount As Int64, writeCount As Int64, skipCount As Int64, errorCount As Int64, fileNumber As Integer, progress As ProgressForm, settingsWriter As IniFile
                 settingsFile = Nothing
                 With FileChooser
@@ -97,7 +96,7 @@ Partial Public Class MainForm
                     If .FileName.Length <> 0 Then
                         If .CheckFileExists Then
                             folder = IO.Path.GetFullPath(.FileName)
-                            settingsWriter = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+                            settingsWriter = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
                             settingsWriter.WriteString(StringDecoder.DecodeString("", 58004), StringDecoder.DecodeString("", 59972), folder)
                             settingsWriter = Nothing
                             writeCount = 0
@@ -108,7 +107,7 @@ Partial Public Class MainForm
                             progress = New ProgressForm
                             progress.Caption = FileChooser.FileName
                             If progress.ConvertFile() Then
-                                progress.Caption = AppSettings.OutputDirectory & StringDecoder.DecodeString("", 58969)
+                                progress.Caption = AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 58969)
                                 progress.RunImport(False, False, False, False, False)
                             Else
                                 MsgBox(StringDecoder.DecodeString("", 58418), MsgBoxStyle.Critical)
@@ -132,7 +131,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ShowOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles ua.Click
+    Private Sub ShowOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindMenuItem2.Click
 
         Dim search As SearchForm
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -147,7 +146,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnCleanClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles uc.Click
+    Private Sub OnCleanClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemTwo.Click
 
         Me.DeleteOldFiles()
 
@@ -155,12 +154,12 @@ Partial Public Class MainForm
 
     Private Sub SaveLastRun()
 
-        Dim exportMode As String = AppSettings.i(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60447))
+        Dim exportMode As String = AppSettings.IniValue(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60447))
         If exportMode = "" Then exportMode = StringDecoder.DecodeString("", 62381)
 
-        Dim settingsFile As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
-        Dim sourceFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63370)))
-        Dim targetFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 61029)))
+        Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
+        Dim sourceFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63370)))
+        Dim targetFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 61029)))
         settingsFile = Nothing
 
         If sourceFolder = targetFolder Then
@@ -171,7 +170,7 @@ Partial Public Class MainForm
         Dim progress As New ProgressForm
 
         With progress
-            .Caption = targetFolder & StringDecoder.DecodeString("", 58294) & AppSettings.CurrentUserId & StringDecoder.DecodeString("", 61940) & Now.ToString(StringDecoder.DecodeString("", 57509)) & StringDecoder.DecodeString("", 59034)
+            .Caption = targetFolder & StringDecoder.DecodeString("", 58294) & AppSettings.DisplayPage & StringDecoder.DecodeString("", 61940) & Now.ToString(StringDecoder.DecodeString("", 57509)) & StringDecoder.DecodeString("", 59034)
             Select Case exportMode
                 Case StringDecoder.DecodeString("", 60533)
                     .IsRunning = True
@@ -192,9 +191,9 @@ Partial Public Class MainForm
 
     Private Sub DeleteOldFiles()
 
-        Dim settingsFile As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
-        Dim sourceFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63370)))
-        Dim targetFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 61029)))
+        Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
+        Dim sourceFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63370)))
+        Dim targetFolder As String = Convert.ToString(settingsFile.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 61029)))
         settingsFile = Nothing
 
         If sourceFolder = targetFolder Then
@@ -202,7 +201,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        Dim cleanMode As String = AppSettings.i(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59345))
+        Dim cleanMode As String = AppSettings.IniValue(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59345))
         If cleanMode = "" Then cleanMode = StringDecoder.DecodeString("", 58864)
         If cleanMode <> StringDecoder.DecodeString("", 62070) Then
             Try
@@ -249,13 +248,13 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ud.Click
+    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolbarAboutMenuItem.Click
 
-        If AppSettings.i(StringDecoder.DecodeString("", 63267), StringDecoder.DecodeString("", 62826)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 63267), StringDecoder.DecodeString("", 62826)) = StringDecoder.DecodeString("", 61084) Then
             Dim editor As New CoordinateEditorForm
 
             With editor
-                .c()
+                .LoadRow()
 
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     .Dispose()
@@ -265,7 +264,7 @@ Partial Public Class MainForm
         Else
 
             Dim viewer As New ItemViewDialog
-            viewer.c()
+            viewer.LoadRow()
 
             viewer.ShowDialog()
             viewer.Dispose()
@@ -274,7 +273,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnForceErrorPrompt(ByVal sender As Object, ByVal e As System.EventArgs) Handles si.Click
+    Private Sub OnForceErrorPrompt(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClockLabel.Click
 
         Select Case MessageBox.Show(StringDecoder.DecodeString("", 59725), StringDecoder.DecodeString("", 58085), System.Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question)
             Case Windows.Forms.DialogResult.Yes
@@ -285,7 +284,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnForceErrorPromptCopy(ByVal sender As Object, ByVal e As System.EventArgs) Handles si.DoubleClick
+    Private Sub OnForceErrorPromptCopy(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClockLabel.DoubleClick
 
         Select Case MessageBox.Show(StringDecoder.DecodeString("", 59725), StringDecoder.DecodeString("", 58085), System.Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question)
             Case Windows.Forms.DialogResult.Yes

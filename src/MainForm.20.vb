@@ -14,7 +14,7 @@ Partial Public Class MainForm
 #Region "Declarations"
 #End Region
 
-    Private Sub BackupDatabase(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BackupDatabase(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBarMenuItem.Click
 
         Dim db = AppSettings.PersonalFolder + StringDecoder.DecodeString("", 58658)
         Dim dbOLD = AppSettings.PersonalFolder + StringDecoder.DecodeString("", 58658)
@@ -53,7 +53,7 @@ Partial Public Class MainForm
             MsgBox(StringDecoder.DecodeString("", 60164) & Err.Description, MsgBoxStyle.Critical, Nothing)
         End Try
     End Sub
-    Private Sub LoadTimeZoneIfSet(ByVal sender As Object, ByVal e As System.EventArgs) Handles ue.Click
+    Private Sub LoadTimeZoneIfSet(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThemeMenuItem.Click
 
         Call ProcessSchedule(False, True)
         If Len(AppSettings.SelectedIds) > 0 Then
@@ -61,11 +61,11 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub RefreshView(ByVal sender As Object, ByVal e As System.EventArgs) Handles uf.Click
+    Private Sub RefreshView(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemOne.Click
         Call SaveLastRun()
     End Sub
 
-    Private Sub RunDatabaseCheck(ByVal sender As Object, ByVal e As System.EventArgs) Handles uh.Click
+    Private Sub RunDatabaseCheck(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemThirteen.Click
 
         Dim mb = MsgBox(StringDecoder.DecodeString("", 61634), MsgBoxStyle.Information, Nothing)
 
@@ -81,7 +81,7 @@ Partial Public Class MainForm
             MsgBox(StringDecoder.DecodeString("", 61534) & Err.Description)
         End Try
     End Sub
-    Private Sub ConfirmAndShowEditor(ByVal sender As Object, ByVal e As System.EventArgs) Handles ui.Click
+    Private Sub ConfirmAndShowEditor(ByVal sender As Object, ByVal e As System.EventArgs) Handles LanguageMenuItem.Click
 
         If MessageBox.Show(StringDecoder.DecodeString("", 62513), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             Dim ce = New ProgressForm
@@ -98,12 +98,12 @@ Partial Public Class MainForm
         ce.Dispose()
     End Sub
 
-    Private Sub UpdateDatabaseMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles ux.Select
+    Private Sub UpdateDatabaseMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenuItem3.Select
         DatabaseMenuItem.Enabled = Not Using_MySQL_Server And Not Using_SQL_Server
     End Sub
 
-    Private Sub RenameTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles uk.Click
-        Dim cj = InputBox(AppSettings.FormatText(StringDecoder.DecodeString("", 62935), StringDecoder.DecodeString("", 60831), "", "", "") + StringDecoder.DecodeString("", 59866), StringDecoder.DecodeString("", 58085), AppSettings.getUserSetting(0))
+    Private Sub RenameTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayOpenItem.Click
+        Dim cj = InputBox(AppSettings.FormatText(StringDecoder.DecodeString("", 62935), StringDecoder.DecodeString("", 60831), "", "", "") + StringDecoder.DecodeString("", 59866), StringDecoder.DecodeString("", 58085), AppSettings.ConfigValues(0))
         If Len(cj) > 0 Then
             Try
                 AppSettings.SaveSetting(0, cj)
@@ -116,7 +116,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub RefreshTabs(ByVal sender As Object, ByVal e As System.EventArgs) Handles ul.Click
+    Private Sub RefreshTabs(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayExitItem.Click
         CloseTab()
     End Sub
 
@@ -199,19 +199,19 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub ScrollTabsLeft(ByVal sender As Object, ByVal e As System.EventArgs) Handles up.Click
+    Private Sub ScrollTabsLeft(ByVal sender As Object, ByVal e As System.EventArgs) Handles PreviewMenuItem.Click
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
             _calendarView.ScrollToItem(10, "")
         End If
     End Sub
 
-    Private Sub ScrollTabsRight(ByVal sender As Object, ByVal e As System.EventArgs) Handles uo.Click
+    Private Sub ScrollTabsRight(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportReportMenuItem.Click
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
             _calendarView.ScrollToItem(-10, "")
         End If
     End Sub
 
-    Private Sub PromptRenameTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles uq.Click
+    Private Sub PromptRenameTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
             Dim ej = InputBox(StringDecoder.DecodeString("", 61851), StringDecoder.DecodeString("", 58085), "")
             If Len(ej) > 0 Then
@@ -220,11 +220,10 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub CheckScrollAvailability(ByVal sender As Object, ByVal e As System.EventArgs) Handles vr.Click
+    Private Sub CheckScrollAvailability(ByVal sender As Object, ByVal e As System.EventArgs) Handles ModeMenuItem.Click
         If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
         End If
     End Sub
 
-    Public Property CurrentTabIndex As Int16
 
 End Class

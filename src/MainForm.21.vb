@@ -8,15 +8,14 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Partial Public Class MainForm
     Inherits Form
 
-    Public Property CurrentTabIndex As Short
 
 #Region "Appointments"
 
-    Private Sub HandleRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ur.Click
+    Private Sub HandleRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowMenuItem.Click
         ShowOptionsDialog2()
     End Sub
 
-    Private Sub ShowNewDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles us.Click
+    Private Sub ShowNewDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FormatMenuItem.Click
         Dim dialog As New EntryDialog With {.a = False}
         dialog.ShowDialog()
         ' ShowDialog only hides a modal form when it closes, so it is disposed here.
@@ -27,7 +26,7 @@ Partial Public Class MainForm
         RefreshView()
     End Sub
 
-    Private Sub ShowEditDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uv.Click
+    Private Sub ShowEditDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StyleMenuItem.Click
         Dim dialog As New EntryDialog With {.a = True}
         dialog.ShowDialog()
         dialog.Dispose()

@@ -65,6 +65,28 @@ Partial Public Class MainForm
     Friend WithEvents MenuItemSeventeen As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemEighteen As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemNineteen As System.Windows.Forms.MenuItem
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents CopyMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents DeleteMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ExitMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents FindMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents FormatMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents NewMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents OptionsMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ReplaceMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents SelectAllMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents SettingsMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents StyleMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ThemeMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents WindowMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents NewToolButton As System.Windows.Forms.ToolBarButton
+    Friend WithEvents StatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ProgressLabel As System.Windows.Forms.ToolStripStatusLabel
 
 #End Region
 

@@ -923,7 +923,7 @@ Partial Public Class MainForm
         '
         'ImageListOne
         '
-        Me.ImageListOne.ImageStream = CType(resources.GetObject(""), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListOne.Images.AddStrip(New System.Drawing.Bitmap(256, 16))
         Me.ImageListOne.TransparentColor = System.Drawing.Color.Red
         Me.ImageListOne.Images.SetKeyName(0, "")
         Me.ImageListOne.Images.SetKeyName(1, "")
@@ -979,7 +979,7 @@ Partial Public Class MainForm
         '
         'ImageListTwo
         '
-        Me.ImageListTwo.ImageStream = CType(resources.GetObject(""), System.Windows.Forms.ImageListStreamer)
+        Me.ImageListTwo.Images.AddStrip(New System.Drawing.Bitmap(64, 16))
         Me.ImageListTwo.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListTwo.Images.SetKeyName(0, "")
         Me.ImageListTwo.Images.SetKeyName(1, "")
@@ -1146,7 +1146,6 @@ Partial Public Class MainForm
         Me.Controls.Add(Me.StatusBar)
         Me.Controls.Add(Me.MainToolBar)
         Me.Controls.Add(Me.ContentPanel)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.IsMdiContainer = True
         Me.Menu = Me.MainMenu
         Me.MinimumSize = New System.Drawing.Size(640, 478)

@@ -7,12 +7,11 @@ Partial Public Class MainForm
 
 #Region "Variables"
 
-	Public Property CurrentTabIndex As Short
 #End Region
 
 #Region "Form Events"
 
-	Private Sub OnMainFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+	Private Sub OnMainFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
 		Dim IsLite As Boolean = IsJallatoCloud()
 		Dim Response As String
@@ -23,7 +22,7 @@ Partial Public Class MainForm
 			Response = CheckMySQLWithJallatoServer()
 		End If
 
-		If Not _isBusy And AppSettings.i(StringDecoder.DecodeString("|^wfy,%ptwmfy~b}~", 62460), StringDecoder.DecodeString("{scz", 61510)) = StringDecoder.DecodeString("~p|r", 61084) Then
+		If Not _isBusy And AppSettings.IniValue(StringDecoder.DecodeString("|^wfy,%ptwmfy~b}~", 62460), StringDecoder.DecodeString("{scz", 61510)) = StringDecoder.DecodeString("~p|r", 61084) Then
 			_isBusy = True
 			Frm = New ScheduleExportForm()
 			If AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
@@ -34,15 +33,15 @@ Partial Public Class MainForm
 			End If
 			Frm.Dispose()
 		End If
-		If AppSettings.i(StringDecoder.DecodeString("!ypaupu|", 57706), StringDecoder.DecodeString("w|}}y", 58128)) = StringDecoder.DecodeString("~p|r", 61084) Then
+		If AppSettings.IniValue(StringDecoder.DecodeString("!ypaupu|", 57706), StringDecoder.DecodeString("w|}}y", 58128)) = StringDecoder.DecodeString("~p|r", 61084) Then
 			SaveLastRun()
 		End If
-		If AppSettings.i(StringDecoder.DecodeString("%}b,\un~", 58482), StringDecoder.DecodeString(",\~", 62012)) = StringDecoder.DecodeString("~p|r", 61084) Then
+		If AppSettings.IniValue(StringDecoder.DecodeString("%}b,\un~", 58482), StringDecoder.DecodeString(",\~", 62012)) = StringDecoder.DecodeString("~p|r", 61084) Then
 			OpenEditor()
 		End If
-		If AppSettings.i(StringDecoder.DecodeString("\un~|\zb}f", 62042), StringDecoder.DecodeString("y,,", 59227)) = StringDecoder.DecodeString("~p|r", 61084) Then
+		If AppSettings.IniValue(StringDecoder.DecodeString("\un~|\zb}f", 62042), StringDecoder.DecodeString("y,,", 59227)) = StringDecoder.DecodeString("~p|r", 61084) Then
 			_hourEnd = 1
-			Me.r()
+			ProcessSchedule(False, False)
 		End If
 
 		If Len(_currentFilePath) > 0 Then
@@ -85,8 +84,8 @@ Partial Public Class MainForm
 		Reg.WriteString(StringDecoder.DecodeString("yp|r}b,gpc}|m,<q{m]*", 58004), StringDecoder.DecodeString("|ojp*}`Y^*_`|}/ypg~*", 62728), Convert.ToString(Left))
 		Reg = Nothing
 
-		If MainTabs.TabCount > 0 And AppSettings.IsAutoStart >= 0 Then
-			SaveSettings(AppSettings.IsAutoStart)
+		If MainTabs.TabCount > 0 And AppSettings.GetSelectedTab() >= 0 Then
+			SaveSettings(AppSettings.GetSelectedTab())
 		End If
 	End Sub
 

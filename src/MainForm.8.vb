@@ -6,7 +6,7 @@ Imports JallaTo
 
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
-    Private Sub HandleLoad(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub HandleLoad(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         If AppSettings.IsLoggingEnabled = True Then
             MsgBox(StringDecoder.DecodeString("", 57552), MsgBoxStyle.OkOnly)
@@ -74,47 +74,47 @@ Partial Public Class MainForm
                 End If
             Next
         End If
-        If IsDate(AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind")) = False Then
-            AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind") = Now().ToString(StringDecoder.DecodeString("", 60637))
+        If IsDate(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind")) = False Then
+            AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind") = Now().ToString(StringDecoder.DecodeString("", 60637))
         End If
-        Dim dad As Date = AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind")
+        Dim dad As Date = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind")
         Dim iDateDiff As Long = DateDiff(DateInterval.Day, dad, Now)
         Try
             'get the latest mindmax
             Dim x As New LicenseForm
             Dim iVersion As Long
             x.RefreshLicenseStatus(iVersion, "jallato")
-            If AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "Version") = "" And AppSettings.AllowEmptyValues Then
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "Version") = "" And AppSettings.AllowEmptyValues Then
                 Try
                     Dim f1 As New IniFile(AppSettings.Company & StringDecoder.DecodeString("", 61016))
                     Dim hd As String = System.Convert.ToString(f1.ReadString("hidden", "hd", ""))
                     f1 = Nothing
                     Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
-                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 60982), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&ValidationCode=", hd, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 60982), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&ValidationCode=", hd, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                     Process.Start(Join(abc, ""))
                 Catch ex As Exception
 
                 End Try
-                AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "Version") = AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "hklm_current_version")
-            ElseIf AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "Version") <> AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "hklm_current_version") Then
+                AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "Version") = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "hklm_current_version")
+            ElseIf AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "Version") <> AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "hklm_current_version") Then
                 Try
                     Dim f1 As New IniFile(AppSettings.Company & StringDecoder.DecodeString("", 61016))
                     Dim hd As String = System.Convert.ToString(f1.ReadString("hidden", "hd", ""))
                     f1 = Nothing
                     Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
-                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 62271), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&ValidationCode=", hd, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 62271), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&ValidationCode=", hd, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                     Process.Start(Join(abc, ""))
                 Catch ex As Exception
 
                 End Try
-                AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "Version") = AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "hklm_current_version")
+                AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "Version") = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "hklm_current_version")
             End If
             If AppSettings.AllowEmptyValues Then
                 If iVersion < 0 Then
                     If MessageBox.Show(StringDecoder.DecodeString("", 58453), "JallaTo!", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                         Try
                             Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
-                            Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 63242), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                            Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 63242), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                             Process.Start(Join(abc, ""))
                         Catch ex As Exception
 
@@ -124,7 +124,7 @@ Partial Public Class MainForm
                     If MessageBox.Show(StringDecoder.DecodeString("", 61406), "JallaTo!", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                         Try
                             Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
-                            Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 58902), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                            Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, StringDecoder.DecodeString("", 58902), ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&machine=", iVersion, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                             Process.Start(Join(abc, ""))
                         Catch ex As Exception
 
@@ -141,10 +141,10 @@ Partial Public Class MainForm
                                 f1 = Nothing
                                 Dim ver As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
                                 If IS_Pro Then
-                                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, "/Support.aspx?version=", ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&prov_adapt_err=1&errorcode=", iVersion, "&usergroupid=", AppSettings.PageNumber, "&ValidationCode=", hd, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, "/Support.aspx?version=", ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&prov_adapt_err=1&errorcode=", iVersion, "&usergroupid=", AppSettings.PageNumber, "&ValidationCode=", hd, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                                     Process.Start(Join(abc, ""))
                                 Else
-                                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, "/Support.aspx?version=", ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&prov_adapt_err=1&errorcode=", iVersion, "&usergroupid=", AppSettings.PageNumber, "&ValidationCode=", hd, StringDecoder.DecodeString("", 59834), AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
+                                    Dim abc() As String = New String() {"http://www.vendor.example/", AppSettings.BackupFileName, "/Support.aspx?version=", ver.Major.ToString, ver.Minor.ToString, ver.Build.ToString, "&prov_adapt_err=1&errorcode=", iVersion, "&usergroupid=", AppSettings.PageNumber, "&ValidationCode=", hd, StringDecoder.DecodeString("", 59834), AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "DateLastMaxMind"), "&computername=", AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "CompanyName")}
                                     Process.Start(Join(abc, ""))
                                 End If
                             Catch ex As Exception
@@ -188,7 +188,7 @@ Partial Public Class MainForm
                         Me.TimeZoneButton.DropDownItems.Add(CStr(row("property")))
                     Next
                 End If
-                Dim fg As String = AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 60861))
+                Dim fg As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 60861))
                 SelectTimeZone(fg)
                 If fg <> "" And fg <> StringDecoder.DecodeString("", 60944) Then MsgBox("It appears you had accidentally selected a wrong (non-standard) time-zone.  Please go to the tools menu and select preferences...  Choose a valid entry under the timezone dropdown (highlighted in red).", MsgBoxStyle.Exclamation)
 
@@ -242,7 +242,7 @@ Partial Public Class MainForm
             _filterState.Show()
             _scheduleController.Show()
             Try
-                ContentSplitContainer.SplitterDistance = ContentSplitContainer.Width - _scheduleController.display_type.Width - 10
+                ContentSplitContainer.SplitterDistance = ContentSplitContainer.Width - _scheduleController.Calendar.Width - 10
 
             Catch ex As Exception
 
@@ -332,7 +332,7 @@ Partial Public Class MainForm
             Close()
         End Try
 
-        If AppSettings.RegistryValue(StringDecoder.DecodeString("", 59046), "Database") = "Logging" Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "Database") = "Logging" Then
             Log_SQL = True
         End If
 CloseSplash:

@@ -5,13 +5,13 @@ Partial Public Class MainForm
     Friend WithEvents ContentSplitContainer As System.Windows.Forms.SplitContainer
 
     Public Sub RefreshView()
-        dg()
+        UpdateMenuState()
         RefreshState()
         If AppSettings.CommandTimeout = 9 Then
             ' Vue d'accueil : rien à rafraîchir
         ElseIf AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6 Then
             _calendarView.RefreshSchedule(False)
-            _calendarView.z(DatePicker.Value, DateAdd(DateInterval.Day, _dayOffset, DatePicker.Value), False, False, False)
+            _calendarView.SetupCalendarView(DatePicker.Value, DateAdd(DateInterval.Day, _dayOffset, DatePicker.Value), False, False, False)
         ElseIf AppSettings.CommandTimeout = 1 Or AppSettings.CommandTimeout = 2 Then
             _eventListView.g()
         ElseIf AppSettings.CommandTimeout = 3 Then
@@ -21,52 +21,44 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Public Property CurrentTabIndex() As Int16 'Changement de jour
-        Get
-            Return _dayOffset
-        End Get
-        Set(ByVal value As Int16)
-            _dayOffset = value
-        End Set
-    End Property
 
     ''' <summary>Changement de menu</summary>
-    Private Sub OnMode0Click(ByVal sender As Object, ByVal e As EventArgs) Handles sr.Click
+    Private Sub OnMode0Click(ByVal sender As Object, ByVal e As EventArgs) Handles ModeIdleMenuItem.Click
         AppSettings.CommandTimeout = 0
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Day", 62633)
         UpdateLayout(False)
         UpdateMenuState()
         RefreshView()
     End Sub
-    Private Sub OnMode1Click(ByVal sender As Object, ByVal e As EventArgs) Handles st.Click
+    Private Sub OnMode1Click(ByVal sender As Object, ByVal e As EventArgs) Handles CutMenuItem.Click
         AppSettings.CommandTimeout = 1
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Month", 62633)
         UpdateLayout(False)
         UpdateMenuState()
         RefreshView()
     End Sub
-    Private Sub OnMode2Click(ByVal sender As Object, ByVal e As EventArgs) Handles ss.Click
+    Private Sub OnMode2Click(ByVal sender As Object, ByVal e As EventArgs) Handles ModePauseMenuItem.Click
         AppSettings.CommandTimeout = 2
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Year", 62633)
         UpdateLayout(False)
         UpdateMenuState()
         RefreshView()
     End Sub
-    Private Sub OnMode3Click(ByVal sender As Object, ByVal e As EventArgs) Handles su.Click
+    Private Sub OnMode3Click(ByVal sender As Object, ByVal e As EventArgs) Handles ModeStopMenuItem.Click
         AppSettings.CommandTimeout = 3
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Statistics", 62633)
         UpdateLayout(False)
         UpdateMenuState()
         RefreshView()
     End Sub
-    Private Sub OnMode4Click(ByVal sender As Object, ByVal e As EventArgs) Handles ta.Click
+    Private Sub OnMode4Click(ByVal sender As Object, ByVal e As EventArgs) Handles ModeScanMenuItem.Click
         AppSettings.CommandTimeout = 4
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Ressources", 62633)
         UpdateLayout(False)
         UpdateMenuState()
         RefreshView()
     End Sub
-    Private Sub OnMode6Click(ByVal sender As Object, ByVal e As EventArgs) Handles ts.Click
+    Private Sub OnMode6Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitMenuItem2.Click
         AppSettings.CommandTimeout = 6
         AppSettings.SelectedIds = StringDecoder.DecodeString("View Customized", 62633)
         UpdateLayout(False)

@@ -55,10 +55,6 @@ Partial Public Class MainForm
         End SyncLock
     End Sub
 
-    ''' <summary>
-    ''' Held as a Short, so any tab index assigned to it must stay within the Short range.
-    ''' </summary>
-    Public Property CurrentTabIndex As Short
 
     Private _isBusy As Boolean
     Private _scrollStep As Integer

@@ -40,7 +40,6 @@ Partial Class MainForm2
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PreviewPictureBox.BackColor = System.Drawing.Color.White
         Me.PreviewPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.PreviewPictureBox.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
         Me.PreviewPictureBox.Location = New System.Drawing.Point(12, 12)
         Me.PreviewPictureBox.Name = "PictureBox1"
         Me.PreviewPictureBox.Size = New System.Drawing.Size(321, 407)
@@ -104,7 +103,6 @@ Partial Class MainForm2
         Me.Controls.Add(Me.SelectButton)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.PreviewPictureBox)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(353, 220)

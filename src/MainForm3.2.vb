@@ -56,11 +56,11 @@ Partial Public Class MainForm3
 
                 Cursor.Current = Cursors.WaitCursor
 
-                Dim sMailSysType As String = "" & AppSettings.Setting(StringDecoder.DecodeString("", 58444))
-                Dim sSendMessage As String = "" & AppSettings.Setting(StringDecoder.DecodeString("", 59704))
+                Dim sMailSysType As String = "" & AppSettings.SettingValue(StringDecoder.DecodeString("", 58444))
+                Dim sSendMessage As String = "" & AppSettings.SettingValue(StringDecoder.DecodeString("", 59704))
                 Dim CurrentEmailAddress As String = ""
-                Dim GroupEmailWorker As String = "" & AppSettings.Setting(StringDecoder.DecodeString("", 62055))
-                Dim myMailSender As String = "" & AppSettings.SettingOrDefault(StringDecoder.DecodeString("", 62042), StringDecoder.DecodeString("", 58943))
+                Dim GroupEmailWorker As String = "" & AppSettings.SettingValue(StringDecoder.DecodeString("", 62055))
+                Dim myMailSender As String = "" & AppSettings.IniValue(StringDecoder.DecodeString("", 62042), StringDecoder.DecodeString("", 58943))
 
                 Dim oMail As New MailMessage
 
@@ -71,7 +71,7 @@ Partial Public Class MainForm3
 
                 'Clean up the folder
                 Try
-                    Dim sActiveFiles() As String = Directory.GetFiles(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377), StringDecoder.DecodeString("", 60406))
+                    Dim sActiveFiles() As String = Directory.GetFiles(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377), StringDecoder.DecodeString("", 60406))
                     Dim sFiles As String
                     For Each sFiles In sActiveFiles
                         File.Delete(sFiles)
@@ -87,17 +87,17 @@ Partial Public Class MainForm3
                     Dim bolFlag As Boolean = False
 
                     'Refresh the GUI
-                    SendProgress.Value = 0
-                    SendProgress.Maximum = 100
-                    SendProgress.Minimum = 0
+                    ScanProgress.Value = 0
+                    ScanProgress.Maximum = 100
+                    ScanProgress.Minimum = 0
                     SMTP = New SmtpClient(AppSettings.LastAction)
                     SMTP.Credentials = New NetworkCredential(AppSettings.DatabaseName, AppSettings.UserId)
                     SMTP.Port = System.Convert.ToInt32(AppSettings.TimeZoneCode)
                     SMTP.EnableSsl = AppSettings.IsAutoStart
 
-                    SendProgress.Enabled = True
-                    SendProgress.Visible = True
-                    SendProgress.Maximum = MailingData.Tables(0).Rows.Count
+                    ScanProgress.Enabled = True
+                    ScanProgress.Visible = True
+                    ScanProgress.Maximum = MailingData.Tables(0).Rows.Count
 
                     Dim StripSub As New DateFormatter
                     Dim tempPath As String = ""
@@ -130,9 +130,9 @@ Partial Public Class MainForm3
 
                             Me.Show()
 
-                            SendButton.Enabled = False
-                            ViewButton.Enabled = False
-                            ScheduleButton.Enabled = False
+                            SecondaryButton.Enabled = False
+                            HelpButton.Enabled = False
+                            DeleteButton.Enabled = False
                             Me.Refresh()
 
                         End If
@@ -142,9 +142,9 @@ Partial Public Class MainForm3
 
                         For Each dr In MailingData.Tables(0).Rows
 
-                            SendProgress.Value += 1
-                            If SendProgress.Value = SendProgress.Maximum Then
-                                SendProgress.Value -= 1
+                            ScanProgress.Value += 1
+                            If ScanProgress.Value = ScanProgress.Maximum Then
+                                ScanProgress.Value -= 1
                             End If
 
                             If AutomatedMode = False Then
@@ -165,7 +165,7 @@ Partial Public Class MainForm3
                                 iFileIDQueueNumber = CInt(dr.Item(StringDecoder.DecodeString("", 58281)))
                                 sReplacementAttachmentName = ""
                                 If CStr(dr.Item(StringDecoder.DecodeString("", 57499))).Contains(StringDecoder.DecodeString("", 58197)) Then
-                                    If AppSettings.Setting(StringDecoder.DecodeString("", 63559)) <> StringDecoder.DecodeString("", 60944) Or AppSettings.Setting(StringDecoder.DecodeString("", 59704)) = StringDecoder.DecodeString("", 61084) Then
+                                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 63559)) <> StringDecoder.DecodeString("", 60944) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 59704)) = StringDecoder.DecodeString("", 61084) Then
                                         sReplacementAttachmentName = AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 57499))).Substring(InStr(CStr(dr.Item(StringDecoder.DecodeString("", 57499))), StringDecoder.DecodeString("", 58197)) + 18))
                                         sReplacementAttachmentName = sReplacementAttachmentName.Replace(StringDecoder.DecodeString("", 57798), sInfo(1))
                                         If Me.SendMode = StringDecoder.DecodeString("", 61084) Then
@@ -301,7 +301,7 @@ Partial Public Class MainForm3
                                 Next
 
                                 If Len(Me.BccAddress) > 3 Then
-                                    If AppSettings.Setting(StringDecoder.DecodeString("", 59196)) = StringDecoder.DecodeString("", 61084) Then
+                                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 59196)) = StringDecoder.DecodeString("", 61084) Then
                                         oMail.Bcc.Add(New MailAddress(Me.BccAddress.Trim))
                                     End If
                                 End If
@@ -358,18 +358,18 @@ Partial Public Class MainForm3
                                     Try
 
                                         Counter += 1
-                                        File.Delete(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358))
-                                        File.WriteAllText(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358), sReplacementAttachmentName)
-                                        sFile = New Attachment(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358))
+                                        File.Delete(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358))
+                                        File.WriteAllText(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358), sReplacementAttachmentName)
+                                        sFile = New Attachment(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358))
 
                                         With sFile.ContentDisposition
-                                            .FileName = AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358)
+                                            .FileName = AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358)
                                         End With
 
                                         bHasAttachment = False
                                         Dim mAttachment As Attachment
                                         For Each mAttachment In oMail.Attachments
-                                            If mAttachment.Name = AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358) Then
+                                            If mAttachment.Name = AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377) & Convert.ToString(dr.Item(StringDecoder.DecodeString("", 61504))) & StringDecoder.DecodeString("", 61940) & CStr(Counter) & StringDecoder.DecodeString("", 61940) & sInfo(1) & StringDecoder.DecodeString("", 58358) Then
                                                 bHasAttachment = True
                                                 Exit For
                                             End If
@@ -384,7 +384,7 @@ Partial Public Class MainForm3
                                     End Try
 
                                 End If
-                                If AppSettings.Setting(StringDecoder.DecodeString("", 61689)) = StringDecoder.DecodeString("", 61084) Then
+                                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61689)) = StringDecoder.DecodeString("", 61084) Then
 
                                     Dim sPlaceHolderSQL As String =
                                         StringDecoder.DecodeString("", 57595) &
@@ -420,9 +420,9 @@ Partial Public Class MainForm3
 
                                 arList.Add(StringDecoder.DecodeString("", 62453) & CStr(iFileIDQueueNumber))
                                 If AutomatedMode = True Then
-                                    SendButton.Enabled = False
-                                    ViewButton.Enabled = False
-                                    ScheduleButton.Enabled = False
+                                    SecondaryButton.Enabled = False
+                                    HelpButton.Enabled = False
+                                    DeleteButton.Enabled = False
                                 End If
                                 Me.Refresh()
                                 Me.Show()
@@ -468,8 +468,8 @@ Partial Public Class MainForm3
                         oMail.Dispose()
                         GC.Collect()
 
-                        SendButton.Enabled = False
-                        ScheduleButton.Enabled = False
+                        SecondaryButton.Enabled = False
+                        DeleteButton.Enabled = False
 
                         FillInDataGridSchedule()
 
@@ -494,15 +494,15 @@ Partial Public Class MainForm3
                 GC.Collect()
 
                 'Refresh the GUI
-                SendProgress.Enabled = False
-                SendProgress.Visible = False
+                ScanProgress.Enabled = False
+                ScanProgress.Visible = False
 
                 Cursor.Current = Cursors.Default
 
             End If
 
             Try
-                Dim ActiveFiles() As String = Directory.GetFiles(AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63377), StringDecoder.DecodeString("", 60406))
+                Dim ActiveFiles() As String = Directory.GetFiles(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63377), StringDecoder.DecodeString("", 60406))
                 Dim sFiles As String
                 For Each sFiles In ActiveFiles
                     File.Delete(sFiles)
@@ -529,7 +529,7 @@ Partial Public Class MainForm3
                         result = Reporting.Product.Name.ToString
                     End If
                     Dim sKeySpace1 As String = ""
-                    JallaTo.modSQL.SQL_Write_DataSet(sKeySpace1, StringDecoder.DecodeString("", 62270) & AppSettings.EscapeValue(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
+                    JallaTo.modSQL.SQL_Write_DataSet(sKeySpace1, StringDecoder.DecodeString("", 62270) & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
                 Catch ex2 As Exception
                 End Try
             End If

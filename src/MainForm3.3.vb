@@ -16,14 +16,14 @@ Partial Public Class MainForm3
                         Dim viewer As New ScheduleForm()
                         Dim backup As String = viewer.GetItemDetails(CStr(DetailsGrid.Rows(e.RowIndex).Cells(1).Value))
                         viewer.Dispose()
-                        IO.File.WriteAllText(AppSettings.OutputDirectory & "\ct_temp\backup.xml", backup)
-                        Process.Start(AppSettings.OutputDirectory & "\ct_temp\backup.xml")
+                        IO.File.WriteAllText(AppSettings.AppDataDirectory & "\ct_temp\backup.xml", backup)
+                        Process.Start(AppSettings.AppDataDirectory & "\ct_temp\backup.xml")
                     Else
-                        Dim FTPhost As String = AppSettings.Setting("remote", "hostname")
-                        Dim FTPuser As String = AppSettings.Setting("remote", "username")
-                        Dim FTPpass As String = AppSettings.Setting("remote", "password")
-                        Dim FTPport As String = AppSettings.Setting("remote", "port")
-                        Dim FTPdir As String = AppSettings.Setting("remote", "folder")
+                        Dim FTPhost As String = AppSettings.IniValue("remote", "hostname")
+                        Dim FTPuser As String = AppSettings.IniValue("remote", "username")
+                        Dim FTPpass As String = AppSettings.IniValue("remote", "password")
+                        Dim FTPport As String = AppSettings.IniValue("remote", "port")
+                        Dim FTPdir As String = AppSettings.IniValue("remote", "folder")
 
                         Me.Cursor = Cursors.WaitCursor
 
@@ -37,8 +37,8 @@ Partial Public Class MainForm3
                         ElseIf code > 0 Then
                             Dim backup As String = ftp.getFileContent(CInt(DetailsGrid.Rows(e.RowIndex).Cells(1).Value))
                             backup = "<backup>" & backup
-                            IO.File.WriteAllText(AppSettings.OutputDirectory & "\ct_temp\backup.xml", backup)
-                            Process.Start(AppSettings.OutputDirectory & "\ct_temp\backup.xml")
+                            IO.File.WriteAllText(AppSettings.AppDataDirectory & "\ct_temp\backup.xml", backup)
+                            Process.Start(AppSettings.AppDataDirectory & "\ct_temp\backup.xml")
                         End If
                         ftp.CloseConnection()
                         ftp = Nothing

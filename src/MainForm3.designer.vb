@@ -448,7 +448,6 @@ Partial Class MainForm3
         Me.ClientSize = New System.Drawing.Size(780, 455)
         Me.Controls.Add(Me.MainTabs)
         Me.Controls.Add(Me.PrimaryButton)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(788, 489)
         Me.Name = "frmSharedFileMaintenance"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

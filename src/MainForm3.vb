@@ -49,7 +49,7 @@ Partial Public Class MainForm3
                     Else
                         Me.DeleteButton.Enabled = False
                         Me.SecondaryButton.Enabled = False
-                        Me.h()
+                        Me.FillInDataGridSchedule()
                     End If
 
                 End If

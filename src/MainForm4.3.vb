@@ -28,7 +28,7 @@ Partial Public Class MainForm4
             Exit Sub
         End If
 
-        Dim checkSql As String = StringDecoder.DecodeString("", 60820) & IdTextBox.Text & StringDecoder.DecodeString("", 57391) & AppSettings.LoginNameValue(NameTextBox.Text) & StringDecoder.DecodeString("", 62043)
+        Dim checkSql As String = StringDecoder.DecodeString("", 60820) & IdTextBox.Text & StringDecoder.DecodeString("", 57391) & AppSettings.AddSingleQuotes(NameTextBox.Text) & StringDecoder.DecodeString("", 62043)
         Dim existingSet As DataSet = Nothing
         Dim existingTable As DataTable = JallaTo.modSQL.SQL_Read_DataSet(checkSql, existingSet, False, False, False, False).Tables(0)
 
@@ -83,14 +83,14 @@ Partial Public Class MainForm4
             sql = StringDecoder.DecodeString("", 60033)
             sql &= StringDecoder.DecodeString("", 60754)
             sql = sql & StringDecoder.DecodeString("", 57694) & IdTextBox.Text &
-                StringDecoder.DecodeString("", 61092) & AppSettings.LoginNameValue(FileListTextBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(_imageLocation) &
+                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(FileListTextBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(_imageLocation) &
                 StringDecoder.DecodeString("", 61462) & statusValue &
                 StringDecoder.DecodeString("", 61092) & _categoryList &
                 StringDecoder.DecodeString("", 61462) & AppSettings.BoolToShort(EnableCheckBox.Checked) &
                 StringDecoder.DecodeString("", 60849) & AppSettings.BoolToShort(SecondOptionCheckBox.Checked) &
-                StringDecoder.DecodeString("", 61092) & AppSettings.LoginNameValue(NameTextBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(EmailTextBox.Text) &
+                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(NameTextBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(EmailTextBox.Text) &
                 StringDecoder.DecodeString("", 62315) & Convert.ToString(ColorTranslator.ToWin32(NameTextBox.ForeColor)) &
                 StringDecoder.DecodeString("", 62315) & Convert.ToString(ColorTranslator.ToWin32(NameTextBox.BackColor)) &
                 StringDecoder.DecodeString("", 62315) & Convert.ToString(ColorTranslator.ToWin32(ColorSwatch.BackColor)) &
@@ -99,36 +99,36 @@ Partial Public Class MainForm4
                 StringDecoder.DecodeString("", 61462) & CStr(CDbl(AmountTextBox.Text)) &
                 StringDecoder.DecodeString("", 60849) & LanguageComboBox.SelectedIndex &
                 StringDecoder.DecodeString("", 60849) & ProfileCombo.SelectedIndex &
-                StringDecoder.DecodeString("", 61092) & AppSettings.LoginNameValue(SearchTextBox.Text) &
+                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(SearchTextBox.Text) &
                 StringDecoder.DecodeString("", 61462) & ModeComboBox.Text &
                 StringDecoder.DecodeString("", 60849) & AppSettings.BoolToShort(DoubleAllowCheckBox.Checked) &
                 StringDecoder.DecodeString("", 60849) & AppSettings.BoolToShort(AutoOpenCheckBox.Checked) &
                 StringDecoder.DecodeString("", 60849) & AppSettings.BoolToShort(ResizeCheckBox.Checked) &
-                StringDecoder.DecodeString("", 61092) & AppSettings.LoginNameValue(SecondComboBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(FirstComboBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(FilterComboBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox4.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox5.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox6.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox7.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox8.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ComboBox9.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(NameTextBox2.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(_errorText) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(ScheduleListCombo.Text) &
+                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(SecondComboBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(FirstComboBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(FilterComboBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox4.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox5.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox6.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox7.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox8.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ComboBox9.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(NameTextBox2.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(_errorText) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(ScheduleListCombo.Text) &
                 StringDecoder.DecodeString("", 61462) & InputTextBox.Text & ""
             sql &= StringDecoder.DecodeString("", 59505)
 
-            statements.Add(StringDecoder.DecodeString("", 63039) & IdTextBox.Text & StringDecoder.DecodeString("", 62813) & AppSettings.LoginNameValue(NameTextBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(AppSettings.Recipient & StringDecoder.DecodeString("", 57628) & AppSettings.Subject) &
+            statements.Add(StringDecoder.DecodeString("", 63039) & IdTextBox.Text & StringDecoder.DecodeString("", 62813) & AppSettings.AddSingleQuotes(NameTextBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("", 57628) & AppSettings.Subject) &
                 StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
             statements.Add(sql)
 
         Else
 
             sql = StringDecoder.DecodeString("", 63461)
-            sql = sql & StringDecoder.DecodeString("", 59631) & AppSettings.LoginNameValue(NameTextBox.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 61591) & AppSettings.LoginNameValue(EmailTextBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 59631) & AppSettings.AddSingleQuotes(NameTextBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 61591) & AppSettings.AddSingleQuotes(EmailTextBox.Text) & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 60844) & Convert.ToString(ColorTranslator.ToWin32(NameTextBox.ForeColor)) & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 63679) & Convert.ToString(ColorTranslator.ToWin32(NameTextBox.BackColor)) & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 61963) & Convert.ToString(ColorTranslator.ToWin32(ColorSwatch.BackColor)) & StringDecoder.DecodeString("", 61462)
@@ -137,34 +137,34 @@ Partial Public Class MainForm4
             sql = sql & StringDecoder.DecodeString("", 59514) & CStr(CDbl(AmountTextBox.Text)) & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 61539) & LanguageComboBox.SelectedIndex & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 59897) & ProfileCombo.SelectedIndex & StringDecoder.DecodeString("", 60849)
-            sql = sql & StringDecoder.DecodeString("", 62274) & AppSettings.LoginNameValue(SearchTextBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 62274) & AppSettings.AddSingleQuotes(SearchTextBox.Text) & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 59707) & ModeComboBox.Text & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 58247) & AppSettings.BoolToShort(DoubleAllowCheckBox.Checked) & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 63217) & AppSettings.BoolToShort(AutoOpenCheckBox.Checked) & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 58181) & AppSettings.BoolToShort(ResizeCheckBox.Checked) & StringDecoder.DecodeString("", 60849)
-            sql = sql & StringDecoder.DecodeString("", 59835) & AppSettings.LoginNameValue(SecondComboBox.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 62103) & AppSettings.LoginNameValue(FirstComboBox.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 58383) & AppSettings.LoginNameValue(FilterComboBox.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 62908) & AppSettings.LoginNameValue(ComboBox4.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 62089) & AppSettings.LoginNameValue(ComboBox5.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 59980) & AppSettings.LoginNameValue(ComboBox6.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 59490) & AppSettings.LoginNameValue(ComboBox7.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 60931) & AppSettings.LoginNameValue(ComboBox8.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 60672) & AppSettings.LoginNameValue(ComboBox9.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 61863) & AppSettings.LoginNameValue(NameTextBox2.Text) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 57655) & AppSettings.LoginNameValue(_errorText) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 62950) & AppSettings.LoginNameValue(ScheduleListCombo.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 59835) & AppSettings.AddSingleQuotes(SecondComboBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 62103) & AppSettings.AddSingleQuotes(FirstComboBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 58383) & AppSettings.AddSingleQuotes(FilterComboBox.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 62908) & AppSettings.AddSingleQuotes(ComboBox4.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 62089) & AppSettings.AddSingleQuotes(ComboBox5.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 59980) & AppSettings.AddSingleQuotes(ComboBox6.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 59490) & AppSettings.AddSingleQuotes(ComboBox7.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 60931) & AppSettings.AddSingleQuotes(ComboBox8.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 60672) & AppSettings.AddSingleQuotes(ComboBox9.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 61863) & AppSettings.AddSingleQuotes(NameTextBox2.Text) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 57655) & AppSettings.AddSingleQuotes(_errorText) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 62950) & AppSettings.AddSingleQuotes(ScheduleListCombo.Text) & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 63665) & InputTextBox.Text & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 63520) & _categoryList & StringDecoder.DecodeString("", 61462)
             sql = sql & StringDecoder.DecodeString("", 58617) & AppSettings.BoolToShort(EnableCheckBox.Checked) & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 59318) & AppSettings.BoolToShort(SecondOptionCheckBox.Checked) & StringDecoder.DecodeString("", 60849)
             sql = sql & StringDecoder.DecodeString("", 60092) & statusValue & StringDecoder.DecodeString("", 60849)
-            sql = sql & StringDecoder.DecodeString("", 61669) & AppSettings.LoginNameValue(_imageLocation) & StringDecoder.DecodeString("", 61462)
-            sql = sql & StringDecoder.DecodeString("", 57448) & AppSettings.LoginNameValue(FileListTextBox.Text) & StringDecoder.DecodeString("", 62043)
+            sql = sql & StringDecoder.DecodeString("", 61669) & AppSettings.AddSingleQuotes(_imageLocation) & StringDecoder.DecodeString("", 61462)
+            sql = sql & StringDecoder.DecodeString("", 57448) & AppSettings.AddSingleQuotes(FileListTextBox.Text) & StringDecoder.DecodeString("", 62043)
             sql = sql & StringDecoder.DecodeString("", 58927) & IdTextBox.Text
 
-            statements.Add(StringDecoder.DecodeString("", 63662) & IdTextBox.Text & StringDecoder.DecodeString("", 59685) & AppSettings.LoginNameValue(NameTextBox.Text) &
-                StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(AppSettings.Recipient & StringDecoder.DecodeString("", 57628) & AppSettings.Subject) &
+            statements.Add(StringDecoder.DecodeString("", 63662) & IdTextBox.Text & StringDecoder.DecodeString("", 59685) & AppSettings.AddSingleQuotes(NameTextBox.Text) &
+                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("", 57628) & AppSettings.Subject) &
                 StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
             statements.Add(sql)
 

@@ -48,7 +48,7 @@ Partial Public Class MainForm4
 
     End Sub
 
-    Private Sub DrawTreeItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles be.DrawItem
+    Private Sub DrawTreeItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles ProfileCombo.DrawItem
         If Not e.Index = -1 Then
             e.Graphics.DrawImage(IconImageList.Images(e.Index), e.Bounds.Left, e.Bounds.Top)
         End If
@@ -84,7 +84,7 @@ Partial Public Class MainForm4
             Dim rootRows() As DataRow = modSQL.Global_DataTable_Groups.Select("ParentID = '0'", "SortOrder")
             For rowIndex As Integer = 0 To rootRows.Length - 1
 
-                groupNode = CategoryTree.Nodes.Add(Convert.ToString(rootRows(rowIndex)("GroupID")), AppSettings.DefaultLanguage(Convert.ToString(rootRows(rowIndex)("Name"))))
+                groupNode = CategoryTree.Nodes.Add(Convert.ToString(rootRows(rowIndex)("GroupID")), AppSettings.CleanValue(Convert.ToString(rootRows(rowIndex)("Name"))))
                 groupNode.ImageIndex = 0
                 groupNode.SelectedImageIndex = 0
 
@@ -159,7 +159,7 @@ Partial Public Class MainForm4
                 Dim groupRows() As DataRow = groupData.Tables(0).Select()
                 If groupRows.GetUpperBound(0) >= 0 Then
                     For rowIndex As Integer = 0 To groupRows.Length - 1
-                        childNode = parentNode.Nodes.Add(Convert.ToString(groupRows(rowIndex)("GroupID")), AppSettings.DefaultLanguage(Convert.ToString(groupRows(rowIndex)("Name"))))
+                        childNode = parentNode.Nodes.Add(Convert.ToString(groupRows(rowIndex)("GroupID")), AppSettings.CleanValue(Convert.ToString(groupRows(rowIndex)("Name"))))
                         childNode.ImageIndex = 1
                         childNode.SelectedImageIndex = 1
                         If _currentName.Contains("," & childNode.Name & ",") Then

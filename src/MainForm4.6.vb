@@ -3,7 +3,7 @@ Imports JallaTo
 Partial Public Class MainForm4
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs) Handles CancelButton3.Click
+    Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteButton.Click
         Me.Save(False)
     End Sub
     Private Sub RefreshGrid()
@@ -120,9 +120,9 @@ Partial Public Class MainForm4
         AppSettings.AddToList(-1)
         queryList.Add("UPDATE OrgStaff SET " _
                    & "extra=""" & osId & """, " _
-                   & "Title=""" & AppSettings.LoginNameValue(Me.NameTextBox.Text) _
+                   & "Title=""" & AppSettings.AddSingleQuotes(Me.NameTextBox.Text) _
                    & StringDecoder.DecodeString("", 62315) _
-                   & AppSettings.LoginNameValue(AppSettings.Recipient & " (#" & AppSettings.Subject) _
+                   & AppSettings.AddSingleQuotes(AppSettings.Recipient & " (#" & AppSettings.Subject) _
                    & StringDecoder.DecodeString("", 62315) _
                    & Now.ToString(StringDecoder.DecodeString("", 58511)) _
                    & StringDecoder.DecodeString("", 59676))
@@ -153,7 +153,7 @@ Partial Public Class MainForm4
         End If
         Me.AmountTextBox.Text = CDbl(Me.AmountTextBox.Text).ToString(StringDecoder.DecodeString("", 60721))
     End Sub
-    Private Sub OnInputEnableSaveButton(ByVal sender As Object, ByVal e As EventArgs) Handles FieldTextBox1.TextChanged, FieldTextBox2.TextChanged, FieldTextBox3.TextChanged, FieldTextBox4.TextChanged, FieldTextBox5.TextChanged, FieldTextBox6.TextChanged, FieldTextBox7.TextChanged, FieldTextBox8.TextChanged, FieldTextBox9.TextChanged, FieldTextBox10.TextChanged, FieldTextBox11.TextChanged, OptionComboBox.SelectedIndexChanged, NameTextBox.TextChanged, AmountTextBox.TextChanged, FieldTextBox12.TextChanged
+    Private Sub OnInputEnableSaveButton(ByVal sender As Object, ByVal e As EventArgs) Handles EmailTextBox.TextChanged, SearchTextBox.TextChanged, SecondComboBox.TextChanged, FirstComboBox.TextChanged, FilterComboBox.TextChanged, ComboBox4.TextChanged, ComboBox5.TextChanged, ComboBox6.TextChanged, ComboBox7.TextChanged, ComboBox8.TextChanged, ComboBox9.TextChanged, ModeComboBox.SelectedIndexChanged, NameTextBox.TextChanged, AmountTextBox.TextChanged, NameTextBox2.TextChanged
         Me.SaveButton.Enabled = True
     End Sub
 

@@ -3,13 +3,10 @@ Partial Public Class MainForm4
 
 #Region " Class level variables declaration "
 
-    Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
 
 #End Region
 
 #Region " Class Property Definitions "
-
-    Public Property Title As String
 
     Public Property HasChanges As Boolean
 
@@ -29,7 +26,7 @@ Partial Public Class MainForm4
         Call FillComboBox(ComboBox9, StringDecoder.DecodeString("", 57814))
     End Sub
 
-    Private Sub OnTimeSlotChosen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimeSlotButton.Click
+    Private Sub OnTimeSlotChosen(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActionButton.Click
         Dim selectedId As Integer = 0
         Dim parts() As String = FirstComboBox.Text.Split(CType(":", Char))
         Cursor = Cursors.WaitCursor
@@ -82,7 +79,7 @@ Partial Public Class MainForm4
         SaveButton.Enabled = True
     End Sub
 
-    Private Sub BrowseForFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+    Private Sub BrowseForFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmailTemplateButton.Click
 
         If Len(_errorText) > 0 Then
             FileDialog.FileName = _errorText
@@ -148,7 +145,7 @@ Partial Public Class MainForm4
         SaveButton.Enabled = True
     End Sub
 
-    Private Sub AddScheduleEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SizeLabel.Click
+    Private Sub AddScheduleEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
             .ParentId = -2
@@ -161,7 +158,7 @@ Partial Public Class MainForm4
         End With
     End Sub
 
-    Private Sub CopyScheduleEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorLabel.Click
+    Private Sub CopyScheduleEntry(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
             .ParentId = -2
@@ -174,7 +171,7 @@ Partial Public Class MainForm4
         End With
     End Sub
 
-    Private Sub EditScheduleTemplate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StyleLabel.Click
+    Private Sub EditScheduleTemplate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
             .ParentId = -2
@@ -188,7 +185,7 @@ Partial Public Class MainForm4
         End With
     End Sub
 
-    Private Sub AppPaths(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsLabel.Click
+    Private Sub AppPaths(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
             .ParentId = -2
@@ -201,7 +198,7 @@ Partial Public Class MainForm4
         End With
     End Sub
 
-    Private Sub EnableApplyOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionList.SelectedIndexChanged
+    Private Sub EnableApplyOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProfileCombo.SelectedIndexChanged
         SaveButton.Enabled = True
     End Sub
 

@@ -21,7 +21,7 @@ Partial Public Class MainForm4
                     If IsNumeric(parts(colorIndex)) Then
                         colors(colorIndex) = CInt(parts(colorIndex))
                     Else
-                        colors(colorIndex) = vbWhite
+                        colors(colorIndex) = 16777215
                     End If
                 Next
                 ColorPicker.CustomColors = New Integer() {colors(0), colors(1), colors(2), colors(3), _
@@ -189,7 +189,7 @@ Partial Public Class MainForm4
 
     End Sub
 
-    Private Sub OnOpenLinkClick(ByVal sender As Object, ByVal e As EventArgs) Handles apb.Click
+    Private Sub OnOpenLinkClick(ByVal sender As Object, ByVal e As EventArgs) Handles CancelButton2.Click
 
         Dim linkText As String = FileListTextBox.Text & StringDecoder.DecodeString("", 58283)
         Dim target As String
@@ -255,13 +255,13 @@ Partial Public Class MainForm4
         End If
     End Sub
 
-    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles rj.CheckedChanged
+    Private Sub OnReloadClick(ByVal sender As Object, ByVal e As EventArgs) Handles OptionCheckBox.CheckedChanged
         If Not _isLoading Then
             LoadGroups()
         End If
     End Sub
 
-    Private Sub OnEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles ek.Click
+    Private Sub OnEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
             .Mode = -2

@@ -72,7 +72,7 @@ Partial Public Class MainForm5
         'grab resource ids
         For Each Y In TableSQL_Read
             ResourceIDs.Add(Convert.ToString(Y(StringDecoder.DecodeString("", 58281))))
-            _dailyLabels.Add(AppSettings.GetSummaryCaption(Convert.ToString(Y(StringDecoder.DecodeString("", 61316)))))
+            _dailyLabels.Add(AppSettings.CleanValue(Convert.ToString(Y(StringDecoder.DecodeString("", 61316)))))
 
             If ResourceIDs.Count > ResArrayStorer Then
                 Exit For
@@ -90,7 +90,7 @@ Partial Public Class MainForm5
 
         ThisDaysOverbookCount = 0
         If _viewMode = 4 Or _viewMode = 5 Then
-            If AppSettings.Setting(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084) Then
                 InSQL = StringDecoder.DecodeString("", 60466) & _startDate.ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 61061) & DateAdd(DateInterval.Day, TimeScale - 1, _startDate).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 61809)
                 If modSQL.Using_SQL_Server Then InSQL = InSQL.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
                 sql_drInOverBook = modSQL.SQL_Read_DataSet(InSQL, Nothing, False, False, False, False).Tables(0).Select()
@@ -128,7 +128,7 @@ Partial Public Class MainForm5
                         row1(StringDecoder.DecodeString("", 61984)) = DateAdd(DateInterval.Day, 0 - CInt(UpperD - TimeScale - 1), CDate(row1(StringDecoder.DecodeString("", 61984)))).ToString("MMM dd yyyy")
                     End If
 
-                    DayTotal = Engine.GetBookingDayTotals(CDate(row1(StringDecoder.DecodeString("", 58441))), CDate(row1(StringDecoder.DecodeString("", 61984))), Convert.ToString(ResourceIDs(ResourceIndex)), False, Date.MinValue, Date.MinValue)
+                    DayTotal = Engine.GetAvailableMinutes(CDate(row1(StringDecoder.DecodeString("", 58441))), CDate(row1(StringDecoder.DecodeString("", 61984))), Convert.ToString(ResourceIDs(ResourceIndex)), False, Date.MinValue, Date.MinValue)
                     MinuteCount = MinuteCount + DayTotal
                 Else
                     LowerD = DateAndTime.DateDiff(DateInterval.Day, CDate(FormatDateTime(_startDate, DateFormat.ShortDate)), CDate(row1(StringDecoder.DecodeString("", 58441))), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
@@ -144,7 +144,7 @@ Partial Public Class MainForm5
                                 dtAdded.Add(ForDay)
                             End If
                         Else
-                            If AppSettings.MinutesIntoDay(CDate(row1(StringDecoder.DecodeString("", 61984)))) > 0 Then
+                            If AppSettings.MinutesFromMidnight(CDate(row1(StringDecoder.DecodeString("", 61984)))) > 0 Then
                                 If dtAdded.Contains(ForDay) = False Then
                                     MinuteCount = MinuteCount + 1
                                     dtAdded.Add(ForDay)
@@ -157,19 +157,19 @@ Partial Public Class MainForm5
             Next
 
             If _viewMode = 13 Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
                     _dailyCounts.Item(ResourceIndex) = CDbl((MinuteCount / 60).ToString("000000000000000"))
                 Else
                     _dailyLabels.Item(ResourceIndex) = StringDecoder.DecodeString("", 60009)
                 End If
             ElseIf _viewMode = 2 Or _viewMode = 17 Or _viewMode = 18 Or _viewMode = 19 Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
                     _dailyCounts.Item(ResourceIndex) = MinuteCount
                 Else
                     _dailyLabels.Item(ResourceIndex) = StringDecoder.DecodeString("", 60009)
                 End If
             ElseIf _viewMode = 3 Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & CStr(AppSettings.DisplayPage)) <> StringDecoder.DecodeString("", 61084) Or MinuteCount > 0 Then
                     _dailyCounts.Item(ResourceIndex) = CInt(100 / (TimeScale + 1) * MinuteCount)
                 Else
                     _dailyLabels.Item(ResourceIndex) = StringDecoder.DecodeString("", 60009)
@@ -186,7 +186,7 @@ Partial Public Class MainForm5
         Engine = Nothing
 
         'now process the values
-        DrawBarGraph(_dailyCounts, _dailyLabels, 40, 0)
+        RenderChart(_dailyCounts, _dailyLabels, 40, 0)
     End Sub
 
     Private Function IsWeekend(ByVal _Date As Date) As Boolean

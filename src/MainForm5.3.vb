@@ -102,7 +102,7 @@ Partial Public Class MainForm5
             resourceRow = resourceRows(rowIndex)
 
             resourceIds.Add(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58281))))
-            _dailyLabels.Add(AppSettings.DefaultLanguage(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61316)))))
+            _dailyLabels.Add(AppSettings.CleanValue(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61316)))))
 
             If resourceIds.Count > 9999 Then
                 Exit Do
@@ -131,7 +131,7 @@ Partial Public Class MainForm5
 
 
         If test Then
-            condition = AppSettings.Setting(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084)
+            condition = AppSettings.SettingValue(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084)
             If condition Then
                 parts = {StringDecoder.DecodeString("", 60466), _startDate.ToString(StringDecoder.DecodeString("", 60209)), StringDecoder.DecodeString("", 61061), _
                       DateAdd(DateInterval.Day, dayCount - 1, _startDate).ToString(StringDecoder.DecodeString("", 60209)), StringDecoder.DecodeString("", 61809)}
@@ -193,7 +193,7 @@ Partial Public Class MainForm5
 
             _dailyCounts(index) = total
 
-            If AppSettings.Setting(StringDecoder.DecodeString("", 60696) & AppSettings.DisplayPage) <> StringDecoder.DecodeString("", 61084) Or total > 0 Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & AppSettings.DisplayPage) <> StringDecoder.DecodeString("", 61084) Or total > 0 Then
                 hasEvents = True
             Else
                 _dailyLabels(index) = StringDecoder.DecodeString("", 60009)
@@ -204,7 +204,7 @@ Partial Public Class MainForm5
         Next
         engine = Nothing
 
-        Me.UpdateCountDisplay(_dailyCounts, _dailyLabels, 0, 0)
+        Me.RenderChart(_dailyCounts, _dailyLabels, 0, 0)
 
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class MainForm5
             resourceRow = resourceRows(rowIndex)
 
             resourceIds.Add(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 58281))))
-            _dailyLabels.Add(AppSettings.DefaultLanguage(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61316)))))
+            _dailyLabels.Add(AppSettings.CleanValue(Convert.ToString(resourceRow(StringDecoder.DecodeString("", 61316)))))
 
             If resourceIds.Count > 9999 Then
                 Exit Do
@@ -335,7 +335,7 @@ Partial Public Class MainForm5
                         Exit For
                     End If
 
-                    If AppSettings.IsVerbose(CDate(eventRow(StringDecoder.DecodeString("", 61984)))) > 0 Then
+                    If AppSettings.MinutesFromMidnight(CDate(eventRow(StringDecoder.DecodeString("", 61984)))) > 0 Then
                         eventCount += 1
                         Exit For
                     End If
@@ -345,7 +345,7 @@ Partial Public Class MainForm5
                 eventIndex += 1
             Loop
 
-            If AppSettings.Setting(StringDecoder.DecodeString("", 60696) & AppSettings.DisplayPage) <> StringDecoder.DecodeString("", 61084) Or eventCount > 0 Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & AppSettings.DisplayPage) <> StringDecoder.DecodeString("", 61084) Or eventCount > 0 Then
                 _dailyCounts(index) = eventCount
 
 
@@ -356,7 +356,7 @@ Partial Public Class MainForm5
 
         Next
 
-        Me.UpdateCountDisplay(_dailyCounts, _dailyLabels, 40, 0)
+        Me.RenderChart(_dailyCounts, _dailyLabels, 40, 0)
 
     End Sub
 

@@ -67,7 +67,7 @@ Partial Public Class MainForm5
                         If lDay > iDaysOut Then Exit For
                         If Not (lDay = lLastDay) Then
                             arDayUsed(CInt(lDay)) = 1
-                        ElseIf AppSettings.GetTimeOfDay(CDate(dtrEvent(StringDecoder.DecodeString("", 61984)))) > 0 Then
+                        ElseIf AppSettings.MinutesFromMidnight(CDate(dtrEvent(StringDecoder.DecodeString("", 61984)))) > 0 Then
                             arDayUsed(CInt(lDay)) = 1
                         End If
                     Next
@@ -133,9 +133,9 @@ Partial Public Class MainForm5
             End If
 
             If days = 1 Then
-                Me.DrawChart(_dailyCounts, _dailyLabels, 0, Reporting.MainForm.AppContext.GetChartSetting())
+                Me.RenderChart(_dailyCounts, _dailyLabels, 0, Reporting.MainForm.AppContext.GetTimeDistance())
             Else
-                Me.DrawChart(_dailyCounts, _dailyLabels, 40, 0)
+                Me.RenderChart(_dailyCounts, _dailyLabels, 40, 0)
             End If
         End If
     End Sub

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Partial Class MainForm5
     Inherits System.Windows.Forms.Form
-    Friend WithEvents progressBar2 As System.Windows.Forms.ProgressBar
 
 #Region " BuildDailyTotals "
     '
@@ -15,19 +14,19 @@ Partial Class MainForm5
         Dim ARTemp As ArrayList, ARTotal As ArrayList
         Dim sQuery As String
         '
-        progressBar2.Value = 0
+        _progressBar.Value = 0
         '
         ARTemp = New ArrayList
         '
         Clause3 = ""
         If Len(JallaTo.modSQL.Filter_Resource_SQL) > 0 Then Clause3 = " AND (" & JallaTo.modSQL.Filter_Resource_SQL & ")"
         '
-        If Len(AppSettings.FilterText) > 2 Then
-            If AppSettings.FilterText.Substring(0, 1) = "=" Then
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "*" Then
-                Clause3 = Clause3 & " AND (" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & ")"
+        If Len(AppSettings.ExtraFilter) > 2 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "=" Then
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "*" Then
+                Clause3 = Clause3 & " AND (" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & ")"
             Else
-                Clause3 = Clause3 & " AND (" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText, False) & ")"
+                Clause3 = Clause3 & " AND (" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ")"
             End If
         End If
         '
@@ -41,7 +40,7 @@ Partial Class MainForm5
             DRow2 = vDRows1(j)
             '
             sQuery = "SELECT ResID, Resource, Capacity " & _
-                "From " & AppSettings.RecordLimit & " WHERE ResGroup=N'" & _
+                "From " & AppSettings.RetryCount & " WHERE ResGroup=N'" & _
                 CStr(DRow2("ResID")) & "'" & Clause3 & " Order BY Resource"
             DSResources = JallaTo.modSQL.SQL_Read_DataSet(sQuery, Nothing, False, False, False, False)
             '
@@ -81,7 +80,7 @@ Partial Class MainForm5
             Next j
             '
             For n = 0 To lDays
-                ClDur = ctrl.GetTotal(CDate("12:00:00 AM"), CDate("11:59:59 PM"), Clause, False, _
+                ClDur = ctrl.GetAvailableMinutes(CDate("12:00:00 AM"), CDate("11:59:59 PM"), Clause, False, _
                     DateAdd(DateInterval.Day, n - day1, CDate(FormatDateTime(_startDate, DateFormat.ShortDate))), _
                     DateAdd(DateInterval.Day, n - day1, CDate(FormatDateTime(_startDate, DateFormat.ShortDate))))
                 ClDur = CLng(ClDur / 60)
@@ -114,11 +113,11 @@ Partial Class MainForm5
                         ClEnd = CDate(ClEnd.ToString("MM/dd/yyyy"))
                     End If
                     '
-                    ClDur = ctrl.GetTotal(ClStart, ClEnd, Clause3, False, Date.MinValue, Date.MinValue)
+                    ClDur = ctrl.GetAvailableMinutes(ClStart, ClEnd, Clause3, False, Date.MinValue, Date.MinValue)
                     ClDur = CLng(ClDur / 60)
                     If n <> day2 Then
                         _dailyCounts(CInt(n)) = CInt(_dailyCounts(CInt(n))) + ClDur
-                    ElseIf AppSettings.IsVerbose(CDate(DRow("EndTime"))) > 0 Then
+                    ElseIf AppSettings.MinutesFromMidnight(CDate(DRow("EndTime"))) > 0 Then
                         _dailyCounts(CInt(n)) = CInt(_dailyCounts(CInt(n))) + ClDur
                     End If
                 End If
@@ -137,13 +136,13 @@ Partial Class MainForm5
             _dailyCounts(i) = CInt(_dailyCounts(i))
         Next
         '
-        Setup_Bar_Graph(_dailyCounts, _dailyLabels, 0, 0)
+        RenderChart(_dailyCounts, _dailyLabels, 0, 0)
     End Sub
 #End Region
     '
     Private Sub BuildWeeklyTotals()
         Dim lDay As Integer, lDays As Integer
-        progressBar2.Value = 0
+        _progressBar.Value = 0
         lDay = _dayOffset
         If _startDate.DayOfWeek > 0 Then
             lDay = lDay + _startDate.DayOfWeek
@@ -168,12 +167,12 @@ Partial Class MainForm5
             StartDate = DateAdd(DateInterval.Day, 7, StartDate)
         Next j
         '
-        Setup_Bar_Graph(_dailyCounts, _dailyLabels, 0, 0)
+        RenderChart(_dailyCounts, _dailyLabels, 0, 0)
     End Sub
     '
     Private Sub BuildMonthlyTotals()
         Dim lDay As Integer, lDays As Integer
-        progressBar2.Value = 0
+        _progressBar.Value = 0
         lDay = _dayOffset
         If _startDate.Day > 0 Then
             lDay = lDay + _startDate.Day
@@ -200,6 +199,6 @@ Partial Class MainForm5
             StartDate = DateAdd(DateInterval.Month, 1, StartDate)
         Next j
         '
-        Setup_Bar_Graph(_dailyCounts, _dailyLabels, 0, 0)
+        RenderChart(_dailyCounts, _dailyLabels, 0, 0)
     End Sub
 End Class

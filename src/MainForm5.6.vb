@@ -38,7 +38,7 @@ Partial Public Class MainForm5
                 If dayIndex > dayCount Then
                     Exit For
                 ElseIf dayIndex = toOffset Then
-                    If AppSettings.IsVerbose(CType(row(StringDecoder.DecodeString("holidayto", 61984)), Date)) > 0 Then
+                    If AppSettings.MinutesFromMidnight(CType(row(StringDecoder.DecodeString("holidayto", 61984)), Date)) > 0 Then
                         _dailyCounts.Item(CInt(dayIndex)) = CInt(_dailyCounts.Item(CInt(dayIndex))) + 1
                     End If
                 Else
@@ -52,7 +52,7 @@ Partial Public Class MainForm5
             _dailyLabels.Add(Format(dayDate, StringDecoder.DecodeString("y\'mb\'dbp}\'", 61058)))
             If CInt(_dailyCounts(labelIndex)) > 0 Then hasHolidays = True
         Next
-        RenderChart(_dailyCounts, _dailyLabels, 0, Reporting.MainForm.AppContext.eh())
+        RenderChart(_dailyCounts, _dailyLabels, 0, Reporting.MainForm.AppContext.GetTimeDistance())
     End Sub
 
     Private Sub RenderChart(ByVal counts As ArrayList, ByVal labels As ArrayList, ByVal minWidth As Integer, ByVal fixedWidth As Integer)
@@ -62,7 +62,7 @@ Partial Public Class MainForm5
             _reportBrowser.Left = 0
         Else
             If (_viewMode = 0 Or _viewMode = 15 Or _viewMode = 9 Or _viewMode = 8 Or _viewMode = 7 Or _viewMode = 6 Or _viewMode = 10 Or _viewMode = 11) And (AppSettings.CommandTimeout = 0 Or AppSettings.CommandTimeout = 6) Then
-                _reportBrowser.Left = Reporting.MainForm.AppContext.eg() - 5
+                _reportBrowser.Left = Reporting.MainForm.AppContext.GetListWidth() - 5
                 _reportBrowser.Width = Width - _reportBrowser.Left
             Else
                 _reportBrowser.Left = 0
@@ -185,83 +185,83 @@ Partial Public Class MainForm5
             If Not .Document.Body Is Nothing Then
                 chartImage = New Bitmap(CInt(.Width) - 20, CInt(.Height) + 50)
                 .DrawToBitmap(chartImage, .Bounds)
-                chartImage.Save(AppSettings.OutputDirectory & StringDecoder.DecodeString("y~brqb~b-tm,{}c,{}{", 62792))
+                chartImage.Save(AppSettings.AppDataDirectory & StringDecoder.DecodeString("y~brqb~b-tm,{}c,{}{", 62792))
                 chartImage.Dispose()
-                File.WriteAllText(AppSettings.OutputDirectory & StringDecoder.DecodeString("The header field #@", 58649), Me.StatusLabel.Text)
+                File.WriteAllText(AppSettings.AppDataDirectory & StringDecoder.DecodeString("The header field #@", 58649), Me.StatusLabel.Text)
             End If
         End With
         Me._isBusy = False
     End Sub
 
-    Private Sub LoadViewMode(ByVal sender As Object, ByVal e As EventArgs)
-        Me._viewMode = CInt(New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("CubitSettings4.dll", 62059)).ReadString(StringDecoder.DecodeString("ObjectRoleType", 59796), StringDecoder.DecodeString("y~brqb~b-tm,{}c,{}{", 58260), StringDecoder.DecodeString("{}c,{}c=~d,{}c,{}c+~brqb~b.", 60944)))
+    Private Sub LoadViewMode(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        Me._viewMode = CInt(New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("CubitSettings4.dll", 62059)).ReadString(StringDecoder.DecodeString("ObjectRoleType", 59796), StringDecoder.DecodeString("y~brqb~b-tm,{}c,{}{", 58260), StringDecoder.DecodeString("{}c,{}c=~d,{}c,{}c+~brqb~b.", 60944)))
     End Sub
 
-    Private Sub RestartPollTimer(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RestartPollTimer(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
         If _chartLoaded Then
             _pollTimer.Enabled = False
             _pollTimer.Enabled = True
         End If
     End Sub
 
-    Private Sub PollTimerTick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PollTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _pollTimer.Tick
         _pollTimer.Enabled = False
-        UpdateState()
+        RefreshReport()
     End Sub
 
-    Private Sub ShowActionMenu(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowActionMenu(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.Click
         _actionMenu.Show(ActionButton, New Point(1, ActionButton.Height))
     End Sub
 
-    Private Sub SelectLevel5(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel5(ByVal sender As Object, ByVal e As EventArgs) Handles Level5MenuItem.Click
         Me.CurrentLevel = 5
     End Sub
 
-    Private Sub SelectLevel0(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel0(ByVal sender As Object, ByVal e As EventArgs) Handles Level0MenuItem.Click
         Me.CurrentLevel = 0
     End Sub
 
-    Private Sub SelectLevel15(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel15(ByVal sender As Object, ByVal e As EventArgs) Handles Level15MenuItem.Click
         Me.CurrentLevel = 15
     End Sub
 
-    Private Sub SelectLevel16(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel16(ByVal sender As Object, ByVal e As EventArgs) Handles Level16MenuItem.Click
         Me.CurrentLevel = 16
     End Sub
 
-    Private Sub SelectLevel1(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel1(ByVal sender As Object, ByVal e As EventArgs) Handles Level1MenuItem.Click
         Me.CurrentLevel = 1
     End Sub
 
-    Private Sub SelectLevel2(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel2(ByVal sender As Object, ByVal e As EventArgs) Handles Level2MenuItem.Click
         Me.CurrentLevel = 2
     End Sub
 
-    Private Sub SelectLevel3(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel3(ByVal sender As Object, ByVal e As EventArgs) Handles Level3MenuItem.Click
         Me.CurrentLevel = 3
     End Sub
 
-    Private Sub SelectLevel4(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel4(ByVal sender As Object, ByVal e As EventArgs) Handles Level4MenuItem.Click
         Me.CurrentLevel = 4
     End Sub
 
-    Private Sub SelectLevel9(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel9(ByVal sender As Object, ByVal e As EventArgs) Handles Level9MenuItem.Click
         Me.CurrentLevel = 9
     End Sub
 
-    Private Sub SelectLevel8(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel8(ByVal sender As Object, ByVal e As EventArgs) Handles Level8MenuItem.Click
         Me.CurrentLevel = 8
     End Sub
 
-    Private Sub SelectLevel7(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel7(ByVal sender As Object, ByVal e As EventArgs) Handles Level7MenuItem.Click
         Me.CurrentLevel = 7
     End Sub
 
-    Private Sub SelectLevel6(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel6(ByVal sender As Object, ByVal e As EventArgs) Handles Level6MenuItem.Click
         Me.CurrentLevel = 6
     End Sub
 
-    Private Sub SelectLevel10(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectLevel10(ByVal sender As Object, ByVal e As EventArgs) Handles Level10MenuItem.Click
         Me.CurrentLevel = 10
     End Sub
 #End Region

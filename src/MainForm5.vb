@@ -3,8 +3,8 @@ Partial Public Class MainForm5
 
     Dim _isLoading As Boolean
     Dim _dayOffset As Integer
-    Dim _dailyCounts As ArrayList
-    Dim _dailyLabels As ArrayList
+    Dim _dailyCounts As New ArrayList
+    Dim _dailyLabels As New ArrayList
     Dim _startDate As Date
     Dim _viewMode As Integer
 
@@ -13,10 +13,10 @@ Partial Public Class MainForm5
 
     Public Sub RefreshReport(Optional ByVal IsEscapeReturn As Boolean = False)
 
-        If Reporting.MainForm.AppContext.ReportButton.Pushed Or IsEscapeReturn Then
-            Reporting.MainForm.AppContext.ReportSplitter.Panel2Collapsed = False
+        If Reporting.MainForm.AppContext.DetailsButton.Pushed Or IsEscapeReturn Then
+            Reporting.MainForm.AppContext.MainSplitContainer.Panel2Collapsed = False
         Else
-            Reporting.MainForm.AppContext.ReportSplitter.Panel2Collapsed = True
+            Reporting.MainForm.AppContext.MainSplitContainer.Panel2Collapsed = True
             Exit Sub
         End If
 
@@ -92,7 +92,7 @@ Partial Public Class MainForm5
                 BuildDailyTotals(True)
             ElseIf _viewMode = 12 Then
             ElseIf _viewMode = 0 Then
-                BuildSummaryTotals()
+                BuildHolidayChart()
             ElseIf _viewMode = 16 Then
                 BuildMonthlyTotals()
             ElseIf _viewMode = 1 Then

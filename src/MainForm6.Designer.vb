@@ -245,7 +245,7 @@ Partial Class MainForm6
         '
         'DiamondsImages
         '
-        Me.DiamondsImages.ImageStream = CType(resources.GetObject("DiamondsImages.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.DiamondsImages.Images.AddStrip(New System.Drawing.Bitmap(96, 16))
         Me.DiamondsImages.TransparentColor = System.Drawing.Color.Transparent
         Me.DiamondsImages.Images.SetKeyName(0, "")
         Me.DiamondsImages.Images.SetKeyName(1, "")
@@ -262,7 +262,6 @@ Partial Class MainForm6
         Me.ClientSize = New System.Drawing.Size(819, 457)
         Me.Controls.Add(Me.DataGridEvents)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "MainForm6"
         Me.Text = "JallaTo Activities"
         CType(Me.DataGridEvents, System.ComponentModel.ISupportInitialize).EndInit()

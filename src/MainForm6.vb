@@ -50,7 +50,7 @@ Public Class MainForm6
     Public Sub ReloadData()
         Dim Num_of_events As Integer
         Dim TempHold As String
-        TempHold = "" & AppSettings.AppCfg("JallaTo_Num_Of_Events-" & CStr(AppSettings.CurrentUserId))
+        TempHold = "" & AppSettings.SettingValue("JallaTo_Num_Of_Events-" & CStr(AppSettings.DisplayPage))
         Num_of_events = 1000
         If IsNumeric(TempHold) Then Num_of_events = CInt(TempHold)
 
@@ -75,15 +75,15 @@ Public Class MainForm6
                     If intCount < 0 Then intCount = 0
 
                     'CHECK PRIVACY SETTINGS
-                    If Len(AppSettings.Label2) > 24 Then
-                        If AppSettings.Label2.Substring(24, 1) = "1" Then TEventRow("Events_Resources") = ""
+                    If Len(AppSettings.Comment) > 24 Then
+                        If AppSettings.Comment.Substring(24, 1) = "1" Then TEventRow("Events_Resources") = ""
                     End If
 
                     With DataGridEvents.Rows
-                        .Add(TEventRow("Events_ReoccurID"), AppSettings.CleanText(CStr(TEventRow("Events_Subject"))), TEventRow("Events_Status"), _
+                        .Add(TEventRow("Events_ReoccurID"), AppSettings.CleanValue(CStr(TEventRow("Events_Subject"))), TEventRow("Events_Status"), _
                         AppSettings.AdjustForTimeZone(CDate(TEventRow("Events_Start_Date")), CStr(TEventRow("Events_Start_Date_Time")), False, False, True, False, True), _
                         AppSettings.AdjustForTimeZone(CDate(TEventRow("Events_End_Date")), CStr(TEventRow("Events_Start_Date_Time")), False, False, True, False, True), _
-                        AppSettings.CleanText(CStr(TEventRow("Events_Resources"))), _
+                        AppSettings.CleanValue(CStr(TEventRow("Events_Resources"))), _
                         AppSettings.NormalizeSegments(CStr(TEventRow("Events_Details")), False), _
                         TEventRow("Events_Location"), TEventRow("Events_Category"), TEventRow("Events_Class"), _
                         TEventRow("Events_Private"), TEventRow("Events_Priority"), _
@@ -423,7 +423,7 @@ Public Class MainForm6
                 Next
 
                 'SHOW COLUMN LIST
-                Dim Arr_Temp As ArrayList = AppSettings.ParseIntegerList(AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) & "", True)
+                Dim Arr_Temp As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) & "", True)
                 If CInt(Arr_Temp(0)) = -1 Then Me.ShowCol1.Checked = False Else Me.ShowCol1.Checked = True
                 If CInt(Arr_Temp(1)) = -1 Then Me.ShowCol2.Checked = False Else Me.ShowCol2.Checked = True
                 If CInt(Arr_Temp(2)) = -1 Then Me.ShowCol3.Checked = False Else Me.ShowCol3.Checked = True
@@ -504,7 +504,7 @@ Public Class MainForm6
             With DataGridEvents
                 .Visible = (False)
                 Reset_Widths = False
-                Dim NewColList As ArrayList = AppSettings.ParseIntegerList(AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) & "", True)
+                Dim NewColList As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) & "", True)
                 Adjusting_Columns = True
                 For sindex As Integer = 0 To 24
                     If IsNumeric(NewColList(sindex)) Then
@@ -528,7 +528,7 @@ Public Class MainForm6
                     For windex As Integer = 0 To 24
                         Width_List = Width_List & CStr(DataGridEvents.Columns(windex).Width) & vbCrLf
                     Next
-                    AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) = Width_List
+                    AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) = Width_List
                 End If
                 .Visible = (True)
                 Adjusting_Columns = False
@@ -668,13 +668,13 @@ Public Class MainForm6
     End Sub
     Private Sub ShowAllColumns_FORCE(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowAllToolStripMenuItem.Click
 
-        AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) = ""
+        AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) = ""
         Check_Column_Sort()
 
     End Sub
     Private Sub Adjust_Columns(ByVal Coll As Integer, ByVal Newwidth As Integer)
         Dim Width_List As String = ""
-        Dim NewColList As ArrayList = AppSettings.ParseIntegerList(AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) & "", False)
+        Dim NewColList As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) & "", False)
 
         For TCOL As Integer = 0 To 24
             If Not IsNumeric(NewColList(TCOL)) Then NewColList(TCOL) = 100
@@ -685,7 +685,7 @@ Public Class MainForm6
                 Width_List = Width_List & CStr(NewColList(TCOL)) & vbCrLf
             End If
         Next
-        AppSettings.AppCfg("JallaTo_Events_DataGrid-" & CStr(AppSettings.CurrentUserId)) = Width_List
+        AppSettings.SettingValue("JallaTo_Events_DataGrid-" & CStr(AppSettings.DisplayPage)) = Width_List
         Check_Column_Sort()
     End Sub
     Public Sub SetWindowTitle()

@@ -113,7 +113,7 @@ Partial Public Class OptionsForm
         End If
     End Sub
 
-    Private Sub SendTestMail(ByVal sender As Object, ByVal e As System.EventArgs) Handles TestMailButton.Click
+    Private Sub SendTestMail(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         Dim recipient As String
         Try
             recipient = InputBox("Enter a valid email address to send this test to:", "Test Mail Setup", FirstValueBox.Text)
@@ -132,8 +132,8 @@ Partial Public Class OptionsForm
                         message.From = New Net.Mail.MailAddress(FirstValueBox.Text)
                     End If
                     message.ReplyTo = New Net.Mail.MailAddress(FirstValueBox.Text)
-                    message.Body = AppSettings.DefaultLanguage("Hi!")
-                    message.Subject = AppSettings.DefaultLanguage("Hi!")
+                    message.Body = AppSettings.CleanValue("Hi!")
+                    message.Subject = AppSettings.CleanValue("Hi!")
                     client.Send(message)
                     client = Nothing
                     message.Dispose()
@@ -180,7 +180,7 @@ Partial Public Class OptionsForm
         If (AutoSaveCheck2.Checked And AutoLoadCheck.Checked) Then AutoLoadCheck.Checked = False
     End Sub
 
-    Private Sub OnBrowseOutputClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseOutputButton.Click
+    Private Sub OnBrowseOutputClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
         BrowseOutputFolder()
     End Sub
 
@@ -201,7 +201,7 @@ Partial Public Class OptionsForm
         UpdateControlStates()
     End Sub
 
-    Private Sub OnBrowseFolderClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseFolderButton.Click
+    Private Sub OnBrowseFolderClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         BrowseFolder(1)
     End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class OptionsForm
         End Try
     End Sub
 
-    Private Sub OnBrowseArchiveClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseArchiveButton.Click
+    Private Sub OnBrowseArchiveClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Try
             FolderDialog.SelectedPath = AppSettings.AppDataDirectory & "\Downloads\"
             FolderDialog.Description = "Select the location to store the exported records."

@@ -56,7 +56,7 @@ Partial Public Class OptionsForm
             myFileString.Close()
             myFileString.Dispose()
         Catch ex As Exception
-            MsgBox(gr("EULAErr") & Err.Description)
+            MsgBox(AppSettings.FormatText("EULAErr") & Err.Description)
         End Try
     End Sub
     Private Sub EULAsave_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxFive.LostFocus
@@ -66,7 +66,7 @@ Partial Public Class OptionsForm
             Try 'write textbox to EULA file
                 System.IO.File.WriteAllText(_currentFilePath, TextBoxFive.Text)
             Catch ex As Exception
-                MsgBox(gr("EULASaveErr") & Err.Description)
+                MsgBox(AppSettings.FormatText("EULASaveErr") & Err.Description)
             End Try
         End If
 
@@ -84,7 +84,7 @@ Partial Public Class OptionsForm
         If StartDatePicker.Value < EndDatePicker.Value Then StartDatePicker.Value = EndDatePicker.Value
     End Sub
 
-    Private Sub cmdVerifySettings_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ahd.Click
+    Private Sub cmdVerifySettings_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondButton.Click
         Try
 
             If TenthCheckBox2.Checked = True Then
@@ -96,12 +96,12 @@ Partial Public Class OptionsForm
 
                 Dim uploader As New FtpUploader
                 Dim rslt As Integer
-                rslt = uploader.b(ProxyPortTextBox.Text, CInt(ProxyHostTextBox.Text), ProxyUserTextBox.Text, ProxyPasswordTextBox.Text, CStr(CInt(AppSettings.BoolToShort(CheckBoxTwentyOne.Checked))))
+                rslt = uploader.waitRecever(ProxyPortTextBox.Text, CInt(ProxyHostTextBox.Text), ProxyUserTextBox.Text, ProxyPasswordTextBox.Text, CStr(CInt(AppSettings.BoolToShort(CheckBoxTwentyOne.Checked))))
                 If rslt = -1 Then
-                    MsgBox(gr("CnnFail") + uploader.a, MsgBoxStyle.Critical)
+                    MsgBox(AppSettings.FormatText("CnnFail") + uploader.lastException, MsgBoxStyle.Critical)
                 ElseIf rslt >= 0 Then
-                    MsgBox(gr("Complete"), MsgBoxStyle.OkOnly)
-                    uploader.d()
+                    MsgBox(AppSettings.FormatText("Complete"), MsgBoxStyle.OkOnly)
+                    uploader.CloseConnection()
                 End If
 
                 ' clean it up. 
@@ -111,27 +111,27 @@ Partial Public Class OptionsForm
             ' ok, done.
             Cursor.Current = Cursors.Default
         Catch ex As Exception
-            MsgBox(gr("ErrSaveSTting") + Err.Description)
+            MsgBox(AppSettings.FormatText("ErrSaveSTting") + Err.Description)
         End Try
     End Sub
 
-    Private Sub chkOption1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ahe.CheckedChanged
+    Private Sub chkOption1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxThirteen.CheckedChanged
         UpdateControlStates()
     End Sub
 
-    Private Sub chkOption2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ahv.CheckedChanged
+    Private Sub chkOption2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvancedCheckBox.CheckedChanged
         UpdateControlStates()
     End Sub
 
-    Private Sub chkOption3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ahw.CheckedChanged
+    Private Sub chkOption3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxTwenty.CheckedChanged
         UpdateControlStates()
     End Sub
 
-    Private Sub chkOption4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aie.CheckedChanged
+    Private Sub chkOption4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainCheckBox.CheckedChanged
         UpdateControlStates()
     End Sub
 
-    Private Sub cmdTestFtp_click(ByVal sender As Object, ByVal f As EventArgs) Handles afq.Click
+    Private Sub cmdTestFtp_click(ByVal sender As Object, ByVal f As EventArgs) Handles ApplyButton.Click
 
         Dim ret As Boolean = False
 
@@ -145,7 +145,7 @@ Partial Public Class OptionsForm
                 client = Nothing
             Catch ex As Exception
                 Cursor.Current = Cursors.Default
-                MsgBox(gr("FTPConFail") & Err.Description)
+                MsgBox(AppSettings.FormatText("FTPConFail") & Err.Description)
                 ret = True
             End Try
 
@@ -154,15 +154,15 @@ Partial Public Class OptionsForm
             End If
             Exit Do
         Loop
-        MsgBox(gr("SUCCESS"), MsgBoxStyle.Information)
+        MsgBox(AppSettings.FormatText("SUCCESS"), MsgBoxStyle.Information)
 
     End Sub
 
-    Private Sub AppConstants(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles yc.Click
+    Private Sub AppConstants(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondButton2.Click
         ThirdTextBox2.Text = ""
     End Sub
 
-    Private Sub cmdBrowseDatabaseFolder_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aiw.Click
+    Private Sub cmdBrowseDatabaseFolder_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdButton2.Click
         Try
             FolderDialog.SelectedPath = AppSettings.SourceLabel & "\databases\"
             FolderDialog.ShowNewFolderButton = True
@@ -172,11 +172,11 @@ Partial Public Class OptionsForm
                 SixthTextBox.Text = FolderDialog.SelectedPath & ""
             End If
         Catch ex As Exception
-            MsgBox(gr("ErrSaveSTting") + Err.Description)
+            MsgBox(AppSettings.FormatText("ErrSaveSTting") + Err.Description)
         End Try
     End Sub
 
-    Private Sub LocalizedText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ye.Click
+    Private Sub LocalizedText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton2.Click
         FileDialog.InitialDirectory = System.IO.Path.GetDirectoryName(AppSettings.ConfigValues(1))
         FileDialog.Title = AppSettings.FormatText("DBSelect", "Select Absence Database", "", "", "")
         FileDialog.FileName = ""
@@ -192,7 +192,7 @@ Partial Public Class OptionsForm
         UpdateControlStates()
     End Sub
 
-    Private Sub cmdSelectActiveFolder_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ajk.Click
+    Private Sub cmdSelectActiveFolder_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourthButton2.Click
         Dim tempdbString As String
 
         Dim folderForm As New ScheduleForm
@@ -216,7 +216,7 @@ Partial Public Class OptionsForm
 
     End Sub
 
-    Private Sub cmdAddFolders_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ajl.Click
+    Private Sub cmdAddFolders_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifthButton2.Click
         Try
 
             Dim tfrmdb As New ScheduleForm
@@ -266,15 +266,15 @@ Partial Public Class OptionsForm
             End If
 
         Catch ex As Exception
-            MsgBox(gr("ErrDBSelect") & Err.Description)
+            MsgBox(AppSettings.FormatText("ErrDBSelect") & Err.Description)
         End Try
     End Sub
 
-    Private Sub chkOption5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ajm.CheckedChanged
+    Private Sub chkOption5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhCheckBox2.CheckedChanged
         UpdateControlStates()
     End Sub
 
-    Private Sub SetDirty_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ajo.MouseClick
+    Private Sub SetDirty_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SecondComboBox.MouseClick
         _isDirty = True
     End Sub
 
@@ -282,14 +282,14 @@ Partial Public Class OptionsForm
         FourthGroup.Enabled = (ThirdComboBox2.SelectedIndex = 0)
     End Sub
 
-    Private Sub cmdClearResults_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ake.Click
+    Private Sub cmdClearResults_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixthButton.Click
         ResultTextBox.Text = ""
     End Sub
 
 #End Region
 
     Private Sub txtUser_KeyPressed(ByVal sender As Object, ByVal f As System.Windows.Forms.KeyPressEventArgs) Handles EleventhTextBox.KeyPress
-        Dim t_str As String = gr("LIC")
+        Dim t_str As String = AppSettings.FormatText("LIC")
         If InStr(1, t_str, f.KeyChar) <= 0 And Not Convert.ToInt32(f.KeyChar) = 8 Then
             f.Handled = True
         End If
@@ -300,10 +300,10 @@ Partial Public Class OptionsForm
         Try 'check version value.. and complain if they enter a version newer than the installed one... 
 
             ' if empty, we use the current install version.. 
-            If Len(EleventhTextBox.Text) <= 0 Then EleventhTextBox.Text = gr("zrs")
+            If Len(EleventhTextBox.Text) <= 0 Then EleventhTextBox.Text = AppSettings.FormatText("zrs")
 
             'get txtbox value.
-            Dim tempStr As String() = (EleventhTextBox.Text & gr("0hi")).Split("."c)
+            Dim tempStr As String() = (EleventhTextBox.Text & AppSettings.FormatText("0hi")).Split("."c)
             Dim verValue As Integer = Convert.ToInt32(tempStr(0)) * 10000 + Convert.ToInt32(tempStr(1)) * 1000 + Convert.ToInt32(tempStr(2)) * 1
 
             'get current version string
@@ -312,18 +312,18 @@ Partial Public Class OptionsForm
 
             'Ok, let's see if we can use the entry as the current version or not.. 
             If curVersion < verValue Then
-                MsgBox(gr("vedVar"), MsgBoxStyle.Critical)
-                EleventhTextBox.Text = gr("zrs")
+                MsgBox(AppSettings.FormatText("vedVar"), MsgBoxStyle.Critical)
+                EleventhTextBox.Text = AppSettings.FormatText("zrs")
             End If
 
         Catch ex As Exception
-            MsgBox(gr("ErrDBFormat") & Err.Description)
-            EleventhTextBox.Text = gr("zrs")
+            MsgBox(AppSettings.FormatText("ErrDBFormat") & Err.Description)
+            EleventhTextBox.Text = AppSettings.FormatText("zrs")
         End Try
 
     End Sub
 
-    Private Sub txtFilter_KeyPressed(ByVal sender As Object, ByVal f As System.Windows.Forms.KeyPressEventArgs) Handles aki.KeyPress
+    Private Sub txtFilter_KeyPressed(ByVal sender As Object, ByVal f As System.Windows.Forms.KeyPressEventArgs) Handles WeekendCodeBox.KeyPress
         Dim t_str As String = StringDecoder.DecodeString("", 58700)
         If InStr(1, t_str, f.KeyChar) <= 0 And Not Convert.ToInt32(f.KeyChar) = 8 Then
             f.Handled = True

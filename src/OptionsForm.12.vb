@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Partial Public Class OptionsForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub CopyProfileFiles(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyFilesButton.Click
+    Private Sub CopyProfileFiles(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondaryButton.Click
         Dim l_folder_name = System.Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "\" & AppSettings.AppName & ""
         Dim l_Userfolder_name = System.Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
         Dim l_User_Folder_name = "C:\Documents and Settings\" & Now.ToString("yyyyMMddHHmm")

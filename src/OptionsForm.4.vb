@@ -30,7 +30,7 @@ Partial Public Class OptionsForm
 
     Friend WithEvents FilterIntervalKeyPress As System.Windows.Forms.GroupBox
 
-    Private Sub PopulateOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PopulateOptions(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FirstComboBox2.Items.Clear()
         FirstComboBox2.Items.Add(StringDecoder.DecodeString("", 57739))
         FirstComboBox2.Items.Add(StringDecoder.DecodeString("", 59429))
@@ -76,7 +76,7 @@ Partial Public Class OptionsForm
 
     End Sub
 
-    Private Sub SaveAndClose(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub SaveAndClose(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
 
         AppSettings.SelectedIds = "User Settings"
         SaveSettings()
@@ -91,7 +91,7 @@ Partial Public Class OptionsForm
 
         Try
             Me._isInitialized = True
-            Dim strSelectedGroupId As String = AppSettings.Setting(StringDecoder.DecodeString("", 63339))
+            Dim strSelectedGroupId As String = AppSettings.SettingValue(StringDecoder.DecodeString("", 63339))
 
             ThemeComboBox.Items.Clear()
             _pendingItems.Clear()

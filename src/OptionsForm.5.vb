@@ -12,9 +12,9 @@ Partial Public Class OptionsForm
             LoadCalendarList()
             result = FifthComboBox.Items.Count > 0
             If result Then FifthComboBox.SelectedIndex = 0
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 63363)))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 63363)))
             If result Then
-                Dim selectedId As Integer = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 63363)))
+                Dim selectedId As Integer = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 63363)))
                 For i = 0 To _cachedItems.Count - 1
                     result = (CInt(_cachedItems(i)) = selectedId)
                     If result Then
@@ -23,7 +23,7 @@ Partial Public Class OptionsForm
                     End If
                 Next
             End If
-            Dim interval As Double = CDbl(AppSettings.Setting(StringDecoder.DecodeString("", 61466)))
+            Dim interval As Double = CDbl(AppSettings.SettingValue(StringDecoder.DecodeString("", 61466)))
             Dim unitIndex As Short = 0
             result = interval / 7 / 24 / 60 = CInt(interval / 7 / 24 / 60)
             If result Then
@@ -44,11 +44,11 @@ Partial Public Class OptionsForm
             End If
             FifthNumericInput.Value = interval
             SixthComboBox.SelectedIndex = unitIndex
-            result = AppSettings.Setting(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084)
+            result = AppSettings.SettingValue(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084)
             If result Then
                 AddCheckBox.Checked = True
             End If
-            Dim mode As String = "" & AppSettings.Setting(StringDecoder.DecodeString("", 61558))
+            Dim mode As String = "" & AppSettings.SettingValue(StringDecoder.DecodeString("", 61558))
             SelectionComboBox.SelectedIndex = 0
             result = mode = StringDecoder.DecodeString("", 61084)
             If result Then
@@ -86,201 +86,201 @@ Partial Public Class OptionsForm
                     End If
                 End If
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 LockCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59708)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59708)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ImportCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58501)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58501)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 OutlookQueueCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61551)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61551)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 PrintCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58312)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58312)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 SaveCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ProxyCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ProxyAuthCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59001)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59001)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 ThirtiethCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62791)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62791)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 CheckBoxFour.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63309)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63309)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirtyFirstCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60354)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60354)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EditCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60873)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60873)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ViewCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62269)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62269)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxFourteen.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63559)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63559)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 ThirdCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59704)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59704)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirteenthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63012)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63012)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FourteenthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57360)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57360)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EventRemindersDismissCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62055)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62055)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxSixteen.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61730)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61730)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxSeventeen.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60182)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60182)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SixteenthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58828)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58828)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FifteenthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59003)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59003)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 NotifyCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57703)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57703)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CertificateCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61093)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61093)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxEighteen.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60044)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60044)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 AdvancedCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57649)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57649)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxTwenty.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59980)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59980)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 CheckBoxTwentyTwo.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58444)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58444)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxTwentyThree.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentySeventhCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 WebSyncQueueCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62472)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62472)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirtyFifthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60945)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60945)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 ThirtyFourthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61691)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61691)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentyEighthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58613)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58613)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxNine.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59593)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59593)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 NineteenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61378)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61378)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EighteenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59196)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59196)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SixteenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61890)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61890)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FifteenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58541) & AppSettings.CurrentUserId) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58541) & AppSettings.DisplayPage) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 EighthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60696) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60696) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondCheckBox.Checked = True
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 59482) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 59482) & AppSettings.DisplayPage))
             If result Then
-                TextColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.Setting(StringDecoder.DecodeString("", 59482) & AppSettings.CurrentUserId))
+                TextColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.SettingValue(StringDecoder.DecodeString("", 59482) & AppSettings.DisplayPage))
             Else
                 TextColorLabel.BackColor = System.Drawing.Color.LightGreen
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 61860) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 61860) & AppSettings.DisplayPage))
             If result Then
-                HeaderColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.Setting(StringDecoder.DecodeString("", 61860) & AppSettings.CurrentUserId))
+                HeaderColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.SettingValue(StringDecoder.DecodeString("", 61860) & AppSettings.DisplayPage))
             Else
                 HeaderColorLabel.BackColor = System.Drawing.Color.LightYellow
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 62576) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62576) & AppSettings.DisplayPage))
             If result Then
-                LinkColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.Setting(StringDecoder.DecodeString("", 62576) & AppSettings.CurrentUserId))
+                LinkColorLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(AppSettings.SettingValue(StringDecoder.DecodeString("", 62576) & AppSettings.DisplayPage))
             Else
                 LinkColorLabel.BackColor = System.Drawing.Color.LightBlue
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 60925) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 60925) & AppSettings.DisplayPage))
             If result Then
-                MonthStartDayCombo.SelectedIndex = AppSettings.Setting(StringDecoder.DecodeString("", 60925) & AppSettings.CurrentUserId)
+                MonthStartDayCombo.SelectedIndex = AppSettings.SettingValue(StringDecoder.DecodeString("", 60925) & AppSettings.DisplayPage)
             Else
                 MonthStartDayCombo.SelectedIndex = 0
             End If
             EndDatePicker.CustomFormat = AppSettings.DataFolder
             StartDatePicker.CustomFormat = AppSettings.DataFolder
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 59002) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 59002) & AppSettings.DisplayPage))
             If result Then
-                EndDatePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.FormatTime(AppSettings.Setting(StringDecoder.DecodeString("", 59002) & AppSettings.CurrentUserId)))
+                EndDatePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.MinutesToTime(AppSettings.SettingValue(StringDecoder.DecodeString("", 59002) & AppSettings.DisplayPage)))
             Else
                 EndDatePicker.Value = CDate(Now.ToShortDateString & "")
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 63087) & AppSettings.CurrentUserId))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 63087) & AppSettings.DisplayPage))
             If result Then
-                StartDatePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.FormatTime(AppSettings.Setting(StringDecoder.DecodeString("", 63087) & AppSettings.CurrentUserId)))
+                StartDatePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.MinutesToTime(AppSettings.SettingValue(StringDecoder.DecodeString("", 63087) & AppSettings.DisplayPage)))
             Else
                 StartDatePicker.Value = CDate(Now.ToShortDateString & "")
             End If
@@ -288,245 +288,245 @@ Partial Public Class OptionsForm
             EndTimePicker.CustomFormat = AppSettings.DataFolder
             result = IsNumeric(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62736)))
             If result Then
-                StartTimePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.FormatTime(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62736))))
+                StartTimePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.MinutesToTime(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 62736))))
             Else
                 StartTimePicker.Value = CDate(Now.ToShortDateString & "")
             End If
             result = IsNumeric(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 57698)))
             If result Then
-                EndTimePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.FormatTime(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 57698))))
+                EndTimePicker.Value = CDate(Now.ToShortDateString & StringDecoder.DecodeString("", 61491) & AppSettings.MinutesToTime(AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 57698))))
             Else
                 EndTimePicker.Value = CDate(Now.ToShortDateString & "")
             End If
-            TimeoutTextBox.Text = AppSettings.ConvertValue(AppSettings.Setting(StringDecoder.DecodeString("", 61581)))
-            EighthTextBox.Text = AppSettings.ConvertValue(AppSettings.Setting(StringDecoder.DecodeString("", 57538)))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 62136) & AppSettings.CurrentUserId))
-            If result Then RetryCountUpDown.Value = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 62136) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 62393) & AppSettings.CurrentUserId))
-            If result Then ZoomUpDown.Value = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 62393) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 59361) & AppSettings.CurrentUserId))
-            If result Then MaxRowsBox.Text = AppSettings.Setting(StringDecoder.DecodeString("", 59361) & AppSettings.CurrentUserId)
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 61022) & AppSettings.CurrentUserId))
-            If result Then FirstComboBox.SelectedIndex = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 61022) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 59528)))
-            If result Then FourthComboBox.SelectedIndex = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 59528)))
+            TimeoutTextBox.Text = AppSettings.Char10ToCRLF(AppSettings.SettingValue(StringDecoder.DecodeString("", 61581)))
+            EighthTextBox.Text = AppSettings.Char10ToCRLF(AppSettings.SettingValue(StringDecoder.DecodeString("", 57538)))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62136) & AppSettings.DisplayPage))
+            If result Then RetryCountUpDown.Value = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 62136) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62393) & AppSettings.DisplayPage))
+            If result Then ZoomUpDown.Value = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 62393) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 59361) & AppSettings.DisplayPage))
+            If result Then MaxRowsBox.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 59361) & AppSettings.DisplayPage)
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 61022) & AppSettings.DisplayPage))
+            If result Then FirstComboBox.SelectedIndex = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 61022) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 59528)))
+            If result Then FourthComboBox.SelectedIndex = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 59528)))
             If FourthComboBox.SelectedIndex < 0 Then FourthComboBox.SelectedIndex = 0
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57830)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57830)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentySixthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63712)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63712)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxTwo.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57847)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57847)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxSix.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxSeven.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63379)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63379)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxFive.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61927)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61927)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxSixteen.Checked = True
             End If
-            ArchiveFolderBox.Text = AppSettings.Setting(StringDecoder.DecodeString("", 61520))
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63585)) = StringDecoder.DecodeString("", 61084))
+            ArchiveFolderBox.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 61520))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63585)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentyFifthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58757)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58757)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EleventhCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62164)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62164)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 DeleteCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59601)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59601)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecureConnectionCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58497)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58497)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FifthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59222)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59222)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CompactViewCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EnableAdvancedCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondOptionCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FirstCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59040)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59040)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FourthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57942)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57942)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 NinthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60660)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60660)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FourteenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 57722)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 57722)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ManualSyncCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61689)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61689)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SeventeenthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59865)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59865)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwelfthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61822)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61822)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SnapCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61855)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61855)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EnableCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxTen.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxEleven.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62467)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62467)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxTwelve.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60758)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60758)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 NinthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944))
             If result Then
                 ProxyDefaultCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58935)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58935)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxThree.Checked = True
             End If
-            TextBoxSix.Text = AppSettings.Setting(StringDecoder.DecodeString("", 62614))
-            result = IsDate(AppSettings.Setting(StringDecoder.DecodeString("", 63573)))
+            TextBoxSix.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 62614))
+            result = IsDate(AppSettings.SettingValue(StringDecoder.DecodeString("", 63573)))
             If result Then
-                WeekNumCustomPicker.Value = AppSettings.Setting(StringDecoder.DecodeString("", 63573))
+                WeekNumCustomPicker.Value = AppSettings.SettingValue(StringDecoder.DecodeString("", 63573))
             End If
-            EleventhTextBox.Text = AppSettings.Setting(StringDecoder.DecodeString("", 62987))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 60789)))
+            EleventhTextBox.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 62987))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 60789)))
             If result Then
-                FirstComboBox2.SelectedIndex = AppSettings.Setting(StringDecoder.DecodeString("", 60789))
+                FirstComboBox2.SelectedIndex = AppSettings.SettingValue(StringDecoder.DecodeString("", 60789))
             End If
-            TextBoxSeven.Text = AppSettings.Setting(StringDecoder.DecodeString("", 62070))
+            TextBoxSeven.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 62070))
             result = Len(TextBoxSix.Text) = 0
             If result Then TextBoxSix.Text = StringDecoder.DecodeString("", 62855)
             result = Len(TextBoxSeven.Text) = 0
             If result Then TextBoxSeven.Text = StringDecoder.DecodeString("", 58998)
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58057) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58057) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FifthGroupCheckTwo.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63569) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63569) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FifthGroupCheckThree.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60645) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60645) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EighteenthCheckBox2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61096) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61096) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 NineteenthCheckBox2.Checked = True
             End If
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 62483) & AppSettings.CurrentUserId))
-            If result Then SecondNumericUpDown.Value = CDec(AppSettings.Setting(StringDecoder.DecodeString("", 62483) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 62210) & AppSettings.CurrentUserId))
-            If result Then FourthNumericUpDown.Value = CDec(AppSettings.Setting(StringDecoder.DecodeString("", 62210) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 63032) & AppSettings.CurrentUserId))
-            If result Then FirstNumericInput.Value = CDec(AppSettings.Setting(StringDecoder.DecodeString("", 63032) & AppSettings.CurrentUserId))
-            result = IsNumeric(AppSettings.Setting(StringDecoder.DecodeString("", 58548) & AppSettings.CurrentUserId))
-            If result Then SecondNumericInput.Value = CDec(AppSettings.Setting(StringDecoder.DecodeString("", 58548) & AppSettings.CurrentUserId))
-            WeekendCodeBox.Text = AppSettings.Setting(StringDecoder.DecodeString("", 58049))
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59559) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62483) & AppSettings.DisplayPage))
+            If result Then SecondNumericUpDown.Value = CDec(AppSettings.SettingValue(StringDecoder.DecodeString("", 62483) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62210) & AppSettings.DisplayPage))
+            If result Then FourthNumericUpDown.Value = CDec(AppSettings.SettingValue(StringDecoder.DecodeString("", 62210) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 63032) & AppSettings.DisplayPage))
+            If result Then FirstNumericInput.Value = CDec(AppSettings.SettingValue(StringDecoder.DecodeString("", 63032) & AppSettings.DisplayPage))
+            result = IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 58548) & AppSettings.DisplayPage))
+            If result Then SecondNumericInput.Value = CDec(AppSettings.SettingValue(StringDecoder.DecodeString("", 58548) & AppSettings.DisplayPage))
+            WeekendCodeBox.Text = AppSettings.SettingValue(StringDecoder.DecodeString("", 58049))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59559) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentyNinthCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61494) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61494) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 HideEmptyResourcesCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59495) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59495) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 HideEmptyGroupsCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60852) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60852) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 DrawSeriesSingleCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59348) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59348) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 CheckBoxEight.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63264) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63264) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 AutoLoadCheck.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 62611) & AppSettings.CurrentUserId) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 62611) & AppSettings.DisplayPage) = StringDecoder.DecodeString("", 61084))
             If result Then
                 AutoSaveCheck2.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60037)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60037)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 TwentyFourthCheckBox.Checked = True
             Else
                 TwentyFourthCheckBox.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58614)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58614)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondGroupCheckOne.Checked = True
             Else
                 SecondGroupCheckOne.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58287)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58287)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SeventhCheckBox.Checked = True
             Else
                 SeventhCheckBox.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 58377)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 58377)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondGroupCheckTwo.Checked = True
             Else
                 SecondGroupCheckTwo.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60912)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60912)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondGroupCheckThree.Checked = True
             Else
                 SecondGroupCheckThree.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61585)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61585)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SixthGroupCheckTwo.Checked = True
             Else
@@ -538,25 +538,25 @@ Partial Public Class OptionsForm
             Else
                 FirstNumericUpDown2.Value = Decimal.Zero
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirdOptionCheck.Checked = True
             Else
                 ThirdOptionCheck.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 SecondOptionCheck.Checked = True
             Else
                 SecondOptionCheck.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 FirstOptionCheck.Checked = True
             Else
                 FirstOptionCheck.Checked = False
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 59883)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 59883)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 EmailAskCheck.Checked = True
             Else
@@ -571,11 +571,11 @@ Partial Public Class OptionsForm
             FifthValueBox.Text = AppSettings.TimeZoneCode
             DeleteAfterSyncCheckBox.Checked = AppSettings.IsAutoStart
             IntervalNumeric.Value = AppSettings.DbVersion
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63047)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63047)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirtyThirdCheckBox.Checked = True
             End If
-            result = (AppSettings.Setting(StringDecoder.DecodeString("", 63073)) = StringDecoder.DecodeString("", 61084))
+            result = (AppSettings.SettingValue(StringDecoder.DecodeString("", 63073)) = StringDecoder.DecodeString("", 61084))
             If result Then
                 ThirtySecondCheckBox.Checked = True
             End If
@@ -584,7 +584,7 @@ Partial Public Class OptionsForm
         End Try
         Try
             Dim value As String = ""
-            Dim ini As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+            Dim ini As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
             LanguageComboBox.SelectedIndex = Convert.ToInt16(ini.ReadString(StringDecoder.DecodeString("", 63267), StringDecoder.DecodeString("", 62826), StringDecoder.DecodeString("", 60944)))
 
             FourthCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 62042), StringDecoder.DecodeString("", 60285), StringDecoder.DecodeString("", 60944))
@@ -611,7 +611,7 @@ Partial Public Class OptionsForm
             SeventhValueBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 57544), StringDecoder.DecodeString("", 59651)))
             SelectionComboBox2.SelectedIndex = Convert.ToInt32(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 59221), StringDecoder.DecodeString("", 60944)))
             ThirdComboBox2.SelectedIndex = Convert.ToInt32(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 61636), StringDecoder.DecodeString("", 61084)))
-            EleventhValueBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 60055), AppSettings.OutputDirectory & ""))
+            EleventhValueBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 60055), AppSettings.AppDataDirectory & ""))
             ThirdNumericUpDown.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 62460), StringDecoder.DecodeString("", 60531), StringDecoder.DecodeString("", 60944)))
             CountUpDown.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 62162), StringDecoder.DecodeString("", 57583), StringDecoder.DecodeString("", 60944)))
             EleventhCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 62162), StringDecoder.DecodeString("", 57550), StringDecoder.DecodeString("", 61084))
@@ -628,18 +628,18 @@ Partial Public Class OptionsForm
             FirstNumericUpDown.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 57930), StringDecoder.DecodeString("", 60944)))
             FourthTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 59679), StringDecoder.DecodeString("", 59913)))
             ThirdTextBox2.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 57507), ""))
-            SixthTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 62125), AppSettings.OutputDirectory & ""))
+            SixthTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 62125), AppSettings.AppDataDirectory & ""))
             SeventhTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 63130), StringDecoder.DecodeString("", 57509)))
             FifthTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 62616), StringDecoder.DecodeString("", 60944)))
             FifthCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 60459), StringDecoder.DecodeString("", 60944))
             SeventhCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 58180), StringDecoder.DecodeString("", 60944))
             EighthCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 62012), StringDecoder.DecodeString("", 60944))
             SixthCheckBox.Checked = ini.ReadString(StringDecoder.DecodeString("", 58482), StringDecoder.DecodeString("", 61613), StringDecoder.DecodeString("", 60944))
-            MaxBytesBox.Text = CStr(AppSettings.RecordLimit)
+            MaxBytesBox.Text = CStr(AppSettings.RetryCount)
 
             ShowGridCheck.Checked = ini.ReadString(StringDecoder.DecodeString("", 57812), StringDecoder.DecodeString("", 62422), StringDecoder.DecodeString("", 60944))
 
-            Dim rd As String = File.ReadAllText(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 59973))
+            Dim rd As String = File.ReadAllText(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 59973))
             RetryDelayTextBox.Text = rd
             result = (Len(RetryDelayTextBox.Text) = 0)
             If result Then RetryDelayTextBox.Text = StringDecoder.DecodeString("", 58338)
@@ -652,12 +652,12 @@ Partial Public Class OptionsForm
             TwentyFirstCheckBox.Checked = ini.ReadString(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 59009), StringDecoder.DecodeString("", 60944))
             FourthNumericInput.Value = ini.ReadString(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 58871), StringDecoder.DecodeString("", 60944))
 
-            OutputFolderBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 59860), AppSettings.ConfigPath2))
+            OutputFolderBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 59860), AppSettings.AppDataDirectory))
             SixthGroupCheckOne.Checked = ini.ReadString(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59432), StringDecoder.DecodeString("", 60944))
             WrapCheck.Checked = ini.ReadString(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63680), StringDecoder.DecodeString("", 60944))
 
-            FirstFolderBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 63370)))
-            CustomZoomTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.OutputDirectory & StringDecoder.DecodeString("", 61029)))
+            FirstFolderBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 60362), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 63370)))
+            CustomZoomTextBox.Text = Convert.ToString(ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59913), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 61029)))
             TenthCheckBox.Checked = ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 63474), StringDecoder.DecodeString("", 60944))
             FirstCheckBox2.Checked = ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 58128), StringDecoder.DecodeString("", 60944))
             ThirdNumericInput.Value = ini.ReadString(StringDecoder.DecodeString("", 57706), StringDecoder.DecodeString("", 59454), StringDecoder.DecodeString("", 60944))

@@ -26,18 +26,18 @@ Partial Public Class OptionsForm
         InitializeComponent()
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshCheckBox.CheckedChanged
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnableSyncCheckBox.CheckedChanged
         UpdateControlStates()
     End Sub
-    Private Sub OnBrowseOutputClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseOutputButton2.Click
+    Private Sub OnBrowseOutputClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThirdButton.Click
         BrowseOutputFolder2()
     End Sub
-    Private Sub OnBrowseFileClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseFileButton.Click
+    Private Sub OnBrowseFileClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondButton3.Click
         BrowseFile()
     End Sub
     Private Sub BrowseOutputFolder2()
         Try
-            FolderDialog.SelectedPath = AppSettings.OutputDirectory + StringDecoder.DecodeString("shAHaAtLQIlASAP^HIhA&a%aALAIPAAHAhALECaPs", 63377)
+            FolderDialog.SelectedPath = AppSettings.AppDataDirectory + StringDecoder.DecodeString("shAHaAtLQIlASAP^HIhA&a%aALAIPAAHAhALECaPs", 63377)
             FolderDialog.ShowNewFolderButton = True
             Dim result As System.Windows.Forms.DialogResult = FolderDialog.ShowDialog
             FolderDialog.Description = AppSettings.FormatText(StringDecoder.DecodeString("shaPACHIQePAAPdXL[]XK]WURXN[ULT", 59937), StringDecoder.DecodeString("", 61497), "", "", "")
@@ -60,15 +60,15 @@ Partial Public Class OptionsForm
             FileNameBox.Text = FileDialog.FileName
         End If
     End Sub
-    Private Sub ClearFileName(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearFileButton.Click
+    Private Sub ClearFileName(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthButton.Click
         FileNameBox.Text = ""
     End Sub
-    Private Sub OnBrowseFolderClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseFolderButton.Click
+    Private Sub OnBrowseFolderClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FifthButton.Click
         BrowseFolder(0)
     End Sub
     Private Sub BrowseFolder(ByVal index As Integer)
         Try
-            FolderDialog.SelectedPath = AppSettings.OutputDirectory + StringDecoder.DecodeString("shAHaAtLQIlAHaAPALh", 63377)
+            FolderDialog.SelectedPath = AppSettings.AppDataDirectory + StringDecoder.DecodeString("shAHaAtLQIlAHaAPALh", 63377)
             Dim result As System.Windows.Forms.DialogResult = FolderDialog.ShowDialog
             If result = System.Windows.Forms.DialogResult.OK Then
                 Select Case index
@@ -90,30 +90,30 @@ Partial Public Class OptionsForm
     Private Sub OnOptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         UpdateControlStates()
     End Sub
-    Private Sub FilterPortKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PortBox.KeyPress
+    Private Sub FilterPortKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SeventhValueBox.KeyPress
         Dim allowed As String = StringDecoder.DecodeString("", 63446)
         If InStr(1, allowed, e.KeyChar) <= 0 And Not Convert.ToInt32(e.KeyChar) = 8 Then
             e.Handled = True
         End If
     End Sub
-    Private Sub FilterNumberKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NumberBox.KeyPress
+    Private Sub FilterNumberKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles EighthValueBox.KeyPress
         If InStr(1, "0123456789", e.KeyChar) <= 0 And Not Convert.ToInt32(e.KeyChar) = 8 Then
             e.Handled = True
         End If
     End Sub
-    Private Sub FilterCountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CountBox.KeyPress
+    Private Sub FilterCountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NinthValueBox.KeyPress
         Dim allowed As String = StringDecoder.DecodeString("", 63446)
         If InStr(1, allowed, e.KeyChar) <= 0 And Not Convert.ToInt32(e.KeyChar) = 8 Then
             e.Handled = True
         End If
     End Sub
-    Private Sub FilterDelayKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DelayBox.KeyPress
+    Private Sub FilterDelayKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TenthValueBox.KeyPress
         Dim allowed As String = StringDecoder.DecodeString("", 63446)
         If InStr(1, allowed, e.KeyChar) <= 0 And Not Convert.ToInt32(e.KeyChar) = 8 Then
             e.Handled = True
         End If
     End Sub
-    Private Sub FilterLimitKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LimitBox.KeyPress
+    Private Sub FilterLimitKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FirstTextBox.KeyPress
         Dim allowed As String = StringDecoder.DecodeString("", 63446)
         If InStr(1, allowed, e.KeyChar) <= 0 And Not Convert.ToInt32(e.KeyChar) = 8 Then
             e.Handled = True

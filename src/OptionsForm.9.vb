@@ -34,20 +34,20 @@ Partial Public Class OptionsForm
         Return n
     End Function
 
-    Private Sub TestConnection(sender As Object, e As EventArgs) Handles acc.Click
+    Private Sub TestConnection(sender As Object, e As EventArgs) Handles FirstButton.Click
 
         If Len(ThirdTextBox.Text) > 0 Or Len(PasswordTextBox.Text) > 0 Then
             Cursor = Cursors.WaitCursor
             ResultTextBox.Text = ""
             Try
-                AppSettings.i(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("§ÀÓÅÒ", 57487)) = ThirdTextBox.Text
-                AppSettings.i(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("©ÅÔÀζ¼µ", 63659)) = PasswordTextBox.Text
-                If AppSettings.d(True) Then
+                AppSettings.IniValue(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("§ÀÓÅÒ", 57487)) = ThirdTextBox.Text
+                AppSettings.IniValue(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("©ÅÔÀζ¼µ", 63659)) = PasswordTextBox.Text
+                If AppSettings.IsConnectionValid(True) Then
 
                     Try
                         Dim NewConnection As New MySql.Data.MySqlClient.MySqlConnection
                         Dim NewCommand As New MySql.Data.MySqlClient.MySqlCommand
-                        NewConnection.ConnectionString = JallaTo.modSQL.GetMySQLConnectionString(AppSettings.i(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("§ÀÓÅÒ", 57487)), AppSettings.i(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("©ÅÔÀζ¼µ", 63659)))
+                        NewConnection.ConnectionString = JallaTo.modSQL.GetMySQLConnectionString(AppSettings.IniValue(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("§ÀÓÅÒ", 57487)), AppSettings.IniValue(StringDecoder.DecodeString("¶ÕÀ°ÓÁηö", 61509), StringDecoder.DecodeString("©ÅÔÀζ¼µ", 63659)))
                         NewCommand.Connection = NewConnection
                         If NewCommand.Connection.State = ConnectionState.Open Then NewCommand.Connection.Close()
                         Try
@@ -82,8 +82,8 @@ Partial Public Class OptionsForm
         Try
             Dim b As String = AppSettings.AppDataDirectory & StringDecoder.DecodeString("º³§±ÚŹû", 62824)
             If CheckBoxTwo.Checked Then
-                If Not AppSettings.ac(StringDecoder.DecodeString("§ÕÀ°ÌÒ´³§", 61520)) = "" Then
-                    b = AppSettings.ac(StringDecoder.DecodeString("§ÕÀ°ÌÒ´³§", 61520)) & StringDecoder.DecodeString("ÚÖÖŹû", 63377)
+                If Not AppSettings.SettingValue(StringDecoder.DecodeString("§ÕÀ°ÌÒ´³§", 61520)) = "" Then
+                    b = AppSettings.SettingValue(StringDecoder.DecodeString("§ÕÀ°ÌÒ´³§", 61520)) & StringDecoder.DecodeString("ÚÖÖŹû", 63377)
                 Else
                     b = Path.GetDirectoryName(AppSettings.ConfigValues(1)) & StringDecoder.DecodeString("ÚÖÖŹû", 63377)
                 End If

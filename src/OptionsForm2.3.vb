@@ -144,7 +144,7 @@ Partial Public Class OptionsForm2
         rootNode.SelectedImageIndex = 0
         Try
             For Each row As DataRow In _dataSet.Tables(0).Select(StringDecoder.DecodeString("", 63498), StringDecoder.DecodeString("", 63387))
-                childNode = rootNode.Nodes.Add(Convert.ToString(row(StringDecoder.DecodeString("", 58281))), AppSettings.DefaultLanguage(Convert.ToString(row("strPassword"))))
+                childNode = rootNode.Nodes.Add(Convert.ToString(row(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(row("strPassword"))))
                 childNode.ImageIndex = 0
                 childNode.SelectedImageIndex = 0
                 If CDbl(row(StringDecoder.DecodeString("", 58281))) = _selectedNodeId Then PageTree.SelectedNode = childNode

@@ -12,19 +12,19 @@ Partial Public Class OptionsForm2
                 .Clear()
             End With
             Dim filterClause As String = ""
-            If Len(AppSettings.FilterText) > 2 Then
-                If AppSettings.FilterText.Substring(0, 1) = StringDecoder.DecodeString("", 61530) Then
+            If Len(AppSettings.ExtraFilter) > 2 Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = StringDecoder.DecodeString("", 61530) Then
                     filterClause = ""
-                ElseIf AppSettings.FilterText.Substring(0, 1) = StringDecoder.DecodeString("", 59082) Then
-                    filterClause = StringDecoder.DecodeString("", 60665) + AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) + StringDecoder.DecodeString("", 59505)
+                ElseIf AppSettings.ExtraFilter.Substring(0, 1) = StringDecoder.DecodeString("", 59082) Then
+                    filterClause = StringDecoder.DecodeString("", 60665) + AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) + StringDecoder.DecodeString("", 59505)
                 Else
-                    filterClause = StringDecoder.DecodeString("", 62239) + AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) + StringDecoder.DecodeString("", 59505)
+                    filterClause = StringDecoder.DecodeString("", 62239) + AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) + StringDecoder.DecodeString("", 59505)
                 End If
             End If
             'Add categories
             Dim groupNode As TreeNode
-            Dim categories As DataSet = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) + CStr(AppSettings.RecordLimit) + StringDecoder.DecodeString("", 62852) + parentNode.Name + filterClause + StringDecoder.DecodeString("", 63556), Nothing, False, False, False, False)
-            With modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) + CStr(AppSettings.RecordLimit) + StringDecoder.DecodeString("", 58154) + parentNode.Name + StringDecoder.DecodeString("", 60849) + AppSettings.BuildFilterClause(categories.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) + StringDecoder.DecodeString("", 59026), Nothing, False, False, False, False)
+            Dim categories As DataSet = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) + CStr(AppSettings.RetryCount) + StringDecoder.DecodeString("", 62852) + parentNode.Name + filterClause + StringDecoder.DecodeString("", 63556), Nothing, False, False, False, False)
+            With modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) + CStr(AppSettings.RetryCount) + StringDecoder.DecodeString("", 58154) + parentNode.Name + StringDecoder.DecodeString("", 60849) + AppSettings.JoinColumnValues(categories.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) + StringDecoder.DecodeString("", 59026), Nothing, False, False, False, False)
                 For Each row As DataRow In .Tables(0).Select()
                     If Me._dataSet.Tables(0).Select(StringDecoder.DecodeString("", 63385) + CStr(row(StringDecoder.DecodeString("", 58281)))).GetUpperBound(0) < 0 Then
                         Me._dataSet.Tables(0).ImportRow(row)
@@ -36,11 +36,11 @@ Partial Public Class OptionsForm2
             Me.AddChildNodes(CLng(parentNode.Name), parentNode)
 
             If EnableOptionCheck.Checked = True Then
-                Dim groups As DataSet = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 60244) + AppSettings.BuildFilterClause(categories.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) + StringDecoder.DecodeString("", 59505), Nothing, False, False, False, False)
+                Dim groups As DataSet = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 60244) + AppSettings.JoinColumnValues(categories.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) + StringDecoder.DecodeString("", 59505), Nothing, False, False, False, False)
                 Dim categoryRows() As DataRow = categories.Tables(0).Select()
                 If categoryRows.GetUpperBound(0) >= 0 Then
                     For Each row As DataRow In categoryRows
-                        groupNode = parentNode.Nodes.Add(Convert.ToString(row(StringDecoder.DecodeString("", 58281))), AppSettings.FormatName(Convert.ToString(row(StringDecoder.DecodeString("", 61316)))))
+                        groupNode = parentNode.Nodes.Add(Convert.ToString(row(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(row(StringDecoder.DecodeString("", 61316)))))
                         groupNode.ImageIndex = 1
                         groupNode.SelectedImageIndex = 1
                         groupNode.ForeColor = Color.Gray
@@ -50,8 +50,8 @@ Partial Public Class OptionsForm2
                         Me.AddChildNodes(CLng(row(StringDecoder.DecodeString("", 58281))), groupNode)
                     Next
                     'If maximum number of groups show more option.
-                    If categoryRows.GetUpperBound(0) >= AppSettings.RecordLimit - 1 Then
-                        parentNode.Nodes.Add(StringDecoder.DecodeString("", 61277), StringDecoder.DecodeString("", 58101) + CStr(AppSettings.RecordLimit) + StringDecoder.DecodeString("", 59505))
+                    If categoryRows.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                        parentNode.Nodes.Add(StringDecoder.DecodeString("", 61277), StringDecoder.DecodeString("", 58101) + CStr(AppSettings.RetryCount) + StringDecoder.DecodeString("", 59505))
                     End If
                 End If
             End If
@@ -98,7 +98,7 @@ Partial Public Class OptionsForm2
     Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
         If Me.ApplyButton.Enabled = True Then
             Dim result As DialogResult
-            If AppSettings.UserSetting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63680)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63680)) = StringDecoder.DecodeString("", 61084) Then
                 result = Windows.Forms.DialogResult.Yes
             Else
                 result = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 62475), StringDecoder.DecodeString("", 59930), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -107,7 +107,7 @@ Partial Public Class OptionsForm2
             If result = Windows.Forms.DialogResult.Yes Then Me.SavePages()
         End If
 
-        Dim settingsFile As New IniFile(AppSettings.ConfigPath2 + StringDecoder.DecodeString("", 62059))
+        Dim settingsFile As New IniFile(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62059))
         settingsFile.WriteString(StringDecoder.DecodeString("", 61104), StringDecoder.DecodeString("", 58358), Convert.ToString(Me.WindowState))
         settingsFile.WriteString(StringDecoder.DecodeString("", 61104), StringDecoder.DecodeString("", 61194), Convert.ToString(Me.Width))
         settingsFile.WriteString(StringDecoder.DecodeString("", 61104), StringDecoder.DecodeString("", 62680), Convert.ToString(Me.Height))
@@ -122,7 +122,7 @@ Partial Public Class OptionsForm2
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
         'Load form settings
-        Dim settingsFile As New IniFile(AppSettings.ConfigPath2 + StringDecoder.DecodeString("", 62059))
+        Dim settingsFile As New IniFile(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62059))
         'Set alternate dimensions/position if last closed normally
         Select Case settingsFile.ReadString(StringDecoder.DecodeString("", 61104), StringDecoder.DecodeString("", 58358), StringDecoder.DecodeString("", 60942))
             Case StringDecoder.DecodeString("", 60942)

@@ -115,7 +115,7 @@ Partial Public Class OptionsForm2
 		
 	End Function
 	
-	Private Sub EnableSaveButton(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ContentBox.TextChanged, PrimaryOption.CheckedChanged, SecondaryOption.CheckedChanged
+	Private Sub EnableSaveButton(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ContentBox.TextChanged, ActiveCheck.CheckedChanged, HideMainCheck.CheckedChanged
 		ApplyButton.Enabled = True
 	End Sub
 	

@@ -36,9 +36,9 @@ Partial Public Class OptionsForm2
 
                 sSQL = sSQL & StringDecoder.DecodeString("", 57694) & intId _
                         & StringDecoder.DecodeString("", 60849) & CType(_lastSavedTicks, String) _
-                        & StringDecoder.DecodeString("", 61092) & AppSettings.Sq(ContentBox.Text) _
+                        & StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(ContentBox.Text) _
                         & StringDecoder.DecodeString("", 62315) _
-                        & AppSettings.Sq(Label1Text.Text & StringDecoder.DecodeString("", 60849) _
+                        & AppSettings.AddSingleQuotes(Label1Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label2Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label3Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label4Text.Text & StringDecoder.DecodeString("", 60849) _
@@ -61,9 +61,9 @@ Partial Public Class OptionsForm2
 
                 lst.Add(StringDecoder.DecodeString("", 60810) & intId _
                         & StringDecoder.DecodeString("", 59813) _
-                        & AppSettings.Sq(ContentBox.Text) _
+                        & AppSettings.AddSingleQuotes(ContentBox.Text) _
                         & StringDecoder.DecodeString("", 62315) _
-                        & AppSettings.Sq(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) _
+                        & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) _
                         & StringDecoder.DecodeString("", 62315) _
                         & Now.ToString(StringDecoder.DecodeString("", 58511)) _
                         & StringDecoder.DecodeString("", 59676))
@@ -75,9 +75,9 @@ Partial Public Class OptionsForm2
 
 
                 sSQL = StringDecoder.DecodeString("", 62807)
-                sSQL = sSQL & StringDecoder.DecodeString("", 59631) & AppSettings.Sq(ContentBox.Text) & StringDecoder.DecodeString("", 61462)
+                sSQL = sSQL & StringDecoder.DecodeString("", 59631) & AppSettings.AddSingleQuotes(ContentBox.Text) & StringDecoder.DecodeString("", 61462)
                 sSQL = sSQL & StringDecoder.DecodeString("", 59501) _
-                        & AppSettings.Sq(Label1Text.Text & StringDecoder.DecodeString("", 60849) _
+                        & AppSettings.AddSingleQuotes(Label1Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label2Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label3Text.Text & StringDecoder.DecodeString("", 60849) _
                                          & Label4Text.Text & StringDecoder.DecodeString("", 60849) _
@@ -108,9 +108,9 @@ Partial Public Class OptionsForm2
 
                 lst.Add(StringDecoder.DecodeString("", 61208) & intId _
                         & StringDecoder.DecodeString("", 58341) _
-                        & AppSettings.Sq(ContentBox.Text) _
+                        & AppSettings.AddSingleQuotes(ContentBox.Text) _
                         & StringDecoder.DecodeString("", 62315) _
-                        & AppSettings.Sq(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) _
+                        & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) _
                         & StringDecoder.DecodeString("", 62315) _
                         & Now.ToString(StringDecoder.DecodeString("", 58511)) _
                         & StringDecoder.DecodeString("", 59676))
@@ -148,7 +148,7 @@ Partial Public Class OptionsForm2
 
     End Sub
 
-    Private Sub MoveNodeUp(sender As Object, e As System.EventArgs) Handles btnUp.Click
+    Private Sub MoveNodeUp(sender As Object, e As System.EventArgs) Handles MoveGroupUpButton.Click
         If PageTree.SelectedNode Is Nothing = False Then
             Dim b As String
             Dim s As String
@@ -198,7 +198,7 @@ Partial Public Class OptionsForm2
 
     End Sub
 
-    Private Sub MoveNodeDown(sender As Object, e As System.EventArgs) Handles btnDown.Click
+    Private Sub MoveNodeDown(sender As Object, e As System.EventArgs) Handles MoveGroupDownButton.Click
         If PageTree.SelectedNode Is Nothing = False Then
             Dim b As String
             Dim s As String

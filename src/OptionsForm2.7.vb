@@ -1,23 +1,23 @@
 Partial Public Class OptionsForm2
     Inherits System.Windows.Forms.Form
 
-    Private Sub ValidateKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles qw.KeyPress, qx.KeyPress, qy.KeyPress, qz.KeyPress, ra.KeyPress, rb.KeyPress, rc.KeyPress, rd.KeyPress, re.KeyPress, rf.KeyPress
+    Private Sub ValidateKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Label1Text.KeyPress, Label2Text.KeyPress, Label3Text.KeyPress, Label4Text.KeyPress, Label5Text.KeyPress, Label6Text.KeyPress, Label7Text.KeyPress, Label8Text.KeyPress, Label9Text.KeyPress, Label10Text.KeyPress
         If InStr(1, "0123456789", e.KeyChar) <= 0 And (Convert.ToInt32(e.KeyChar) <> 8) Then
             e.Handled = True
         End If
     End Sub
 
-    Private Sub EnableApplyOnChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles qw.TextChanged, qx.TextChanged, qy.TextChanged, qz.TextChanged, ra.TextChanged, rb.TextChanged, rc.TextChanged, rd.TextChanged, re.TextChanged, rf.TextChanged
+    Private Sub EnableApplyOnChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1Text.TextChanged, Label2Text.TextChanged, Label3Text.TextChanged, Label4Text.TextChanged, Label5Text.TextChanged, Label6Text.TextChanged, Label7Text.TextChanged, Label8Text.TextChanged, Label9Text.TextChanged, Label10Text.TextChanged
         ApplyButton.Enabled = True
     End Sub
 
-    Private Sub EnableApplyOnEdit(ByVal sender As Object, ByVal e As System.EventArgs) Handles rg.CheckedChanged
+    Private Sub EnableApplyOnEdit(ByVal sender As Object, ByVal e As System.EventArgs) Handles IsDefaultCheck.CheckedChanged
         ApplyButton.Enabled = True
     End Sub
 
     Private Sub ChooseForeColor(ByVal sender As Object, ByVal e As System.EventArgs) Handles ForeColorSwatch.Click
         Dim mk As IniFile
-        mk = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+        mk = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
         Dim customMasOld As String = Convert.ToString(mk.ReadString("common", "custommas", ""))
         Dim customMas() As String
         Dim customColors() As Integer
@@ -54,7 +54,7 @@ Partial Public Class OptionsForm2
 
     Private Sub ChooseBackColor(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackColorSwatch.Click
         Dim mk As IniFile
-        mk = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+        mk = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
         Dim customMasOld As String = Convert.ToString(mk.ReadString("common", "custommas", ""))
         Dim customMas() As String
         Dim customColors() As Integer
@@ -176,7 +176,7 @@ Partial Public Class OptionsForm2
         Me._selectedNodeId = CDbl(e.Node.Name)
     End Sub
 
-    Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles rj.CheckedChanged
+    Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnableOptionCheck.CheckedChanged
         If Not _isLoading Then
             Me.LoadTree()
         End If

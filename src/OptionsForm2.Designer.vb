@@ -174,7 +174,7 @@ Partial Class OptionsForm2
         '
         'IconList
         '
-        Me.IconList.ImageStream = CType(resources.GetObject("ej.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.IconList.Images.AddRange(Enumerable.Repeat(Of System.Drawing.Image)(New System.Drawing.Bitmap(16, 16), 3).ToArray())
         Me.IconList.TransparentColor = System.Drawing.Color.Transparent
         Me.IconList.Images.SetKeyName(0, "Folder closing.ico")
         Me.IconList.Images.SetKeyName(1, "application_windows.png")
@@ -184,7 +184,6 @@ Partial Class OptionsForm2
         '
         Me.MoveGroupUpButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.MoveGroupUpButton.Font = New System.Drawing.Font("MS UI Gothic", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.MoveGroupUpButton.Image = CType(resources.GetObject("cd.Image"), System.Drawing.Image)
         Me.MoveGroupUpButton.Location = New System.Drawing.Point(377, 208)
         Me.MoveGroupUpButton.Name = "MoveGroupUpButton"
         Me.MoveGroupUpButton.Size = New System.Drawing.Size(24, 24)
@@ -196,7 +195,6 @@ Partial Class OptionsForm2
         '
         Me.MoveGroupDownButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.MoveGroupDownButton.Font = New System.Drawing.Font("MS UI Gothic", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.MoveGroupDownButton.Image = CType(resources.GetObject("ce.Image"), System.Drawing.Image)
         Me.MoveGroupDownButton.Location = New System.Drawing.Point(345, 208)
         Me.MoveGroupDownButton.Name = "MoveGroupDownButton"
         Me.MoveGroupDownButton.Size = New System.Drawing.Size(24, 24)
@@ -498,7 +496,7 @@ Partial Class OptionsForm2
         '
         'ButtonIconList
         '
-        Me.ButtonIconList.ImageStream = CType(resources.GetObject("jl.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ButtonIconList.Images.AddRange(Enumerable.Repeat(Of System.Drawing.Image)(New System.Drawing.Bitmap(16, 16), 17).ToArray())
         Me.ButtonIconList.TransparentColor = System.Drawing.Color.Transparent
         Me.ButtonIconList.Images.SetKeyName(0, "")
         Me.ButtonIconList.Images.SetKeyName(1, "")
@@ -542,7 +540,6 @@ Partial Class OptionsForm2
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.OptionsTabs)
         Me.Controls.Add(Me.IdTextBox)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(470, 539)
         Me.Name = "OptionsForm2"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

@@ -33,34 +33,7 @@ Partial Public Class OptionsForm2
     Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
     Friend WithEvents EnableOptionCheck As System.Windows.Forms.CheckBox
     Friend WithEvents IconList As System.Windows.Forms.ImageList
-    Friend WithEvents _countLabel As System.Windows.Forms.Label
-    ''' <summary>
-    ''' NumericUpDown.Value is a Decimal bounded by Minimum and Maximum. Setting it outside that
-    ''' range from code throws ArgumentOutOfRangeException, so convert and clamp stored numbers
-    ''' before assigning them.
-    ''' </summary>
-    Friend WithEvents _countInput As System.Windows.Forms.NumericUpDown
-    Friend WithEvents _secondLabel As System.Windows.Forms.Label
-    Friend WithEvents _limitLabel As System.Windows.Forms.Label
-    ''' <summary>
-    ''' The same range rule as _countInput applies to this input.
-    ''' </summary>
-    Friend WithEvents _limitInput As System.Windows.Forms.NumericUpDown
 
     Private _components As System.ComponentModel.IContainer
-    Friend WithEvents _deleteButton As System.Windows.Forms.Button
-    Friend WithEvents _saveButton As System.Windows.Forms.Button
-    Friend WithEvents _closeButton As System.Windows.Forms.Button
-    Friend WithEvents _optionsTabs As System.Windows.Forms.TabControl
-    Friend WithEvents _generalTab As System.Windows.Forms.TabPage
-    Friend WithEvents _detailsGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _uidBox As System.Windows.Forms.TextBox
-    Friend WithEvents _label9 As System.Windows.Forms.Label
-    Friend WithEvents _nameCaption As System.Windows.Forms.Label
-    Friend WithEvents _nameBox As System.Windows.Forms.TextBox
-    Friend WithEvents _descriptionLabel As System.Windows.Forms.Label
-    Friend WithEvents _hideMainCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents _hideEventCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents _buttonIconList As System.Windows.Forms.ImageList
     Friend WithEvents CloseButton As System.Windows.Forms.Button
 End Class

@@ -107,7 +107,6 @@ Partial Class PageSelectForm
         Me.Controls.Add(Me.AddButton)
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.ResultGrid)
-        Me.Icon = CType(resources.GetObject("$Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(495, 328)
         Me.Name = "frmAddResources"
         Me.ShowInTaskbar = False

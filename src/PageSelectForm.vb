@@ -66,7 +66,7 @@ Public Class PageSelectForm
                 End If
             Next
             sSQL = ""
-            sSQL = "SELECT TOP " & CStr(AppSettings.RecordLimit) & " U.username_id FROM username_id as U WHERE " & AppSettings.BuildFilterClause(Nothing, Nothing, sPageIds, False) & " ORDER BY username;"
+            sSQL = "SELECT TOP " & CStr(AppSettings.RetryCount) & " U.username_id FROM username_id as U WHERE " & AppSettings.JoinColumnValues(Nothing, Nothing, sPageIds, False) & " ORDER BY username;"
             ds2 = Nothing
             ds = JallaTo.modSQL.SQL_Read_DataSet(sSQL, ds2, False, False, False, False)
             Dim i As Integer = 0

@@ -3,8 +3,8 @@ Imports JallaTo
 Partial Public Class PermissionsForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormLoad(ByVal sender As Object, e As EventArgs)
-        Dim s As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+    Private Sub FormLoad(ByVal sender As Object, e As EventArgs) Handles Me.Load
+        Dim s As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
         Dim sz As String = s.ReadString(StringDecoder.DecodeString("", 62630), StringDecoder.DecodeString("", 58358), StringDecoder.DecodeString("", 60942))
         Select Case sz
             Case StringDecoder.DecodeString("", 60942)
@@ -37,18 +37,18 @@ Partial Public Class PermissionsForm
         Me.LoadScheduleList(0)
         If glngLTR_Record > 0 Then
             Me.NameTextBox.Text = Convert.ToString(glngLTR_Record)
-            Me.View_Record()
+            Me.LoadResource()
             Me.ActionButton.Enabled = False
         Else
             Me._dataSet = SQL_Read_DataSet(StringDecoder.DecodeString("", 63620), Nothing, False, False, False, False)
-            Me.Create_Empty_LTR(True)
+            Me.NewResource(True)
         End If
     End Function
 
-    Private Sub FocusResourceUrlBox(ByVal a As Object, ByVal ct As EventArgs)
+    Private Sub FocusResourceUrlBox(ByVal a As Object, ByVal ct As EventArgs) Handles Me.Activated
         If Me.CodeTextBox.Visible = True Then Me.CodeTextBox.Focus()
     End Sub
-    Private Sub OnFormClosing(ByVal a As Object, ByVal ct As FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal a As Object, ByVal ct As FormClosingEventArgs) Handles Me.FormClosing
         Dim a1 As IniFile
         If Me.ActionButton.Enabled = True Then
             Dim s As System.Windows.Forms.DialogResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59534), "Do you wish to save changes?", "", "", ""), _
@@ -59,7 +59,7 @@ Partial Public Class PermissionsForm
             End If
             If s = Windows.Forms.DialogResult.Yes Then Me.SaveSchedule()
         End If
-        a1 = New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+        a1 = New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
 
         a1.WriteString(StringDecoder.DecodeString("", 62630), StringDecoder.DecodeString("", 58358), Convert.ToString(Me.WindowState))
         a1.WriteString(StringDecoder.DecodeString("", 62630), StringDecoder.DecodeString("", 61194), Convert.ToString(Me.Width))
@@ -85,9 +85,9 @@ Partial Public Class PermissionsForm
                 p.Enabled = True
             Next
             Me.DisplayGroup.Enabled = True
-            Me.SetDataGrid()
+            Me.mResShowResource()
         End If
-        If AppSettings.Locked Then
+        If AppSettings.IsLocked Then
             Me.GeneralTab.Enabled = False
             Me.CancelButton.Enabled = False
             Me.DeleteButton.Enabled = False

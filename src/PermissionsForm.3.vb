@@ -99,7 +99,7 @@ Partial Public Class PermissionsForm
                         If IsNumeric(parts(3)) Then Me.MinValueNumeric.Value = CDec(parts(3))
                         If IsNumeric(parts(4)) Then Me.FirstNumericUpDown.Value = CDec(parts(4))
                         If (parts(5) = StringDecoder.DecodeString("", 61084)) Then ActiveCheckBox.Checked = True Else ActiveCheckBox.Checked = False
-                        NotesTextBox2.Text = AppSettings.DecryptString(parts(6))
+                        NotesTextBox2.Text = AppSettings.CleanValue(parts(6))
                     End If
 
 
@@ -140,7 +140,7 @@ FormLoad:
         End If
     End Sub
 
-    Private Sub ResFlags(ByVal sender As Object, ByVal e As System.EventArgs) Handles AllowViewCheck.CheckedChanged, ReportsEditCheckBox.CheckedChanged, SettingsEditCheckBox.CheckedChanged, DescriptionTextBox.TextChanged, CodeTextBox.TextChanged, DetailTextBox.TextChanged, EmailTextBox.TextChanged, BackupCheck.CheckedChanged, CanEditCheck.CheckedChanged
+    Private Sub ResFlags(ByVal sender As Object, ByVal e As System.EventArgs) Handles AllowViewCheck.CheckedChanged, ReportsEditCheckBox.CheckedChanged, SettingsEditCheckBox.CheckedChanged, DescriptionTextBox.TextChanged, CodeTextBox.TextChanged, NotesTextBox.TextChanged, EmailTextBox.TextChanged, BackupCheck.CheckedChanged, CanEditCheck.CheckedChanged
         ActionButton.Enabled = True
         mResShowResource()
     End Sub
@@ -236,7 +236,7 @@ FormLoad:
         Dim queries As New ArrayList
         queries.Add(StringDecoder.DecodeString("", 63373) & resourceKey)
         queries.Add(StringDecoder.DecodeString("", 58167) & resourceKey)
-        queries.Add(StringDecoder.DecodeString("", 59459) & resourceKey & StringDecoder.DecodeString("", 59102) & AppSettings.gfReplace_S_Q(CodeTextBox.Text) & StringDecoder.DecodeString("", 62315) & AppSettings.gfReplace_S_Q(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
+        queries.Add(StringDecoder.DecodeString("", 59459) & resourceKey & StringDecoder.DecodeString("", 59102) & AppSettings.AddSingleQuotes(CodeTextBox.Text) & StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
         If JallaTo.modSQL.SQL_Write_DataSet("", "", queries, Nothing, False) = True Then
             ActionButton.Enabled = False
             Me.Close()

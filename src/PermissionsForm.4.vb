@@ -4,7 +4,7 @@ Partial Public Class PermissionsForm
     Inherits Form
 
 
-    Private Sub SaveSchedule()
+    Public Sub SaveSchedule()
 
         Dim l_ValidChars As String
 
@@ -117,13 +117,13 @@ Partial Public Class PermissionsForm
         End If
         _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & (ProfileComboBox.SelectedIndex + 1) & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.BoolToShort(ResizeCheckBox.Checked) & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & MinValueNumeric.Value
         _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & FirstNumericUpDown.Value & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.BoolToShort(ActiveCheckBox.Checked)
-        _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.EscapeSql(NotesTextBox2.Text)
+        _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.AddSingleQuotes(NotesTextBox2.Text)
         If (GroupComboBox.SelectedIndex > 0) Then
             _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & _groupNames(GroupComboBox.SelectedIndex)
         Else
             _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386)
         End If
-        _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.EscapeSql(NewResourcesTextBox.Text)
+        _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 57386) & AppSettings.AddSingleQuotes(NewResourcesTextBox.Text)
         _originalPassword = _originalPassword & StringDecoder.DecodeString("BHTEO6RLXJGCZ53ZDUc9CkkKIpDuSJzDLN==", 59250) ' Future Use for an EXDATE
 
         '''''''''''''''''''
@@ -237,19 +237,19 @@ Partial Public Class PermissionsForm
             '''''''''''''''''''''''
             l_StringCommand += StringDecoder.DecodeString("FwYQEx8GEkMHPjs5Thk9AA==", 62237)
 
-            l_StringCommand += StringDecoder.DecodeString("ADw8GVEU", 57694) & NameTextBox.Text & StringDecoder.DecodeString("NWg=", 61092) & AppSettings.EscapeSql(CommentTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & l_ResourceID & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.EscapeSql(EmailTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.EscapeSql(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.EscapeSql(DescriptionTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462) & AppSettings.BoolToShort(AdminCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(BackupCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(CanEditCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(ReportsEditCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(SettingsEditCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(AllowViewCheck.Checked) & StringDecoder.DecodeString("NWg=", 61092) & _accessCode & StringDecoder.DecodeString("GHkeFw==", 62315) & _originalFullName & StringDecoder.DecodeString("GHkeFw==", 62315) & _moduleList & StringDecoder.DecodeString("GHkeFw==", 62315) & _originalPassword & _
+            l_StringCommand += StringDecoder.DecodeString("ADw8GVEU", 57694) & NameTextBox.Text & StringDecoder.DecodeString("NWg=", 61092) & AppSettings.AddSingleQuotes(CommentTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & l_ResourceID & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.AddSingleQuotes(EmailTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.AddSingleQuotes(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.AddSingleQuotes(DescriptionTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462) & AppSettings.BoolToShort(AdminCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(BackupCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(CanEditCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(ReportsEditCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(SettingsEditCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849) & AppSettings.BoolToShort(AllowViewCheck.Checked) & StringDecoder.DecodeString("NWg=", 61092) & _accessCode & StringDecoder.DecodeString("GHkeFw==", 62315) & _originalFullName & StringDecoder.DecodeString("GHkeFw==", 62315) & _moduleList & StringDecoder.DecodeString("GHkeFw==", 62315) & _originalPassword & _
                 StringDecoder.DecodeString("IDMfCiMuQQ==", 62043)
             l_StringCommand += StringDecoder.DecodeString("EBAhHQ00CSk8AjMELFwTIyI7DDItECsbHw==", 59505)
-            l_ArrayList.Add(StringDecoder.DecodeString("EBAhHQ00CSk8AjMELFAaNis0IB8VOzw1DywZVhc1OEor", 63502) & NameTextBox.Text & StringDecoder.DecodeString("FX8UFD4xFw==", 60315) & AppSettings.EscapeSql(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.EscapeSql(AppSettings.Recipient & StringDecoder.DecodeString("JRZU", 57628) & AppSettings.Subject) & StringDecoder.DecodeString("GHkeFw==", 62315) & Now.ToString(StringDecoder.DecodeString("VHh0bX1leA==", 58511)) & StringDecoder.DecodeString("ICwgUU1Q", 59676))
+            l_ArrayList.Add(StringDecoder.DecodeString("EBAhHQ00CSk8AjMELFAaNis0IB8VOzw1DywZVhc1OEor", 63502) & NameTextBox.Text & StringDecoder.DecodeString("FX8UFD4xFw==", 60315) & AppSettings.AddSingleQuotes(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("JRZU", 57628) & AppSettings.Subject) & StringDecoder.DecodeString("GHkeFw==", 62315) & Now.ToString(StringDecoder.DecodeString("VHh0bX1leA==", 58511)) & StringDecoder.DecodeString("ICwgUU1Q", 59676))
             l_ArrayList.Add(l_StringCommand)
 
         Else
             l_StringCommand = StringDecoder.DecodeString("EBAhHQ00CSk8AjMELFwTIyI7DDItECsbHw==", 58462)
 
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("FwQ6HAIKRTY4ASgz", 61377) & l_ResourceID & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
-            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("FwQhGAf4ARswJDIsJw==", 59535) & AppSettings.EscapeSql(EmailTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
-            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("MTcmFCtTHi0/", 59631) & AppSettings.EscapeSql(CodeTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
-            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("ExUsHQ0zBjggEQ==", 61591) & AppSettings.EscapeSql(DescriptionTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
+            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("FwQhGAf4ARswJDIsJw==", 59535) & AppSettings.AddSingleQuotes(EmailTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
+            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("MTcmFCtTHi0/", 59631) & AppSettings.AddSingleQuotes(CodeTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
+            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("ExUsHQ0zBjggEQ==", 61591) & AppSettings.AddSingleQuotes(DescriptionTextBox.Text) & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("AC82Hh0HRX08EA==", 61084) & AppSettings.BoolToShort(AdminCheckBox.Checked) & StringDecoder.DecodeString("ZBY=", 60849)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("LTMPGgMAVTYn", 62910) & AppSettings.BoolToShort(BackupCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("FTsRES5U", 57632) & AppSettings.BoolToShort(CanEditCheck.Checked) & StringDecoder.DecodeString("ZBY=", 60849)
@@ -260,10 +260,10 @@ Partial Public Class PermissionsForm
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("OTcyM1AeBis/", 58807) & _originalFullName & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("Hws2IwQjIiw/", 59793) & _moduleList & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("HxsAKjguIQ==", 57775) & _originalPassword & StringDecoder.DecodeString("FTY2DE8cFw==", 61462)
-            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("LgItFwcdZRsd", 57448) & AppSettings.EscapeSql(CommentTextBox.Text) & StringDecoder.DecodeString("IDMfCiMuQQ==", 62043)
+            l_StringCommand = l_StringCommand & StringDecoder.DecodeString("LgItFwcdZRsd", 57448) & AppSettings.AddSingleQuotes(CommentTextBox.Text) & StringDecoder.DecodeString("IDMfCiMuQQ==", 62043)
             l_StringCommand = l_StringCommand & StringDecoder.DecodeString("LwIsDScwRQ==", 58927) & NameTextBox.Text & ""
 
-            l_ArrayList.Add(StringDecoder.DecodeString("HT4mGxhcRA==", 63540) & NameTextBox.Text & StringDecoder.DecodeString("Fjo7EzYGck0=", 57612) & AppSettings.EscapeSql(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.EscapeSql(AppSettings.Recipient & StringDecoder.DecodeString("JRZU", 57628) & AppSettings.Subject) & StringDecoder.DecodeString("GHkeFw==", 62315) & Now.ToString(StringDecoder.DecodeString("VHh0bX1leA==", 58511)) & StringDecoder.DecodeString("ICwgUU1Q", 59676))
+            l_ArrayList.Add(StringDecoder.DecodeString("HT4mGxhcRA==", 63540) & NameTextBox.Text & StringDecoder.DecodeString("Fjo7EzYGck0=", 57612) & AppSettings.AddSingleQuotes(CodeTextBox.Text) & StringDecoder.DecodeString("GHkeFw==", 62315) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("JRZU", 57628) & AppSettings.Subject) & StringDecoder.DecodeString("GHkeFw==", 62315) & Now.ToString(StringDecoder.DecodeString("VHh0bX1leA==", 58511)) & StringDecoder.DecodeString("ICwgUU1Q", 59676))
             l_ArrayList.Add(l_StringCommand)
 
         End If
@@ -282,7 +282,7 @@ Partial Public Class PermissionsForm
             End If
         Next
 
-        l_ReturnValue = SQL_Write_DataSet(,, l_ArrayList)
+        l_ReturnValue = SQL_Write_DataSet("", "", l_ArrayList)
 
         If (l_ReturnValue = True) Then
             _isDirty = False

@@ -142,7 +142,7 @@ Partial Public Class PermissionsForm
         End If
     End Sub
 
-    Private Sub OnEnableConfirm(sender As Object, e As EventArgs) Handles OptionCheckBox1.CheckedChanged, OptionCheckBox2.CheckedChanged, OptionCheckBox3.CheckedChanged, OptionCheckBox4.CheckedChanged, OptionCheckBox5.CheckedChanged, OptionCheckBox6.CheckedChanged, OptionCheckBox7.CheckedChanged, OptionCheckBox8.CheckedChanged, OptionCheckBox9.CheckedChanged, OptionCheckBox10.CheckedChanged, OptionCheckBox11.CheckedChanged, OptionCheckBox12.CheckedChanged, OptionCheckBox13.CheckedChanged, OptionCheckBox14.CheckedChanged, OptionCheckBox15.CheckedChanged, OptionCheckBox16.CheckedChanged
+    Private Sub OnEnableConfirm(sender As Object, e As EventArgs) Handles Field7v.CheckedChanged, ArchiveCheckBox.CheckedChanged, PrintCheckBox.CheckedChanged, EighthOptionCheckBox.CheckedChanged, ImportCheckBox.CheckedChanged, ShareCheckBox.CheckedChanged, FourthOptionCheckBox.CheckedChanged, DeleteOrdersCheckBox.CheckedChanged, DeleteInvoicesCheckBox.CheckedChanged, ModifyAllCheckBox.CheckedChanged, ModifyOrdersCheckBox.CheckedChanged, LargeIconsCheck.CheckedChanged, AutoIndentCheck.CheckedChanged, ConfirmExitCheck.CheckedChanged, RecentFilesCheck.CheckedChanged, ReadInvoicesCheckBox.CheckedChanged
         Me.ActionButton.Enabled = True
     End Sub
 
@@ -247,7 +247,7 @@ Partial Public Class PermissionsForm
             Dim childQuery As String = StringDecoder.DecodeString("", 60244) & idList & StringDecoder.DecodeString("", 59505)
             Dim dsChildren As DataSet = JallaTo.modSQL.SQL_Read_DataSet(childQuery, Nothing, False, False, False, False)
             For Each groupRow As DataRow In groupRows
-                Dim childNode As TreeNode = node.Nodes.Add(Convert.ToString(groupRow(StringDecoder.DecodeString("", 58281))), AppSettings.FormatName(Convert.ToString(groupRow(StringDecoder.DecodeString("", 61316)))))
+                Dim childNode As TreeNode = node.Nodes.Add(Convert.ToString(groupRow(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(groupRow(StringDecoder.DecodeString("", 61316)))))
                 If _accessCode.Contains(StringDecoder.DecodeString("", 60849) & childNode.Name & StringDecoder.DecodeString("", 60849)) Then
                     childNode.BackColor = SystemColors.MenuHighlight
                     childNode.ForeColor = Color.White

@@ -57,7 +57,7 @@ Partial Public Class PermissionsForm
 
                 Dim New_Node As TreeNode
 
-                New_Node = Parent_Node.Nodes.Add(Convert.ToString(x_Row("ID")), Make_TreeView_Name(Convert.ToString(x_Row("Name"))))
+                New_Node = Parent_Node.Nodes.Add(Convert.ToString(x_Row("ID")), AppSettings.CleanValue(Convert.ToString(x_Row("Name"))))
 
                 If _originalFullName.Contains("," & New_Node.Name & ",") Then
                     New_Node.BackColor = SystemColors.MenuHighlight
@@ -72,8 +72,8 @@ Partial Public Class PermissionsForm
 
             Next
 
-            If x_Rows_Temp.GetUpperBound(0) >= RecordLimit - 1 Then
-                Parent_Node.Nodes.Add("more", "Only first " & RecordLimit & StringDecoder.DecodeString("", 59505))
+            If x_Rows_Temp.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                Parent_Node.Nodes.Add("more", "Only first " & AppSettings.RetryCount & StringDecoder.DecodeString("", 59505))
             End If
 
             Data_Set_Temp3 = Nothing
@@ -143,7 +143,7 @@ Partial Public Class PermissionsForm
 
                     Dim New_Node As TreeNode
 
-                    New_Node = Parent_Node.Nodes.Add(Convert.ToString(x_Row("ID")), Make_TreeView_Name(Convert.ToString(x_Row("Name"))))
+                    New_Node = Parent_Node.Nodes.Add(Convert.ToString(x_Row("ID")), AppSettings.CleanValue(Convert.ToString(x_Row("Name"))))
 
                     If _moduleList.Contains("," & New_Node.Name & ",") Then
                         New_Node.BackColor = SystemColors.MenuHighlight
@@ -157,8 +157,8 @@ Partial Public Class PermissionsForm
 
                 Next
 
-                If x_Rows_Temp.GetUpperBound(0) >= RecordLimit - 1 Then
-                    Parent_Node.Nodes.Add("more", "Only first " & RecordLimit & StringDecoder.DecodeString("", 59505))
+                If x_Rows_Temp.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                    Parent_Node.Nodes.Add("more", "Only first " & AppSettings.RetryCount & StringDecoder.DecodeString("", 59505))
                 End If
 
                 Data_Set_Temp3 = Nothing
@@ -175,7 +175,7 @@ Partial Public Class PermissionsForm
         End Try
     End Sub
 
-    Private Sub OnResetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageAccessRadio.CheckedChanged
+    Private Sub OnResetClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles EleventhOptionCheckBox.CheckedChanged
         UpdatePagesTreeState()
         ActionButton.Enabled = True
         UpdateFirstCount()
@@ -332,31 +332,31 @@ Partial Public Class PermissionsForm
     Private Sub OnGroupFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionTextBox.TextChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnUserFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewNoneRadio.CheckedChanged
+    Private Sub OnUserFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CanNotSeeRadio.CheckedChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnRoleFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewAllRadio.CheckedChanged
+    Private Sub OnRoleFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CanEditRadio.CheckedChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnDateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditNoneRadio.CheckedChanged
+    Private Sub OnDateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthRadioButton.CheckedChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditAllRadio.CheckedChanged
+    Private Sub OnTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageReadRadio.CheckedChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnStatusChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LevelComboBox.SelectedIndexChanged
+    Private Sub OnStatusChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProfileComboBox.SelectedIndexChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaximumUpDown.ValueChanged
+    Private Sub OnSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FirstNumericUpDown.ValueChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnNameChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MinimumUpDown.ValueChanged
+    Private Sub OnNameChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MinValueNumeric.ValueChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnOwnerChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewSomeRadio.CheckedChanged
+    Private Sub OnOwnerChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CanSeeResourcesOnly.CheckedChanged
         ActionButton.Enabled = True
     End Sub
-    Private Sub OnNoteChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApproveRadio.CheckedChanged
+    Private Sub OnNoteChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActiveCheckBox.CheckedChanged
         ActionButton.Enabled = True
     End Sub
     Private Sub OnFlagChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CommentTextBox.TextChanged

@@ -26,7 +26,7 @@ Partial Public Class PermissionsForm
             sSQL = StringDecoder.DecodeString("", 63242)
             oTypes = SQL_Read_DataSet(sSQL, ds, False, False, False, False).Tables(0).Select("", StringDecoder.DecodeString("", 61316))
             For Each odt In oTypes
-                GroupComboBox.Items.Add(AppSettings.DefaultLanguage(CStr(odt.Item(StringDecoder.DecodeString("", 61316)))))
+                GroupComboBox.Items.Add(AppSettings.CleanValue(CStr(odt.Item(StringDecoder.DecodeString("", 61316)))))
                 _groupNames.Add(Convert.ToString(odt.Item(StringDecoder.DecodeString("", 58281))))
             Next
         Catch ex As Exception
@@ -42,11 +42,11 @@ Partial Public Class PermissionsForm
     Private Sub EnableActionOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupComboBox.SelectedIndexChanged
 
         ActionButton.Enabled = (True)
-        SetPassword()
+        mResShowResource()
 
     End Sub
 
-    Private Sub ResetFormOnConfirm(ByVal sender As Object, ByVal e As EventArgs) Handles awa.Click
+    Private Sub ResetFormOnConfirm(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteButton.Click
 
         Dim checkUsers As Boolean
 
@@ -66,6 +66,6 @@ Partial Public Class PermissionsForm
 
     End Sub
 
-    Private Sub TreeViewSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles avj.AfterSelect
+    Private Sub TreeViewSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles ExpandableTreeView.AfterSelect
     End Sub
 End Class

@@ -966,7 +966,6 @@ Partial Class PermissionsForm
         '
         'IconList
         '
-        Me.IconList.ImageStream = CType(resources.[GetObject](StringDecoder.DecodeString("", 60417)), System.Windows.Forms.ImageListStreamer)
         Me.IconList.TransparentColor = System.Drawing.Color.Transparent
         Me.IconList.Images.SetKeyName(0, StringDecoder.DecodeString("", 58327))
         Me.IconList.Images.SetKeyName(1, StringDecoder.DecodeString("", 60969))
@@ -1039,7 +1038,6 @@ Partial Class PermissionsForm
         Me.Controls.Add(Me.HelpButton)
         Me.Controls.Add(Me.MainTabs)
         Me.Controls.Add(Me.NameTextBox)
-        Me.Icon = CType(resources.[GetObject](StringDecoder.DecodeString("", 60641)), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(444, 476)
         Me.Name = StringDecoder.DecodeString("", 57940)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

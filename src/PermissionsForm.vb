@@ -23,11 +23,9 @@ Partial Class PermissionsForm
     ''' controls. Assigning a new instance to one of these fields moves its handlers to that
     ''' instance.
     ''' </summary>
-    Friend WithEvents _deleteButton As System.Windows.Forms.Button
     Friend WithEvents _saveButton As System.Windows.Forms.Button
     Friend WithEvents _closeButton As System.Windows.Forms.Button
     Friend WithEvents _mainTabControl As System.Windows.Forms.TabControl
-    Friend WithEvents _generalTab As System.Windows.Forms.TabPage
     Friend WithEvents _identityGroup As System.Windows.Forms.GroupBox
     Friend WithEvents _uidTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _buttonIcons As System.Windows.Forms.ImageList
@@ -36,7 +34,6 @@ Partial Class PermissionsForm
     Friend WithEvents _menuSyncCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _menuSettingsCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _emailLabel As System.Windows.Forms.Label
-    Friend WithEvents _emailTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _fullNameLabel As System.Windows.Forms.Label
     Friend WithEvents _fullNameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _passwordLabel As System.Windows.Forms.Label
@@ -84,10 +81,7 @@ Partial Class PermissionsForm
     Friend WithEvents _resEditAllCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _navTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _navLabel As System.Windows.Forms.Label
-    Friend WithEvents _canNotSeeRadio As System.Windows.Forms.RadioButton
     Friend WithEvents _canSeeRadio As System.Windows.Forms.RadioButton
-    Friend WithEvents _canNotEditRadio As System.Windows.Forms.RadioButton
-    Friend WithEvents _canEditRadio As System.Windows.Forms.RadioButton
     Friend WithEvents _webOnlyUserCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _permissionsTab As System.Windows.Forms.TabPage
     Friend WithEvents _webGroup As System.Windows.Forms.GroupBox
@@ -112,7 +106,6 @@ Partial Class PermissionsForm
     Friend WithEvents _label9 As System.Windows.Forms.Label
     Friend WithEvents _label15 As System.Windows.Forms.Label
     Friend WithEvents _label16 As System.Windows.Forms.Label
-    Friend WithEvents _newResourcesTextBox As System.Windows.Forms.TextBox
 
     ''' <summary>
     ''' Both flags start False until code sets them.

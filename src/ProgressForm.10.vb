@@ -23,7 +23,7 @@ Partial Public Class ProgressForm
         Me.Show()
 
         Dim bServerFileChecked As Boolean = False
-        If AppSettings.SettingFlag(StringDecoder.DecodeString("", 59222)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingFlag(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then bServerFileChecked = True
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59222)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then bServerFileChecked = True
 
         Dim Ponto = Now
         Dim sInsertLimiter As String = Ponto.ToString("_yyyyMMdd_HHmmss")
@@ -61,7 +61,7 @@ Partial Public Class ProgressForm
             Dim bContainsAppointmentsWithUniqueIDs As Boolean = False
             Dim AppointmentUniqueIDs As New Hashtable
             Dim fileBytes0 As Byte() = File.ReadAllBytes(_inputPath)
-            Dim userEncoding As String = AppSettings.XmlSetting(StringDecoder.DecodeString("", 59046), "file_encoding")
+            Dim userEncoding As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), "file_encoding")
             If bImportDataOnlyMode Then userEncoding = StringDecoder.DecodeString("", 60944)
             Dim aLines As String() = Nothing
 
@@ -1114,7 +1114,7 @@ Partial Public Class ProgressForm
                 Else
                     Me.Text = StringDecoder.DecodeString("", 58615) & SqlCommands.Count & StringDecoder.DecodeString("", 58196)
                     Try
-                        File.Copy(Application.StartupPath & StringDecoder.DecodeString("", 57889), AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 60404), True)
+                        File.Copy(Application.StartupPath & StringDecoder.DecodeString("", 57889), AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60404), True)
                         If SqlCommands.Count > 0 Then SQL_Write_DataSet("", "", SqlCommands, Nothing, True)
                     Catch exCopy As Exception
                         MsgBox(StringDecoder.DecodeString("", 59780) & Err.Description)

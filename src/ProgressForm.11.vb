@@ -360,7 +360,7 @@ Partial Public Class ProgressForm
 
             File.Delete(AppSettings.PersonalFolder & StringDecoder.DecodeString("", 58658))
             File.Copy(Application.StartupPath & StringDecoder.DecodeString("", 57889), AppSettings.PersonalFolder & StringDecoder.DecodeString("", 58658))
-            AppSettings.OpenDataFile(1, AppSettings.PersonalFolder & StringDecoder.DecodeString("", 58658))
+            AppSettings.SaveSetting(1, AppSettings.PersonalFolder & StringDecoder.DecodeString("", 58658))
 
             RunImport(False, False, False, False, False)
 

@@ -95,10 +95,10 @@ Partial Public Class ProgressForm
 
             '****  Get the physical path of the current launch file
             Dim templatePath As String = StringDecoder.DecodeString("", 60098)
-            If AppSettings.Setting(StringDecoder.DecodeString("", 57830)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 57830)) = StringDecoder.DecodeString("", 61084) Then
 
-                If AppSettings.Setting(StringDecoder.DecodeString("", 61520)) <> "" Then
-                    templatePath = AppSettings.Setting(StringDecoder.DecodeString("", 61520)) & StringDecoder.DecodeString("", 63377) & templatePath
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61520)) <> "" Then
+                    templatePath = AppSettings.SettingValue(StringDecoder.DecodeString("", 61520)) & StringDecoder.DecodeString("", 63377) & templatePath
                 Else
                     templatePath = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & StringDecoder.DecodeString("", 63377) & AppSettings.AppName & StringDecoder.DecodeString("", 60357) & templatePath
                 End If
@@ -199,7 +199,7 @@ Partial Public Class ProgressForm
                 Dim hostName As String = System.Net.Dns.GetHostName()
                 Dim hostAddress As String = System.Net.Dns.GetHostEntry(hostName).AddressList(0).ToString
                 Dim client As New WebClient
-                If AppSettings.Setting(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60499)) <> StringDecoder.DecodeString("", 60944) Then
                     client.Proxy.Credentials = CredentialCache.DefaultNetworkCredentials
                 End If
                 Dim response As String = ""

@@ -21,7 +21,7 @@ Partial Public Class ProgressForm
             Dim selectedKeys As String = picker.SelectedKeys
             picker.Dispose()
             If Len(selectedKeys) > 2 Then
-                Dim teamValue As String = AppSettings.CopyAttempts(selectedKeys, "", "Team")
+                Dim teamValue As String = AppSettings.BuildGroupList(selectedKeys, "", "Team")
                 Dim output As String = ""
                 Dim closedDate As String = "" & Chr(34)
                 Dim openDate As String = "" & Chr(34)
@@ -74,7 +74,7 @@ Partial Public Class ProgressForm
                         End If
                     End If
                 Next
-                File.WriteAllText(AppSettings.OutputDirectory & "ImportedFile.txt", output)
+                File.WriteAllText(AppSettings.AppDataDirectory & "ImportedFile.txt", output)
                 Return True
             End If
         Catch ex As Exception
@@ -106,7 +106,7 @@ Partial Public Class ProgressForm
                 If keepRaw Then
                     s(fieldIndex) = Trim("" & Mid(inputText, 3, endPos - 3))
                 Else
-                    s(fieldIndex) = Trim("" & AppSettings.DefaultLanguage(Mid(inputText, 3, endPos - 3)))
+                    s(fieldIndex) = Trim("" & AppSettings.CleanValue(Mid(inputText, 3, endPos - 3)))
                 End If
                 If UCase(s(fieldIndex)) = "Y" Then
                     s(fieldIndex) = StringDecoder.DecodeString("", 60944)
@@ -122,7 +122,7 @@ Partial Public Class ProgressForm
                 If keepRaw Then
                     s(fieldIndex) = Trim("" & Mid(inputText, 2, endPos - 2))
                 Else
-                    s(fieldIndex) = Trim("" & AppSettings.DefaultLanguage(Mid(inputText, 2, endPos - 2)))
+                    s(fieldIndex) = Trim("" & AppSettings.CleanValue(Mid(inputText, 2, endPos - 2)))
                 End If
                 If UCase(s(fieldIndex)) = "Y" Then
                     s(fieldIndex) = StringDecoder.DecodeString("", 60944)

@@ -75,7 +75,7 @@ Partial Public Class ProgressForm
                         frmPicker.ShowDialog()
                         sSelectedKeys = frmPicker.SelectedKeys
                         frmPicker.Dispose()
-                        sNames = AppSettings.KeysToNames(sSelectedKeys, "", StringDecoder.DecodeString("", 60849))
+                        sNames = AppSettings.BuildGroupList(sSelectedKeys, "", StringDecoder.DecodeString("", 60849))
                         If Len(sNames) = 0 Then sNames = StringDecoder.DecodeString("", 62419)
                     End If
 
@@ -88,7 +88,7 @@ Partial Public Class ProgressForm
                             If pnSD_ResetDone Then drwRow(StringDecoder.DecodeString("", 62566)) = ""
                             If Len(pSD_CopyTo_Description) > 0 Then
                                 drwRow(StringDecoder.DecodeString("", 62566)) = CStr(drwRow(StringDecoder.DecodeString("", 62566))) & pSD_CopyTo_Description
-                                drwRow(StringDecoder.DecodeString("", 62642)) = AppSettings.KeysToNames(CStr(drwRow(StringDecoder.DecodeString("", 62566))), "", StringDecoder.DecodeString("", 60849))
+                                drwRow(StringDecoder.DecodeString("", 62642)) = AppSettings.BuildGroupList(CStr(drwRow(StringDecoder.DecodeString("", 62566))), "", StringDecoder.DecodeString("", 60849))
                             Else
                                 drwRow(StringDecoder.DecodeString("", 62566)) = sSelectedKeys
                                 drwRow(StringDecoder.DecodeString("", 62642)) = sNames
@@ -141,49 +141,49 @@ Partial Public Class ProgressForm
                             sCommands = StringDecoder.DecodeString("", 63076)
                             sCommands &= StringDecoder.DecodeString("", 63212)
                             sCommands = sCommands & StringDecoder.DecodeString("", 57694) & CStr(drw2("AD_ID")) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63266)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 61606)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 60432)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 61344)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 57811)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 59993)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 59138)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 62566)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 59729)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 58421)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63266)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 61606)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 60432)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 61344)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 57811)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 59993)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 59138)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 62566)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 59729)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 58421)))) &
                                 StringDecoder.DecodeString("", 62315) & CDate(drw2(StringDecoder.DecodeString("", 58441))).ToString(StringDecoder.DecodeString("", 60637)) &
                                 StringDecoder.DecodeString("", 62315) & CDate(drw2(StringDecoder.DecodeString("", 61984))).ToString(StringDecoder.DecodeString("", 60637)) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 58189))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 58741))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63283)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 62441)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63210)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63283)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 62441)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63210)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 60373))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 62642)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 62642)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 59127))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 60046)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63724)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 58878)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 60046)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63724)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 58878)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 58305))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 58607))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63501)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63501)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 57794))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 62739))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 59865))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 63539)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 63539)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 62406))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 61173))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 59195))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 60612))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 57815))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 61544)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 59680)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 61160)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 57677)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 61544)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 59680)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 61160)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 57677)))) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 58291))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 57706))) &
-                                StringDecoder.DecodeString("", 61092) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 58192)))) &
-                                StringDecoder.DecodeString("", 62315) & AppSettings.SqlEscape(CStr(drw2(StringDecoder.DecodeString("", 57706)))) &
+                                StringDecoder.DecodeString("", 61092) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 58192)))) &
+                                StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(CStr(drw2(StringDecoder.DecodeString("", 57706)))) &
                                 StringDecoder.DecodeString("", 62315) & CDate(drw2(StringDecoder.DecodeString("", 61037))).ToString(StringDecoder.DecodeString("", 60637)) &
                                 StringDecoder.DecodeString("", 61462) & CStr(drw2(StringDecoder.DecodeString("", 57848))) &
                                 StringDecoder.DecodeString("", 60849) & CStr(drw2(StringDecoder.DecodeString("", 61653))) &
@@ -234,53 +234,53 @@ Partial Public Class ProgressForm
                             drwRepeat(StringDecoder.DecodeString("", 61037)) = AddInterval(CInt(drwRepeat(StringDecoder.DecodeString("", 61653))), CStr(drwRepeat(StringDecoder.DecodeString("", 61653))), CDate(drwRepeat(StringDecoder.DecodeString("", 58441))))
 
                             sCommands = StringDecoder.DecodeString("", 58942)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 61307) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 62566)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57558) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 59729)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 63256) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 58421)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 61307) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 62566)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57558) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 59729)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 63256) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 58421)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 63094) & CDate(drwRepeat(StringDecoder.DecodeString("", 58441))).ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 62618) & CDate(drwRepeat(StringDecoder.DecodeString("", 61984))).ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 63577) & CStr(drwRepeat(StringDecoder.DecodeString("", 58189))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 60340) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 60432)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 59996) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 63283)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 60844) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 62441)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 60340) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 60432)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 59996) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 63283)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 60844) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 62441)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 59888) & CStr(drwRepeat(StringDecoder.DecodeString("", 63210))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 59454) & CStr(drwRepeat(StringDecoder.DecodeString("", 60373))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57966) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 62642)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57966) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 62642)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 59897) & CStr(drwRepeat(StringDecoder.DecodeString("", 59127))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 61699) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 60046)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57504) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 63724)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 63267) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 58878)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 61699) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 60046)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57504) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 63724)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 63267) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 58878)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 61348) & CStr(drwRepeat(StringDecoder.DecodeString("", 58305))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 59367) & CStr(drwRepeat(StringDecoder.DecodeString("", 58607))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 61591) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 63501)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 61591) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 63501)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 63233) & CStr(drwRepeat(StringDecoder.DecodeString("", 57794))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 62306) & CStr(drwRepeat(StringDecoder.DecodeString("", 62739))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 58509) & CStr(drwRepeat(StringDecoder.DecodeString("", 59865))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 59225) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 63539)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 59225) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 63539)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 63142) & CStr(drwRepeat(StringDecoder.DecodeString("", 62406))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 57637) & CStr(drwRepeat(StringDecoder.DecodeString("", 61173))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 59690) & CStr(drwRepeat(StringDecoder.DecodeString("", 59195))) & StringDecoder.DecodeString("", 60849)
                             sCommands &= StringDecoder.DecodeString("", 62288)
                             sCommands &= StringDecoder.DecodeString("", 61585)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 59228) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 61544)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 58596) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 59680)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57737) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 61160)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57803) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 57677)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 59228) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 61544)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 58596) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 59680)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57737) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 61160)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57803) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 57677)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 57847) & CStr(drwRepeat(StringDecoder.DecodeString("", 58291))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 61582) & CStr(drwRepeat(StringDecoder.DecodeString("", 57706))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57655) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 58192)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 60397) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 57706)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57655) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 58192)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 60397) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 57706)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 63563) & CDate(drwRepeat(StringDecoder.DecodeString("", 61037))).ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 57462) & CStr(drwRepeat(StringDecoder.DecodeString("", 57848))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 58819) & CStr(drwRepeat(StringDecoder.DecodeString("", 61653))) & StringDecoder.DecodeString("", 60849)
                             sCommands = sCommands & StringDecoder.DecodeString("", 61628) & CStr(drwRepeat(StringDecoder.DecodeString("", 61653))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 63520) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 61344)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 63520) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 61344)))) & StringDecoder.DecodeString("", 61462)
                             sCommands = sCommands & StringDecoder.DecodeString("", 60737) & CStr(drwRepeat(StringDecoder.DecodeString("", 58741))) & StringDecoder.DecodeString("", 60849)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 61194) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 57811)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 60557) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 59993)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 63272) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 59138)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 61669) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 61606)))) & StringDecoder.DecodeString("", 61462)
-                            sCommands = sCommands & StringDecoder.DecodeString("", 57448) & AppSettings.SqlEscape(CStr(drwRepeat(StringDecoder.DecodeString("", 63266)))) & StringDecoder.DecodeString("", 62043)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 61194) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 57811)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 60557) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 59993)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 63272) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 59138)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 61669) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 61606)))) & StringDecoder.DecodeString("", 61462)
+                            sCommands = sCommands & StringDecoder.DecodeString("", 57448) & AppSettings.AddSingleQuotes(CStr(drwRepeat(StringDecoder.DecodeString("", 63266)))) & StringDecoder.DecodeString("", 62043)
                             sCommands = sCommands & StringDecoder.DecodeString("", 58927) & CStr(drwRepeat("AD_ID")) & ""
                             colExecuteCommands.Add(sCommands)
                         Next

@@ -98,7 +98,7 @@ Partial Public Class ProgressForm
                     End If
 
                     If IsNumeric(fields(6)) Then
-                        fields(6) = DateAdd(DateInterval.Minute, CInt(fields(6)), fields(5))
+                        fields(6) = DateAdd(DateInterval.Minute, CInt(fields(6)), CDate(fields(5)))
                         durationFound = True
                     End If
 
@@ -181,7 +181,7 @@ Partial Public Class ProgressForm
 
 
                     If UCase(fields(0)) = StringDecoder.DecodeString("", 60720) Then
-                        idMap.Add("" & AppSettings.EscapeText(Convert.ToString(fields(1))), nextId)
+                        idMap.Add("" & AppSettings.AddSingleQuotes(Convert.ToString(fields(1))), nextId)
 
                         links.Append(StringDecoder.DecodeString("", 62722) & nextId & StringDecoder.DecodeString("", 61738) & fields(1) & StringDecoder.DecodeString("", 63453))
 
@@ -204,7 +204,7 @@ Partial Public Class ProgressForm
 
                                 occurrenceMap.Add("" & nextId & StringDecoder.DecodeString("", 59467) & index, nextId + index)
 
-                                links.Append(StringDecoder.DecodeString("", 59030) & nextId + index & StringDecoder.DecodeString("", 61738) & nextId & StringDecoder.DecodeString("", 61738) & AppSettings.EscapeText(memberName) & StringDecoder.DecodeString("", 59790))
+                                links.Append(StringDecoder.DecodeString("", 59030) & nextId + index & StringDecoder.DecodeString("", 61738) & nextId & StringDecoder.DecodeString("", 61738) & AppSettings.AddSingleQuotes(memberName) & StringDecoder.DecodeString("", 59790))
 
                             End If
 

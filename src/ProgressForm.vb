@@ -78,7 +78,6 @@ Partial Public Class ProgressForm
         Me.ClientSize = New System.Drawing.Size(482, 50)
         Me.Controls.Add(Me.Progress)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
-        Me.Icon = CType(resources.GetObject(StringDecoder.DecodeString("倎䠐帒娔猖稘䨚", 60641)), System.Drawing.Icon)
         Me.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.MaximizeBox = False
         Me.MinimizeBox = False

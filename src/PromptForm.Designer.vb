@@ -82,7 +82,6 @@ Partial Class PromptForm
         'IconPictureBox
         '
         Me.IconPictureBox.BackColor = System.Drawing.Color.White
-        Me.IconPictureBox.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 59167)), System.Drawing.Image)
         Me.IconPictureBox.Location = New System.Drawing.Point(12, 12)
         Me.IconPictureBox.Name = StringDecoder.DecodeString("", 61134)
         Me.IconPictureBox.Size = New System.Drawing.Size(40, 40)
@@ -115,7 +114,6 @@ Partial Class PromptForm
         Me.Controls.Add(Me.NoButton)
         Me.Controls.Add(Me.MessageLabel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject(StringDecoder.DecodeString("", 60641)), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = StringDecoder.DecodeString("", 58814)

@@ -666,7 +666,6 @@ Partial Class RecurrenceForm
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.EndGroup)
         Me.Controls.Add(Me.PeriodSelector)
-        Me.Icon = CType(resources.GetObject(""), System.Drawing.Icon)
         Me.Name = ""
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = ""

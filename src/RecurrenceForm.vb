@@ -59,7 +59,7 @@ Partial Public Class RecurrenceForm
         Catch ex As Exception
             MsgBox("Save: " & Err.Description)
         End Try
-        Dim AuditRecord As New IniFile(AppSettings.ConfigPath2 & "")
+        Dim AuditRecord As New IniFile(AppSettings.AppDataDirectory & "")
         AuditRecord.WriteString("test9", "chkJoinSeries", CStr(CInt(AppSettings.BoolToShort(JoinSeriesCheck.Checked))))
         AuditRecord.WriteString("test9", "chkParentOne", CStr(CInt(AppSettings.BoolToShort(ParentOneCheck.Checked))))
         AuditRecord.WriteString("test9", "chkParentMany", CStr(CInt(AppSettings.BoolToShort(ParentManyCheck.Checked))))
@@ -228,7 +228,7 @@ Partial Public Class RecurrenceForm
             Do While (Offset < 5000) And ((EndByCountOption.Checked = True) And (Block < NumberOfItems) Or (EndByCountOption.Checked = False) And (DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, Offset + 1, SelectedDate), EndDatePicker.Value) >= 0))
                 Offset = Offset + 1
                 If FixedDateOption.Checked = True Then
-                    If Day(DateAdd(DateInterval.Day, Offset, SelectedDate)) = 1 Then
+                    If DateAndTime.Day(DateAdd(DateInterval.Day, Offset, SelectedDate)) = 1 Then
                         If MonthCounter = 0 Then
                             If IsNumeric(MonthsBox.Text) = True Then
                                 MonthCounter = Convert.ToInt32(MonthsBox.Text)
@@ -420,7 +420,7 @@ Partial Public Class RecurrenceForm
     End Sub
     Private Sub RecurrenceForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim F As New IniFile(AppSettings.ConfigPath2 & "")
+            Dim F As New IniFile(AppSettings.AppDataDirectory & "")
             Me.JoinSeriesCheck.Checked = CBool(F.ReadString("test9", "chkJoinSeries", "0"))
             Me.ParentOneCheck.Checked = CBool(F.ReadString("test9", "chkParentOne", ""))
             Me.ParentManyCheck.Checked = CBool(F.ReadString("test9", "chkParentMany", ""))

@@ -64,7 +64,7 @@ Partial Class ResourcePickerForm
         Me.GroupTree.Size = New System.Drawing.Size(232, 250)
         Me.GroupTree.TabIndex = 3
         'ResourceImages
-        Me.ResourceImages.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ResourceImages.Images.AddStrip(New System.Drawing.Bitmap(16 * 3, 16))
         Me.ResourceImages.TransparentColor = System.Drawing.Color.Transparent
         Me.ResourceImages.Images.SetKeyName(0, "")
         Me.ResourceImages.Images.SetKeyName(1, "")
@@ -114,7 +114,6 @@ Partial Class ResourcePickerForm
         Me.Controls.Add(Me.GroupTree)
         Me.Controls.Add(Me.StatusLabel)
         Me.Controls.Add(Me.OkButton)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(264, 400)
         Me.Name = "FilterResource"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

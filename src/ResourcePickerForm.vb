@@ -124,7 +124,7 @@ Public Class ResourcePickerForm
 
     Private Sub ResourcePickerForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim myIni As New IniFile(AppSettings.ConfigPath2 & "")
+        Dim myIni As New IniFile(AppSettings.AppDataDirectory & "")
 
         Dim strX As String = myIni.ReadString("0", "Screen Size", "")
 
@@ -170,7 +170,7 @@ Public Class ResourcePickerForm
     End Sub
 
     Private Sub ResourcePickerForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim myIni As New IniFile(AppSettings.ConfigPath2 & "")
+        Dim myIni As New IniFile(AppSettings.AppDataDirectory & "")
         myIni.WriteString("0", "Screen Size", System.Convert.ToString(CInt(WindowState)))
         myIni.WriteString("0", "Window Width", System.Convert.ToString(Me.Width))
         myIni.WriteString("0", "Window Height", System.Convert.ToString(Me.Height))
@@ -355,13 +355,13 @@ Public Class ResourcePickerForm
         Try
             strStart = ""
 
-            If Len(AppSettings.FilterText) > 2 Then
-                If AppSettings.FilterText.Substring(0, 1) = "\" Then
+            If Len(AppSettings.ExtraFilter) > 2 Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = "\" Then
                     strStart = ""
-                ElseIf AppSettings.FilterText.Substring(0, 1) = "/" Then
-                    strStart = "" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & ""
+                ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "/" Then
+                    strStart = "" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & ""
                 Else
-                    strStart = "" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & ""
+                    strStart = "" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ""
                 End If
             End If
 
@@ -579,22 +579,22 @@ Public Class ResourcePickerForm
                     SearchBox.Text = AppSettings.FormatText("", "Search...", "", "", "")
                 Else
                     strChildText = "" & strChildText.Replace("'", "''") & ""
-                    strChildText = strChildText & "" & AppSettings.BuildFilterClause(Nothing, Nothing, mstrSelectedResourceNodes, False) & ""
+                    strChildText = strChildText & "" & AppSettings.JoinColumnValues(Nothing, Nothing, mstrSelectedResourceNodes, False) & ""
                 End If
 
                 strWhereGroup = ""
 
-                If Len(AppSettings.FilterText) > 2 Then
-                    If AppSettings.FilterText.Substring(0, 1) = "\" Then
+                If Len(AppSettings.ExtraFilter) > 2 Then
+                    If AppSettings.ExtraFilter.Substring(0, 1) = "\" Then
                         strWhereGroup = ""
-                    ElseIf AppSettings.FilterText.Substring(0, 1) = "/" Then
-                        strWhereGroup = "" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & ""
+                    ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "/" Then
+                        strWhereGroup = "" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & ""
                     Else
-                        strWhereGroup = "" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & ""
+                        strWhereGroup = "" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ""
                     End If
                 End If
 
-                strSQL = "" & CStr(AppSettings.RecordLimit) & "" & objNode.Name & strChildText & strWhereGroup & mstrCriteria & ""
+                strSQL = "" & CStr(AppSettings.RetryCount) & "" & objNode.Name & strChildText & strWhereGroup & mstrCriteria & ""
                 rsRes = modSQL.SQL_Read_DataSet(strSQL, Nothing, False, False, False, False)
 
                 AddSubNodes(CLng(objNode.Name), objNode)
@@ -603,7 +603,7 @@ Public Class ResourcePickerForm
                     Exit Sub
                 End If
 
-                strSQL = "" & AppSettings.BuildFilterClause(rsRes.Tables(0).Select(), "", "", False) & ""
+                strSQL = "" & AppSettings.JoinColumnValues(rsRes.Tables(0).Select(), "", "", False) & ""
                 rsChildren = modSQL.SQL_Read_DataSet(strSQL, Nothing, False, False, False, False)
 
                 qRes1 = rsRes.Tables(0).Select()
@@ -612,7 +612,7 @@ Public Class ResourcePickerForm
 
                     For Each thisData In qRes1
 
-                        objTemp = objNode.Nodes.Add(System.Convert.ToString(thisData.Item("")), AppSettings.DefaultLanguage(System.Convert.ToString(thisData.Item(""))))
+                        objTemp = objNode.Nodes.Add(System.Convert.ToString(thisData.Item("")), AppSettings.CleanValue(System.Convert.ToString(thisData.Item(""))))
                         objTemp.ImageIndex = 1
                         objTemp.SelectedImageIndex = 1
 
@@ -633,8 +633,8 @@ Public Class ResourcePickerForm
 
                     Next
 
-                    If qRes1.GetUpperBound(0) >= AppSettings.RecordLimit - 1 Then
-                        objNode.Nodes.Add("0", "" & CStr(AppSettings.RecordLimit) & "")
+                    If qRes1.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                        objNode.Nodes.Add("0", "" & CStr(AppSettings.RetryCount) & "")
                     End If
 
                 End If

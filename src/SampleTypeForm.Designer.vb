@@ -82,7 +82,6 @@ Partial Class SampleTypeForm
         Me.Controls.Add(Me.PromptLabel)
         Me.Controls.Add(Me.OkButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmSample"

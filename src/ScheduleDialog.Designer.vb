@@ -100,7 +100,6 @@ Partial Class ScheduleDialog
         Me.Controls.Add(Me._txtTimeEnd)
         Me.Controls.Add(Me._txtTimeStart)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject(Global.JallaTo.strings.mvar_598), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = Global.JallaTo.strings.mvar_913

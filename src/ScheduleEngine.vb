@@ -5,7 +5,7 @@ Public Class ScheduleEngine
     Private _slotStarts As New ArrayList
     Private _slotEnds As New ArrayList
     Private _loadedScheduleId As String
-    Private _costScheduleId As Integer = CInt(AppSettings.Setting(StringDecoder.DecodeString("", 63363)))
+    Private _costScheduleId As Integer = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 63363)))
     Private _scheduleData As DataSet
 
 
@@ -590,7 +590,7 @@ part_three:
         '******************************************
         Try
             Me._specialDays.Clear()
-            If AppSettings.Setting(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 62386)) = StringDecoder.DecodeString("", 61084) Then
                 Dim specialDays As DataRow()
                 specialDays = JallaTo.modSQL.Global_DataTable_SpecialDays.Select()
 
@@ -622,7 +622,7 @@ part_three:
                 Dim remainingIds As String
                 results = Nothing
                 remainingIds = scheduleId
-                If AppSettings.Setting(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084) Then
 
                     '== A ==
                     ' Get a list of the schedules & times for the selected schedules
@@ -685,7 +685,7 @@ part_three:
 
                 Dim scheduleCount As Integer = results.Tables(0).Rows.Count
                 If scheduleCount > 0 Then
-                    If AppSettings.Setting(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084) Then
+                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) = StringDecoder.DecodeString("", 61084) Then
 
                         'specific times for each schedule
                         Dim timesSql As String = StringDecoder.DecodeString("", 61109) & Me._costScheduleId & StringDecoder.DecodeString("", 61491) & typeFilter & StringDecoder.DecodeString("", 63487)

@@ -162,7 +162,6 @@ Partial Class ScheduleEntryForm
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.SaveButton2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "Cal_Holidays_Frm"

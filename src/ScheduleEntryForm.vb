@@ -15,7 +15,7 @@ Public Class ScheduleEntryForm
     Private Sub ScheduleEntryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim vResult As System.Windows.Forms.DialogResult
         If SaveButton2.Enabled = True Then
-            If AppSettings.ReadSetting("Miscellaneous", StringDecoder.DecodeString("", 63680)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.IniValue("Miscellaneous", StringDecoder.DecodeString("", 63680)) = StringDecoder.DecodeString("", 61084) Then
                 vResult = Windows.Forms.DialogResult.Yes
             Else
                 vResult = MessageBox.Show("Save Holiday?", "", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -75,7 +75,7 @@ Public Class ScheduleEntryForm
                     strString = "INSERT INTO HOLIDAYS VALUES ("
                     strString = strString & "" & lValue & ", "
                     strString = strString & "'" & DatePicker.Value.ToString("yyyy-M-d") & "', "
-                    strString = strString & "'" & AppSettings.FixMyData(NotesTextBox2.Text) & "', "
+                    strString = strString & "'" & AppSettings.AddSingleQuotes(NotesTextBox2.Text) & "', "
                     strString = strString & "" & AppSettings.BoolToShort(YearlyCheckBox.Checked)
                     strString = strString & ")"
 
@@ -88,7 +88,7 @@ Public Class ScheduleEntryForm
             Else
                 strString = "UPDATE HOLIDAYS SET "
                 strString = strString & "HOLIDAYDATE='" & DatePicker.Value.ToString("yyyy-M-d") & "', "
-                strString = strString & "HOLIDAYNOTES='" & AppSettings.FixMyData(NotesTextBox2.Text) & "', "
+                strString = strString & "HOLIDAYNOTES='" & AppSettings.AddSingleQuotes(NotesTextBox2.Text) & "', "
                 strString = strString & "ISYEARLY=" & (AppSettings.BoolToShort(YearlyCheckBox.Checked)) & ""
                 strString = strString & " WHERE HOLIDAYID=" & mlHolidayID & ""
 

@@ -102,19 +102,19 @@ Public Class ScheduleExportForm
 
             Dim iCount_time As Integer = 1
             Dim iStart_time As Integer = 0
-            Dim StartIndex As Integer = Reporting.MainForm.AppContext.ScheduleTabs.SelectedIndex
+            Dim StartIndex As Integer = Reporting.MainForm.AppContext.MainTabs.SelectedIndex
             If ImageFormat Then
-                iCount_time = Reporting.MainForm.AppContext.ScheduleTabs.Controls.Count
+                iCount_time = Reporting.MainForm.AppContext.MainTabs.Controls.Count
             Else
-                iStart_time = Reporting.MainForm.AppContext.ScheduleTabs.SelectedIndex
+                iStart_time = Reporting.MainForm.AppContext.MainTabs.SelectedIndex
                 iCount_time = iStart_time + 1
             End If
 
             Dim oldCursor As Cursor = Cursor.Current
             For i As Integer = iStart_time To iCount_time - 1
-                If Reporting.MainForm.AppContext.ScheduleTabs.SelectedIndex <> i Then
-                    Reporting.MainForm.AppContext.ScheduleTabs.SelectedIndex = i
-                    Reporting.MainForm.AppContext.LoadSelectedSchedule()
+                If Reporting.MainForm.AppContext.MainTabs.SelectedIndex <> i Then
+                    Reporting.MainForm.AppContext.MainTabs.SelectedIndex = i
+                    Reporting.MainForm.AppContext.UpdateTabSelection()
                 End If
 
                 Me.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 62725), StringDecoder.DecodeString("", 63387), "", "", "") & StringDecoder.DecodeString("", 61491) & AppSettings.ConfigValues(0) & StringDecoder.DecodeString("", 61285)
@@ -221,8 +221,8 @@ Public Class ScheduleExportForm
 
             If ImageFormat Then
                 AppSettings.DefaultLanguage = ""
-                Reporting.MainForm.AppContext.ScheduleTabs.SelectedIndex = StartIndex
-                Reporting.MainForm.AppContext.LoadSelectedSchedule()
+                Reporting.MainForm.AppContext.MainTabs.SelectedIndex = StartIndex
+                Reporting.MainForm.AppContext.UpdateTabSelection()
             End If
 
             FrmJallaTo.IsBusy = False
@@ -478,7 +478,7 @@ Public Class ScheduleExportForm
             If Not (PageIndex = Int(PageIndex)) And PageIndex > Int(PageIndex) Then PageIndex = Int(PageIndex) + 1
             Dim TotalPages As Long = Convert.ToInt64(PageIndex)
 
-            FrmJallaTo.SetVisibleRange(AppSettings.FromDayNumber(FrmJallaTo.ScheduleControl.DateStart), AppSettings.FromDayNumber(FrmJallaTo.ScheduleControl.DateStart + ExportToFolder_Filenames_Width - 1), False, False, True)
+            FrmJallaTo.SetupCalendarView(AppSettings.DateFromNumber(FrmJallaTo.ScheduleControl.DateStart), AppSettings.DateFromNumber(FrmJallaTo.ScheduleControl.DateStart + ExportToFolder_Filenames_Width - 1), False, False, True)
             If ExportToFile_NoOfDays < FrmJallaTo.ScheduleControl.ListWidth + 100 Then ExportToFile_NoOfDays = FrmJallaTo.ScheduleControl.ListWidth + 100
             FrmJallaTo.ScheduleControl.TimeDistance = CShort((ExportToFile_NoOfDays - 40 - FrmJallaTo.ScheduleControl.ListWidth) / ExportToFolder_Filenames_Width)
             If FrmJallaTo.ScheduleControl.TimeType = CType(0, CTSCHEDULELib.enumTimeType) Then FrmJallaTo.ScheduleControl.TimeDistance = CShort(FrmJallaTo.ScheduleControl.TimeDistance / 24.0#)
@@ -501,9 +501,9 @@ Public Class ScheduleExportForm
             oBriefoINIFile.Close()
             TempFile = Nothing
 
-            Dim sSQL As String = StringDecoder.DecodeString("", 61999) & AppSettings.FromDayNumber(AppSettings.ToDayNumber(Date.Today) + ExportToFile_Day_Count + ExportToFolder_Filenames_Width + EndDate_Range).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 62254) & AppSettings.FromDayNumber(AppSettings.ToDayNumber(Date.Today) + ExportToFile_Day_Count).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
+            Dim sSQL As String = StringDecoder.DecodeString("", 61999) & AppSettings.DateFromNumber(AppSettings.ToDayNumber(Date.Today) + ExportToFile_Day_Count + ExportToFolder_Filenames_Width + EndDate_Range).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 62254) & AppSettings.DateFromNumber(AppSettings.ToDayNumber(Date.Today) + ExportToFile_Day_Count).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
             If Not Convert.ToInt32(StartDate_Offset) = 7 Then
-                sSQL = StringDecoder.DecodeString("", 61999) & AppSettings.FromDayNumber(AppSettings.ToDayNumber(Date.Today) + 7 + ExportToFile_Day_Count + ExportToFolder_Filenames_Width + EndDate_Range).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 62254) & AppSettings.FromDayNumber(AppSettings.ToDayNumber(Date.Today) - 7 + ExportToFile_Day_Count).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
+                sSQL = StringDecoder.DecodeString("", 61999) & AppSettings.DateFromNumber(AppSettings.ToDayNumber(Date.Today) + 7 + ExportToFile_Day_Count + ExportToFolder_Filenames_Width + EndDate_Range).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 62254) & AppSettings.DateFromNumber(AppSettings.ToDayNumber(Date.Today) - 7 + ExportToFile_Day_Count).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
             End If
 
             sSQL = sSQL & JallaTo.modSQL.Filter_Event_SQL
@@ -546,10 +546,10 @@ Public Class ScheduleExportForm
 
                 Dim OffsetDay As Integer = 0
                 If Not Convert.ToInt32(StartDate_Offset) = 7 Then
-                    If Convert.ToInt32(Weekday(AppSettings.FromDayNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset) <= 0 Then
-                        OffsetDay = 7 + Convert.ToInt32(Weekday(AppSettings.FromDayNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset)
+                    If Convert.ToInt32(Weekday(AppSettings.DateFromNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset) <= 0 Then
+                        OffsetDay = 7 + Convert.ToInt32(Weekday(AppSettings.DateFromNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset)
                     Else
-                        OffsetDay = Convert.ToInt32(Weekday(AppSettings.FromDayNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset)
+                        OffsetDay = Convert.ToInt32(Weekday(AppSettings.DateFromNumber(FrmJallaTo.ScheduleControl.DateStart), FirstDayOfWeek.Monday) - StartDate_Offset)
                     End If
                 End If
                 FrmJallaTo.ScheduleControl.DateStart = FrmJallaTo.ScheduleControl.DateStart - OffsetDay

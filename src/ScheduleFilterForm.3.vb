@@ -4,7 +4,7 @@ Imports JallaTo.modSQL
 Partial Public Class ScheduleFilterForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim INI As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("sa4h1h3a5", 62059))
         Dim params As String
@@ -41,8 +41,8 @@ Partial Public Class ScheduleFilterForm
         NameTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("os3pw4m6k1", 62800), StringDecoder.DecodeString("", 58822), "", "", "")
         FilterTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("os3pw4m6k1", 62800), StringDecoder.DecodeString("", 58822), "", "", "")
 
-        If Len(Filter_Resource_SQL) > 0 Then _currentFilterKey = AppSettings.IniSetting(StringDecoder.DecodeString("ok2od1", 57544), StringDecoder.DecodeString("otf0ez7", 60074))
-        If Len(Filter_Event_SQL) > 0 Then _currentFilterTitle = AppSettings.IniSetting(StringDecoder.DecodeString("ok2od1", 57544), StringDecoder.DecodeString("hrolyq", 59790))
+        If Len(Filter_Resource_SQL) > 0 Then _currentFilterKey = AppSettings.IniValue(StringDecoder.DecodeString("ok2od1", 57544), StringDecoder.DecodeString("otf0ez7", 60074))
+        If Len(Filter_Event_SQL) > 0 Then _currentFilterTitle = AppSettings.IniValue(StringDecoder.DecodeString("ok2od1", 57544), StringDecoder.DecodeString("hrolyq", 59790))
 
         PopulateTrees()
 
@@ -104,7 +104,7 @@ Partial Public Class ScheduleFilterForm
                 drow = drow_arry(scf)
 
                 If CBool(drow(StringDecoder.DecodeString("jvk4b5x1n10H", 58589))) = False Then
-                    TV_z = ResourceTree.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), AppSettings.Localize(Convert.ToString(drow(StringDecoder.DecodeString("jvk4b5x1n10i2", 61316)))))
+                    TV_z = ResourceTree.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), AppSettings.CleanValue(Convert.ToString(drow(StringDecoder.DecodeString("jvk4b5x1n10i2", 61316)))))
                     TV_z.ImageIndex = 0
                     TV_z.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), StringDecoder.DecodeString("v2x5b4", 58403))
                     If FilterResourceList.Contains(TV_z.Name) Then
@@ -121,7 +121,7 @@ Partial Public Class ScheduleFilterForm
 
                 End If
                 If CBool(drow(StringDecoder.DecodeString("jvk4b5x1n10k6", 58318))) = False Then
-                    TV_z = EventTree.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), AppSettings.Localize(Convert.ToString(drow(StringDecoder.DecodeString("jvk4b5x1n10i2", 61316)))))
+                    TV_z = EventTree.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), AppSettings.CleanValue(Convert.ToString(drow(StringDecoder.DecodeString("jvk4b5x1n10i2", 61316)))))
                     TV_z.ImageIndex = 0
                     TV_z.Nodes.Add(Convert.ToString(drow(StringDecoder.DecodeString("k1j6e1", 58281))), StringDecoder.DecodeString("v2x5b4", 58403))
                     If FilterEventList.Contains(TV_z.Name) Then
@@ -205,7 +205,7 @@ Partial Public Class ScheduleFilterForm
         BuildFilterSql()
     End Sub
 
-    Private Sub OnFormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearFilterButton.Click
+    Private Sub OnFormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton2.Click
 
         FilterResourceList.Clear()
         FilterEventList.Clear()
@@ -220,7 +220,7 @@ Partial Public Class ScheduleFilterForm
     End Sub
 
 #Region "Filter Events w DB"
-    Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseFileButton.Click
+    Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton3.Click
         BrowseForFile()
     End Sub
 
@@ -232,8 +232,8 @@ Partial Public Class ScheduleFilterForm
 
         If Using_SQL_Server Then FileChooser.InitialDirectory = AppSettings.AppDataDirectory
 
-        If AppSettings.UserSetting(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084) Then
-            If AppSettings.UserSetting(StringDecoder.DecodeString("", 61520)) <> "" Then FileChooser.InitialDirectory = AppSettings.UserSetting(StringDecoder.DecodeString("", 61520))
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 61520)) <> "" Then FileChooser.InitialDirectory = AppSettings.SettingValue(StringDecoder.DecodeString("", 61520))
         End If
 
         FileChooser.Title = StringDecoder.DecodeString("", 58524)

@@ -98,8 +98,8 @@ Partial Public Class ScheduleFilterForm
         SaveDialog.FileName = AppSettings.ConfigValues(0) & StringDecoder.DecodeString("", 61940)
 
         SaveDialog.InitialDirectory = IO.Path.GetDirectoryName(AppSettings.ConfigValues(1))
-        If modSQL.Using_SQL_Server = True Then SaveDialog.InitialDirectory = AppSettings.ConfigPath2
-        If AppSettings.Setting(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084) AndAlso AppSettings.Setting(StringDecoder.DecodeString("", 61520)) <> "" THEN SaveDialog.InitialDirectory = AppSettings.Setting(StringDecoder.DecodeString("", 61520))
+        If modSQL.Using_SQL_Server = True Then SaveDialog.InitialDirectory = AppSettings.AppDataDirectory
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 57716)) = StringDecoder.DecodeString("", 61084) AndAlso AppSettings.SettingValue(StringDecoder.DecodeString("", 61520)) <> "" THEN SaveDialog.InitialDirectory = AppSettings.SettingValue(StringDecoder.DecodeString("", 61520))
 
         SaveDialog.Title = StringDecoder.DecodeString("", 58571)
         SaveDialog.Filter = StringDecoder.DecodeString("", 59636)
@@ -150,11 +150,11 @@ Partial Public Class ScheduleFilterForm
 
     End Sub
 
-    Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveAsMenuItem.Click
+    Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton2.Click
         Call Me.ShowSaveDialog()
     End Sub
 
-    Private Sub OnFilterCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyFilterMenuItem.Click
+    Private Sub OnFilterCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         If modSQL.FilterResourceList.Contains(StringDecoder.DecodeString("", 60743)) = False Then Call modSQL.FilterResourceList.Add(StringDecoder.DecodeString("", 60743))
         If modSQL.FilterEventList.Contains(StringDecoder.DecodeString("", 60743)) = False Then Call modSQL.FilterEventList.Add(StringDecoder.DecodeString("", 60743))
 
@@ -177,7 +177,7 @@ Partial Public Class ScheduleFilterForm
 
 
         If _isDirty = False THEN
-            If Len(AppSettings.DataFilePath) = 0 Then Call Me.SaveFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True)
+            If Len(AppSettings.DataFilePath) = 0 Then Call Me.SaveFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 57481) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694), True)
 
         End If
 

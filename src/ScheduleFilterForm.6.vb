@@ -76,16 +76,16 @@ Partial Public Class ScheduleFilterForm
 
         strSort = ""
         'sort command None, A-Z, Created, Z-A, -Created
-        If Len(AppSettings.FilterText) > 2 Then
-            If AppSettings.FilterText.Substring(0, 1) = "N" Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "N" Then
                 'none
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "-" Then
-                strSort = StringDecoder.DecodeString("", 60665) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & StringDecoder.DecodeString("", 59505)
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "-" Then
+                strSort = StringDecoder.DecodeString("", 60665) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & StringDecoder.DecodeString("", 59505)
             Else
-                strSort = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505)
+                strSort = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505)
             End If
         End If
-        SelectCommand = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 63064) & resourceNode.Name & FilterResources & strSort & StringDecoder.DecodeString("", 63556)
+        SelectCommand = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 63064) & resourceNode.Name & FilterResources & strSort & StringDecoder.DecodeString("", 63556)
 
 
         FromSQLDataSet = Nothing
@@ -108,7 +108,7 @@ Partial Public Class ScheduleFilterForm
             For Each CalendarDataRow In CalendarDataRows
                 'add the resources in a group to the node
 
-                NewCalendarNode = resourceNode.Nodes.Add(Convert.ToString(CalendarDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.FormatResourceName(Convert.ToString(CalendarDataRow(StringDecoder.DecodeString("", 61316)))))
+                NewCalendarNode = resourceNode.Nodes.Add(Convert.ToString(CalendarDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(CalendarDataRow(StringDecoder.DecodeString("", 61316)))))
                 NewCalendarNode.ImageIndex = 1
                 NewCalendarNode.SelectedImageIndex = 1
 
@@ -131,8 +131,8 @@ Partial Public Class ScheduleFilterForm
                 End If
             Next CalendarDataRow
             'Add the next row resource
-            If CalendarDataRows.GetUpperBound(0) >= AppSettings.RecordLimit - 1 Then
-                NewNode = resourceNode.Nodes.Add("", StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 59505))
+            If CalendarDataRows.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                NewNode = resourceNode.Nodes.Add("", StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59505))
                 NewNode.ImageIndex = 1
                 NewNode.SelectedImageIndex = 1
             End If
@@ -155,7 +155,7 @@ Partial Public Class ScheduleFilterForm
         'Find any subresources of the current resource.
         ResourcesDataRows = modSQL.Global_DataTable_Groups.Select("GROUPID=" & Convert.ToString(CurrentResource), StringDecoder.DecodeString("", 62085))
         For Each ResourcesDataRow In ResourcesDataRows
-            NewChildResourceNode = Current_Parent.Nodes.Add(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.FormatResourceName(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 61316)))))
+            NewChildResourceNode = Current_Parent.Nodes.Add(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 61316)))))
             NewChildResourceNode.ImageIndex = 0
             NewChildResourceNode.SelectedImageIndex = 0
             'add a dummy node in the group so it can be expanded.
@@ -178,7 +178,7 @@ Partial Public Class ScheduleFilterForm
         'Find any subresources of the current resource.
         ResourcesDataRows = modSQL.Global_DataTable_Groups.Select("GROUPID=" & Convert.ToString(CurrentResource), StringDecoder.DecodeString("", 62085))
         For Each ResourcesDataRow In ResourcesDataRows
-            NewChildResourceNode = Current_Parent.Nodes.Add(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.FormatResourceName(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 61316)))))
+            NewChildResourceNode = Current_Parent.Nodes.Add(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(ResourcesDataRow(StringDecoder.DecodeString("", 61316)))))
             NewChildResourceNode.ImageIndex = 0
             NewChildResourceNode.SelectedImageIndex = 0
             'add a dummy node in the group so it can be expanded.

@@ -66,20 +66,20 @@ Partial Public Class ScheduleFilterForm
                 Me.FilterTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 62800), StringDecoder.DecodeString("", 58822), "", "", "")
             Else
                 searchText = StringDecoder.DecodeString("", 59799) & searchText.Replace(StringDecoder.DecodeString("", 60391), StringDecoder.DecodeString("", 59942)) & StringDecoder.DecodeString("", 62058)
-                searchText = searchText & StringDecoder.DecodeString("", 60234) & AppSettings.BuildFilterClause(Nothing, Nothing, Me._currentFilterTitle, False) & StringDecoder.DecodeString("", 63238)
+                searchText = searchText & StringDecoder.DecodeString("", 60234) & AppSettings.JoinColumnValues(Nothing, Nothing, Me._currentFilterTitle, False) & StringDecoder.DecodeString("", 63238)
             End If
 
-            If Len(AppSettings.FilterText) > 2 Then
-                If AppSettings.FilterText.Substring(0, 1) = StringDecoder.DecodeString("", 61530) Then
+            If Len(AppSettings.ExtraFilter) > 2 Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = StringDecoder.DecodeString("", 61530) Then
                     'do nothing
-                ElseIf AppSettings.FilterText.Substring(0, 1) = StringDecoder.DecodeString("", 59082) Then
-                    eventFilter = StringDecoder.DecodeString("", 60665) & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & StringDecoder.DecodeString("", 59505)
+                ElseIf AppSettings.ExtraFilter.Substring(0, 1) = StringDecoder.DecodeString("", 59082) Then
+                    eventFilter = StringDecoder.DecodeString("", 60665) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & StringDecoder.DecodeString("", 59505)
                 Else
-                    eventFilter = StringDecoder.DecodeString("", 62239) & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505)
+                    eventFilter = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505)
                 End If
             End If
 
-            query = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 63064) & node.Name & searchText & eventFilter & StringDecoder.DecodeString("", 63556)
+            query = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 63064) & node.Name & searchText & eventFilter & StringDecoder.DecodeString("", 63556)
             Dim eventsSetRef As DataSet = Nothing
             Dim eventsSet As DataSet = modSQL.SQL_Read_DataSet(query, eventsSetRef, True, False, False, False)
             If eventsSet.Tables.Count = 0 Then
@@ -90,7 +90,7 @@ Partial Public Class ScheduleFilterForm
 
             Me.AddGroupTreeNodes(CLng(node.Name), node)
 
-            query = StringDecoder.DecodeString("", 60244) & AppSettings.BuildFilterClause(eventsSet.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) & StringDecoder.DecodeString("", 59505)
+            query = StringDecoder.DecodeString("", 60244) & AppSettings.JoinColumnValues(eventsSet.Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False) & StringDecoder.DecodeString("", 59505)
 
             Dim relationsSetRef As DataSet = Nothing
             Dim relationsSet As DataSet = modSQL.SQL_Read_DataSet(query, relationsSetRef, False, False, False, False)
@@ -99,7 +99,7 @@ Partial Public Class ScheduleFilterForm
             If rows.GetUpperBound(0) >= 0 Then
                 For Each row As DataRow In rows
                     childNode = node.Nodes.Add(Convert.ToString(row(StringDecoder.DecodeString("", 58281))), _
-                                        AppSettings.UnescapeText(Convert.ToString(row(StringDecoder.DecodeString("", 61316)))))
+                                        AppSettings.CleanValue(Convert.ToString(row(StringDecoder.DecodeString("", 61316)))))
                     childNode.ImageIndex = 1
                     childNode.SelectedImageIndex = 0
                     If modSQL.FilterEventList.Contains(childNode.Name) Then
@@ -120,8 +120,8 @@ Partial Public Class ScheduleFilterForm
                 Next
 
                 'see if we have more
-                If rows.GetUpperBound(0) >= AppSettings.RecordLimit - 1 Then
-                    Dim moreNode As TreeNode = node.Nodes.Add(StringDecoder.DecodeString("", 60944), StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 59505))
+                If rows.GetUpperBound(0) >= AppSettings.RetryCount - 1 Then
+                    Dim moreNode As TreeNode = node.Nodes.Add(StringDecoder.DecodeString("", 60944), StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59505))
                     moreNode.ImageIndex = 1
                     moreNode.SelectedImageIndex = 1
                 End If

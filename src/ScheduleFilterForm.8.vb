@@ -3,7 +3,7 @@ Imports JallaTo
 Partial Public Class ScheduleFilterForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub RefreshTrees(ByVal sender As Object, ByVal e As System.EventArgs) Handles ft.Click
+    Private Sub RefreshTrees(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         ReloadTrees()
     End Sub
 
@@ -47,7 +47,7 @@ Partial Public Class ScheduleFilterForm
             '************************
 
             search = StringDecoder.DecodeString("", 58743)
-            search &= AppSettings.BuildFilterClause(Nothing, Nothing, Filter_Event_SQL, False)
+            search &= AppSettings.JoinColumnValues(Nothing, Nothing, Filter_Event_SQL, False)
             search &= ";"
 
             Ds_Event = SQL_Read_DataSet(search, Nothing, False, False, False, False)
@@ -63,9 +63,9 @@ Partial Public Class ScheduleFilterForm
                 Ds_Wrk.Merge(Ds_Event)
             End If
 
-            search = "SELECT E.* FROM " & CStr(AppSettings.RecordLimit)
+            search = "SELECT E.* FROM " & CStr(AppSettings.RetryCount)
             search &= StringDecoder.DecodeString("", 57528)
-            search &= AppSettings.BuildFilterClause(Nothing, Nothing, Filter_Event_SQL, False)
+            search &= AppSettings.JoinColumnValues(Nothing, Nothing, Filter_Event_SQL, False)
             search &= " Order By E.Group;"
 
             Ds_Event = SQL_Read_DataSet(search, Nothing, False, False, False, False)
@@ -80,7 +80,7 @@ Partial Public Class ScheduleFilterForm
 
                     Rt = Dr_List(Counter)
 
-                    nodeX_Event = nodeX_Group.Nodes.Add(CStr(Rt("Code")), AppSettings.DefaultLanguage(CStr(Rt("G_Name"))))
+                    nodeX_Event = nodeX_Group.Nodes.Add(CStr(Rt("Code")), AppSettings.CleanValue(CStr(Rt("G_Name"))))
                     With nodeX_Event
                         .ImageIndex = 1
                         .SelectedImageIndex = 1
@@ -139,7 +139,7 @@ Partial Public Class ScheduleFilterForm
 
                 Rt = Dr_List(Counter)
 
-                nodeX_Group = nodeX_Groups.Nodes.Add(CStr(Rt("Code")), AppSettings.DefaultLanguage(CStr(Rt("G_Name"))))
+                nodeX_Group = nodeX_Groups.Nodes.Add(CStr(Rt("Code")), AppSettings.CleanValue(CStr(Rt("G_Name"))))
                 With nodeX_Group
                     .ImageIndex = 1
                     .SelectedImageIndex = 1
@@ -297,7 +297,7 @@ Partial Public Class ScheduleFilterForm
         ClearFilterMenuItem.Checked = Not ClearFilterMenuItem.Checked
     End Sub
 
-    Private Sub ClearEventFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles gf.Click
+    Private Sub ClearEventFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteItem.Click
 
         AppSettings.DataFilePath = ""
 
@@ -316,7 +316,7 @@ Partial Public Class ScheduleFilterForm
 
     End Sub
 
-    Private Sub ChooseEventFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles qr.Click
+    Private Sub ChooseEventFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseMenuItem.Click
 
         AppSettings.DataFilePath = ""
 
@@ -345,7 +345,7 @@ Partial Public Class ScheduleFilterForm
 
     End Sub
 
-    Private Sub ClearResourceFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles qs.Click
+    Private Sub ClearResourceFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyItem.Click
 
         AppSettings.DataFilePath = ""
 
@@ -364,7 +364,7 @@ Partial Public Class ScheduleFilterForm
 
     End Sub
 
-    Private Sub ChooseResourceFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles qt.Click
+    Private Sub ChooseResourceFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
 
         AppSettings.DataFilePath = ""
 

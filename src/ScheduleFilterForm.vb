@@ -1,7 +1,7 @@
 Partial Public Class ScheduleFilterForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub SaveLayoutOnClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub SaveLayoutOnClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If DialogResult = Windows.Forms.DialogResult.Cancel Then
             If Len(JallaTo.modSQL.Filter_Event_SQL) > 0 Or Len(JallaTo.modSQL.Filter_Resource_SQL) > 0 Then
                 MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57793), StringDecoder.DecodeString("", 63387), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -15,14 +15,14 @@ Partial Public Class ScheduleFilterForm
             JallaTo.modSQL.FilterEventList.Clear()
             AppSettings.DataFilePath = ""
 
-            If IO.File.Exists(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694)) = True Then
-                IO.File.Delete(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694))
+            If IO.File.Exists(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694)) = True Then
+                IO.File.Delete(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60375) & AppSettings.ConfigValues(14) & StringDecoder.DecodeString("", 59694))
             End If
         End If
 
         BuildFilterSql()
 
-        Dim WLayout As New IniFile(AppSettings.ConfigPath2 & StringDecoder.DecodeString("", 62059))
+        Dim WLayout As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
 
         WLayout.WriteString(StringDecoder.DecodeString("", 57640), StringDecoder.DecodeString("", 58358), Convert.ToString(CInt(Me.WindowState)))
         WLayout.WriteString(StringDecoder.DecodeString("", 57640), StringDecoder.DecodeString("", 61194), Convert.ToString(Me.Width))

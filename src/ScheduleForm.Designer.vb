@@ -29,7 +29,6 @@ Partial Class ScheduleForm
         '
         'StatusIcon
         '
-        Me.StatusIcon.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
         Me.StatusIcon.Location = New System.Drawing.Point(7, 9)
         Me.StatusIcon.Name = "PictureBox1"
         Me.StatusIcon.Size = New System.Drawing.Size(20, 19)

@@ -3,8 +3,8 @@ Imports Microsoft.Office.Interop
 
 Public Class ScheduleForm
     Private cAbortMonitor As Boolean = False
-    Private cNoMeetingsText As String = IO.File.ReadAllText(AppSettings.ConfigPath2 & "\JallaTo Reference files\MonitorNoMeetings.txt")
-    Private cFileMonitor As String = AppSettings.IniSetting("JallaTo", "Filename")
+    Private cNoMeetingsText As String = IO.File.ReadAllText(AppSettings.AppDataDirectory & "\JallaTo Reference files\MonitorNoMeetings.txt")
+    Private cFileMonitor As String = AppSettings.IniValue("JallaTo", "Filename")
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
@@ -251,7 +251,7 @@ Public Class ScheduleForm
                             strEmail = strEmail & "Body" & ": " & objMail.Body & vbCrLf
                             strEmail = strEmail & vbCrLf
 
-                            IO.File.WriteAllText(AppSettings.OutputDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
+                            IO.File.WriteAllText(AppSettings.AppDataDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
                         Else
                             MarkEmailJallaTo(objMail, strFirstName)
 
@@ -271,7 +271,7 @@ Public Class ScheduleForm
                             strEmail = strEmail & "Subject" & ": " & objMail.Subject & vbCrLf
                             strEmail = strEmail & "Body" & ": " & objMail.Body & vbCrLf
 
-                            IO.File.WriteAllText(AppSettings.OutputDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
+                            IO.File.WriteAllText(AppSettings.AppDataDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
                         Else
                             MarkApptJallaTo(objMail, strFirstName)
 
@@ -294,7 +294,7 @@ Public Class ScheduleForm
                             strEmail = strEmail & "Subject" & ": " & objMail.Subject & vbCrLf
                             strEmail = strEmail & "Body" & ": " & objMail.Body & vbCrLf
 
-                            IO.File.WriteAllText(AppSettings.OutputDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
+                            IO.File.WriteAllText(AppSettings.AppDataDirectory & "\Blocked" & strFirstName & ".txt", strEmail)
                         Else
                             MarkMeetingJallaTo(objMail, strFirstName)
 
@@ -469,7 +469,7 @@ Public Class ScheduleForm
 
     Public Function UpdateManualRunFlag(ByVal blnCommandLine As Boolean, ByVal blnManualRun As Boolean) As Boolean
         cAbortMonitor = blnManualRun
-        If cAbortMonitor Or AppSettings.Preference(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084) Or AppSettings.Preference(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084) Then
+        If cAbortMonitor Or AppSettings.SettingValue(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084) Then
             SyncSchedule(blnCommandLine)
         End If
     End Function
@@ -487,8 +487,8 @@ Public Class ScheduleForm
             Dim dteStartDate As Date = DateAdd(DateInterval.Year, -1, Now())
             Dim dteEndDate As Date = DateAdd(DateInterval.Year, 5, Now())
             If Not blnCommandLine Then
-                Dim strStart As String = AppSettings.IniSetting("Status Monitor", "Start Date")
-                Dim strEnd As String = AppSettings.IniSetting("Status Monitor", "End Date")
+                Dim strStart As String = AppSettings.IniValue("Status Monitor", "Start Date")
+                Dim strEnd As String = AppSettings.IniValue("Status Monitor", "End Date")
                 Try
                     If Len(strStart) > 0 Then
                         dteStartDate = CDate(strStart)
@@ -514,12 +514,12 @@ Public Class ScheduleForm
                 dteEndDate = CDate(frmDateE.DateStartPicker.Value.ToShortDateString())
                 frmDateE.Dispose()
 
-                AppSettings.IniSetting("Status Monitor", "Start Date") = dteStartDate.ToShortDateString()
-                AppSettings.IniSetting("Status Monitor", "End Date") = dteEndDate.ToShortDateString()
+                AppSettings.IniValue("Status Monitor", "Start Date") = dteStartDate.ToShortDateString()
+                AppSettings.IniValue("Status Monitor", "End Date") = dteEndDate.ToShortDateString()
             End If
 
             Dim strFilter As String = StringDecoder.DecodeString("", 58553) & dteStartDate.ToString(StringDecoder.DecodeString("", 59995)) & StringDecoder.DecodeString("", 63264) & dteEndDate.ToString(StringDecoder.DecodeString("", 60811)) & StringDecoder.DecodeString("", 62043)
-            Dim strLastSync As String = AppSettings.Preference(StringDecoder.DecodeString("", 62671))
+            Dim strLastSync As String = AppSettings.SettingValue(StringDecoder.DecodeString("", 62671))
             Dim dteLastSync As Date
             Dim dlgResult As DialogResult
             If IsDate(strLastSync) Then
@@ -540,7 +540,7 @@ Public Class ScheduleForm
             strFilter = strFilter & StringDecoder.DecodeString("", 61727) & dteLastSync.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 62043)
             Dim strNow As String = CStr(Now())
             Dim blnPick As Boolean = False
-            Dim strMonitorFl As String = IO.File.ReadAllText(AppSettings.ConfigPath2 & "\JallaTo Reference files\MonitorIt.Cfg")
+            Dim strMonitorFl As String = IO.File.ReadAllText(AppSettings.AppDataDirectory & "\JallaTo Reference files\MonitorIt.Cfg")
             If Len(strMonitorFl) = 0 Then strMonitorFl = StringDecoder.DecodeString("", 58338)
             If Len(strMonitorFl) > 3 Then
                 If strMonitorFl.Substring(0, 1) = "|" Then blnPick = True
@@ -583,9 +583,9 @@ Public Class ScheduleForm
                     Exit Function
                 End If
                 Dim strChanges As String = ""
-                If AppSettings.Preference(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084) Then blnAddNew = True
-                If AppSettings.Preference(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084) Then blnUpdate = True
-                If AppSettings.Preference(StringDecoder.DecodeString("", 62467)) = StringDecoder.DecodeString("", 61084) Then blnConfirm = True
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61069)) = StringDecoder.DecodeString("", 61084) Then blnAddNew = True
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59377)) = StringDecoder.DecodeString("", 61084) Then blnUpdate = True
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 62467)) = StringDecoder.DecodeString("", 61084) Then blnConfirm = True
                 If cAbortMonitor Then blnAddNew = True
                 Dim olApp As Outlook._Application = Nothing
                 Try
@@ -726,7 +726,7 @@ Public Class ScheduleForm
                         frmEntry.Dispose()
                     End If
                 Next
-                If Not blnCancelled Then AppSettings.Preference(StringDecoder.DecodeString("", 62671)) = strNow
+                If Not blnCancelled Then AppSettings.SettingValue(StringDecoder.DecodeString("", 62671)) = strNow
                 openItems = Nothing
                 olApp = Nothing
                 olNs = Nothing
@@ -764,7 +764,7 @@ Public Class ScheduleForm
     End Function
 
     Public Function ProcessScheduleRow(ByVal rowCalendar As DataRow, ByVal blnDelete As Boolean, ByVal strNameAndBody As String) As Boolean
-        Dim strMonitorFl As String = IO.File.ReadAllText(AppSettings.ConfigPath2 & "\JallaTo Reference files\MonitorIt.Cfg")
+        Dim strMonitorFl As String = IO.File.ReadAllText(AppSettings.AppDataDirectory & "\JallaTo Reference files\MonitorIt.Cfg")
         Dim blnDone As Boolean = False
         Dim intLicenseCount As Integer = GetLicenseCount()
         Try
@@ -843,15 +843,15 @@ Public Class ScheduleForm
                             If blnDelete Then
                                 If openItems.Count > 0 Then
                                     objMyAppointment = openItems.GetFirst()
-                                    If AppSettings.Preference(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
+                                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
                                         objMyAppointment.MeetingStatus = Outlook.OlMeetingStatus.olMeetingCanceled
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084) Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084) Then
                                             objMyAppointment.Display(True)
                                         Else
                                             objMyAppointment.Delete()
                                         End If
                                     Else
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084) Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 63465)) = StringDecoder.DecodeString("", 61084) Then
                                             objMyAppointment.Display(True)
                                         Else
                                             objMyAppointment.Delete()
@@ -869,12 +869,12 @@ Public Class ScheduleForm
                                 Else
                                     If CStr(rowData(StringDecoder.DecodeString("", 62566))).Contains(StringDecoder.DecodeString("", 60849) & strParts(0) & StringDecoder.DecodeString("", 60849)) Or strParts(0) = "" Then
                                         Dim strAttendees As String = ""
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 62791)) <> "" Then strAttendees = Environment.UserName
-                                        If AppSettings.Preference(StringDecoder.DecodeString("", 59001)) <> "" Then
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62791)) <> "" Then strAttendees = Environment.UserName
+                                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59001)) <> "" Then
                                             Dim strResources As String = CStr(rowData(StringDecoder.DecodeString("", 62566)))
-                                            strAttendees = strAttendees & StringDecoder.DecodeString("", 59908) & AppSettings.ConvertList(strResources, "", ";")
+                                            strAttendees = strAttendees & StringDecoder.DecodeString("", 59908) & AppSettings.BuildGroupList(strResources, "", ";")
                                         End If
-                                        If False And AppSettings.Preference(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
+                                        If False And AppSettings.SettingValue(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
                                             objMyAppointment = MyFolder.Items.Add(Outlook.OlItemType.olAppointmentItem)
                                         Else
                                             If openItems.Count > 0 Then
@@ -901,11 +901,11 @@ Public Class ScheduleForm
                                             .Start = CDate(CStr(rowData(StringDecoder.DecodeString("", 58441))))
                                             .End = CDate(CStr(rowData(StringDecoder.DecodeString("", 61984))))
                                             .BusyStatus = Outlook.OlBusyStatus.olBusy
-                                            If AppSettings.Preference(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
+                                            If AppSettings.SettingValue(StringDecoder.DecodeString("", 62327)) = StringDecoder.DecodeString("", 61084) Then
                                                 .MeetingStatus = Outlook.OlMeetingStatus.olMeeting
                                             End If
                                             .OptionalAttendees = strAttendees
-                                            If AppSettings.Preference(StringDecoder.DecodeString("", 59865)) = StringDecoder.DecodeString("", 61084) Then
+                                            If AppSettings.SettingValue(StringDecoder.DecodeString("", 59865)) = StringDecoder.DecodeString("", 61084) Then
                                                 For intAttachment As Integer = .Attachments.Count To 1 Step -1
                                                     .Attachments(intAttachment).Delete()
                                                 Next
@@ -923,7 +923,7 @@ Public Class ScheduleForm
                                             Me.MessageLabel.Text = StringDecoder.DecodeString("", 63031)
                                             Me.Show()
                                             Me.Refresh()
-                                            If AppSettings.Preference(StringDecoder.DecodeString("", 58312)) <> "" Then
+                                            If AppSettings.SettingValue(StringDecoder.DecodeString("", 58312)) <> "" Then
                                                 .Display(True)
                                             Else
                                                 .Save()

@@ -18,16 +18,16 @@ Partial Public Class ScheduleForm2
             '*****************************************************************************************
             'Determine the date\time of the appointment start and end time.
             '*****************************************************************************************
-            appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-            appointment_end_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+            appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+            appointment_end_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
             '*****************************************************************************************
             'First let's check to ensure there's no appointment conflicts.
             '*****************************************************************************************
             If clear_flags = False Then
-                appointment_object.Validate_Res_Shared(appointment_start_datetime, appointment_end_datetime, _sourceText, number_of_intervals, number_of_minutes)
+                appointment_object.SnapToSchedule(appointment_start_datetime, appointment_end_datetime, _sourceText, number_of_intervals, number_of_minutes)
             Else
-                appointment_object.Clear_Res_Shared(appointment_start_datetime, appointment_end_datetime, _sourceText, number_of_intervals, number_of_minutes)
+                appointment_object.SnapToNextOpening(appointment_start_datetime, appointment_end_datetime, _sourceText, number_of_intervals, number_of_minutes)
             End If
 
             '*****************************************************************************************
@@ -61,16 +61,16 @@ Partial Public Class ScheduleForm2
             '*****************************************************************************************
             'If the end user wants to continue with the changes, then make them.
             '*****************************************************************************************
-            StartDatePicker.Value = FormatDateTime(appointment_start_datetime, DateFormat.ShortDate)
+            StartDatePicker.Value = FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.ShortDate)
             StartTimePicker.Value = appointment_start_datetime
-            EndDatePicker.Value = FormatDateTime(appointment_end_datetime, DateFormat.ShortDate)
+            EndDatePicker.Value = FormatDateTime(appointment_end_datetime, Microsoft.VisualBasic.DateFormat.ShortDate)
             EndTimePicker.Value = appointment_end_datetime
 
             '*****************************************************************************************
             'If the appointment length setting is enabled then force the duration
             'in minutes to be updated also.
             '*****************************************************************************************
-            If AppSettings.Setting("") = "" Then
+            If AppSettings.SettingValue("") = "" Then
                 FilterTextBox.Text = CStr(DateDiff(DateInterval.Minute, appointment_start_datetime, appointment_end_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
                 Update_Estimated_Total_Duration_for_Billing()
             End If
@@ -93,32 +93,32 @@ Partial Public Class ScheduleForm2
             '*****************************************************************************************
             'Determine the length of the appointment in minutes.
             '*****************************************************************************************
-            number_of_minutes = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+            number_of_minutes = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
 
             '*****************************************************************************************
             'Determine the new start date\time of the appointment.
             '*****************************************************************************************
-            appointment_start_datetime = appointment_object.Determine_Next_Appointment_End(Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), _sourceText)
+            appointment_start_datetime = appointment_object.GetFirstAvailableStart(Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), _sourceText)
 
             '*****************************************************************************************
             'If the move would put this appt more than 999 days before its start then abort.
             '*****************************************************************************************
-            If DateDiff(DateInterval.Day, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), appointment_start_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < -999 Then Return False
+            If DateDiff(DateInterval.Day, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), appointment_start_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < -999 Then Return False
 
             '*****************************************************************************************
             'Determine the new start and end times for this appt.
             '*****************************************************************************************
             _dateChanged = False
-            If (Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate)) <> Convert.ToDateTime(FormatDateTime(appointment_start_datetime, DateFormat.ShortDate))) Or (Convert.ToDateTime(FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)) <> Convert.ToDateTime(FormatDateTime(appointment_start_datetime, DateFormat.LongTime))) Then _dateChanged = True
+            If (Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate)) <> Convert.ToDateTime(FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.ShortDate))) Or (Convert.ToDateTime(FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)) <> Convert.ToDateTime(FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.LongTime))) Then _dateChanged = True
             StartDatePicker.Value = appointment_start_datetime
-            StartTimePicker.Value = CDate(FormatDateTime(appointment_start_datetime, DateFormat.ShortDate) & " " & FormatDateTime(appointment_start_datetime, DateFormat.LongTime))
+            StartTimePicker.Value = CDate(FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.LongTime))
             appointment_start_datetime = DateAdd(DateInterval.Minute, number_of_minutes, appointment_start_datetime)
 
             '*****************************************************************************************
             'Change the end time to keep the length of the appointment.
             '*****************************************************************************************
             EndDatePicker.Value = appointment_start_datetime
-            EndTimePicker.Value = CDate(FormatDateTime(appointment_start_datetime, DateFormat.ShortDate) & " " & FormatDateTime(appointment_start_datetime, DateFormat.LongTime))
+            EndTimePicker.Value = CDate(FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(appointment_start_datetime, Microsoft.VisualBasic.DateFormat.LongTime))
 
             ShiftTimes = True
 
@@ -155,10 +155,10 @@ Partial Public Class ScheduleForm2
 
                     number_of_intervals = -99
                     number_of_minutes = -99
-                    appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-                    appointment_end_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                    appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                    appointment_end_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                     conflict_found = False
-                    appointment_object.Validate_Res_Shared(appointment_start_datetime, appointment_end_datetime, "" & resources(resource_index) & "", number_of_intervals, number_of_minutes)
+                    appointment_object.SnapToSchedule(appointment_start_datetime, appointment_end_datetime, "" & resources(resource_index) & "", number_of_intervals, number_of_minutes)
 
                     If number_of_intervals = -99 And number_of_minutes = -99 Then
                         'No conflict was found for this resource.
@@ -167,8 +167,8 @@ Partial Public Class ScheduleForm2
                         '*****************************************************************************************
                         'Check whether the start time has to be moved.
                         '*****************************************************************************************
-                        appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-                        appointment_end_datetime = appointment_object.Determine_Next_Appointment_End(appointment_start_datetime, "" & resources(resource_index) & "")
+                        appointment_start_datetime = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                        appointment_end_datetime = appointment_object.GetFirstAvailableStart(appointment_start_datetime, "" & resources(resource_index) & "")
                         If DateDiff(DateInterval.Minute, appointment_start_datetime, appointment_end_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) <> 0 Then
                             conflict_found = True
                             Exit For
@@ -177,9 +177,9 @@ Partial Public Class ScheduleForm2
                         '*****************************************************************************************
                         'Check whether the end time has to be moved.
                         '*****************************************************************************************
-                        appointment_start_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                        appointment_start_datetime = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                         appointment_start_datetime = DateAdd(DateInterval.Minute, -1.0#, appointment_start_datetime)
-                        appointment_end_datetime = appointment_object.Determine_Next_Appointment_End(appointment_start_datetime, "" & resources(resource_index) & "")
+                        appointment_end_datetime = appointment_object.GetFirstAvailableStart(appointment_start_datetime, "" & resources(resource_index) & "")
                         If DateDiff(DateInterval.Minute, appointment_start_datetime, appointment_end_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) <> 0 Then
                             conflict_found = True
                             Exit For
@@ -201,18 +201,18 @@ Partial Public Class ScheduleForm2
 
     Private Sub ProcessEntry(ByRef appointment_object As ScheduleEngine)
 
-        If Reporting.MainForm.AppContext.GetPermissionLevel() = 2 Then
+        If Reporting.MainForm.AppContext.GetSnapMode() = 2 Then
 
             If _isLoading2 Then
-                If AppSettings.Setting("") = "" Then
+                If AppSettings.SettingValue("") = "" Then
                     If Not TryApplyDates(False, True, appointment_object) Then Exit Sub
                 End If
-                If AppSettings.Setting("") = "" Then
+                If AppSettings.SettingValue("") = "" Then
                     If Not TryApplyDates(True, True, appointment_object) Then Exit Sub
                 End If
             End If
 
-            If AppSettings.Setting("") = "" And AppSettings.Setting("") <> "" And Len(_sourceText) > 1 Then
+            If AppSettings.SettingValue("") = "" And AppSettings.SettingValue("") <> "" And Len(_sourceText) > 1 Then
                 If Not ShiftTimes(appointment_object) Then Exit Sub
             End If
 
@@ -234,14 +234,14 @@ Partial Public Class ScheduleForm2
             '*****************************************************************************************
             'Determine the date\time of the appointment start and end time.
             '*****************************************************************************************
-            Dim time_boundary_begin As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-            time_boundary_end = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+            Dim time_boundary_begin As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+            time_boundary_end = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
             '*****************************************************************************************
             'Define the search criteria.
             '*****************************************************************************************
             select_statement = ""
-            If AppSettings.Setting("") = "" Then
+            If AppSettings.SettingValue("") = "" Then
                 select_statement = "" & time_boundary_begin.ToString("") & "" & IdTextBox.Text.Replace("'", "''") & "" & time_boundary_end.ToString("") & "" & IdTextBox.Text.Replace("'", "''") & "" & ValueBox.Text.Replace("'", "''") & ""
             Else
                 select_statement = "" & time_boundary_begin.ToString("") & "" & IdTextBox.Text.Replace("'", "''") & "" & time_boundary_end.ToString("") & "" & IdTextBox.Text.Replace("'", "''") & "" & ValueBox.Text.Replace("'", "''") & ""

@@ -30,12 +30,12 @@ Partial Public Class ScheduleForm2
             End If
             rsVerifyCategory = Nothing
 
-            If NoRefresh = False And Len(AppSettings.Setting(StringDecoder.DecodeString("", 61581))) > 1 Then
+            If NoRefresh = False And Len(AppSettings.SettingValue(StringDecoder.DecodeString("", 61581))) > 1 Then
                 Dim rsRules As DataTable = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 60877), Nothing, False, False, False, False).Tables(0)
                 rsRules.ImportRow(_currentRow)
                 rsRules.AcceptChanges()
                 Dim RuleMsg As String = ""
-                Dim RuleLines() As String = AppSettings.ExpandText(AppSettings.Setting(StringDecoder.DecodeString("", 61581))).Split(ControlChars.Cr)
+                Dim RuleLines() As String = AppSettings.Char10ToCRLF(AppSettings.SettingValue(StringDecoder.DecodeString("", 61581))).Split(ControlChars.Cr)
                 If RuleLines.GetUpperBound(0) >= 0 Then
                     For Each RuleLine As String In RuleLines
                         RuleLine = RuleLine.Trim() & StringDecoder.DecodeString("", 59524)
@@ -68,7 +68,7 @@ Partial Public Class ScheduleForm2
 
             Dim i As Integer
 
-            If Len(selectedKey) <= 2 Then
+            If Len(_sourceText) <= 2 Then
                 Dim I2 As New TipDialog
                 If I2.LoadEntry(5, "", "") > 0 Then I2.ShowDialog()
                 I2.Dispose()
@@ -89,7 +89,7 @@ Partial Public Class ScheduleForm2
                 End If
             End If
 
-            If DateDiff(DateInterval.Day, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))) > 27375 Then
+            If DateDiff(DateInterval.Day, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))) > 27375 Then
                 MessageBox.Show(StringDecoder.DecodeString("", 58558), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
@@ -127,7 +127,7 @@ Partial Public Class ScheduleForm2
 
             If NoRefresh = False Then
 
-                Dim rsLock As DataRow() = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 61830) & AppSettings.JoinColumnValues(Nothing, Nothing, selectedKey, False) & StringDecoder.DecodeString("", 63175), Nothing, False, False, False, False).Tables(0).Select
+                Dim rsLock As DataRow() = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 61830) & AppSettings.JoinColumnValues(Nothing, Nothing, _sourceText, False) & StringDecoder.DecodeString("", 63175), Nothing, False, False, False, False).Tables(0).Select
 
                 If rsLock.GetUpperBound(0) >= 0 Then
 
@@ -182,7 +182,7 @@ Partial Public Class ScheduleForm2
                     If ConfirmOverlap() = False Then Exit Sub
                 End If
 
-                If AppSettings.Setting(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084) Then NormalizeSelection(selectedKey)
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084) Then NormalizeSelection(_sourceText)
             End If
 
             Dim strVerifyCat As String = ""
@@ -194,7 +194,7 @@ Partial Public Class ScheduleForm2
             If NoRefresh = False Then
                 Dim OtherMsg As String = ""
                 i = 0
-                If ValidatePageList(selectedKey, OtherMsg, i) = False Then
+                If ValidatePageList(_sourceText, OtherMsg, i) = False Then
                     If Me.Visible = False Then
                         If DisableMSG = False Then MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57508), StringDecoder.DecodeString("", 59226), "", "", "") & OtherMsg & StringDecoder.DecodeString("", 59121) & AppSettings.FormatText(StringDecoder.DecodeString("", 63473), StringDecoder.DecodeString("", 57402), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
@@ -215,19 +215,19 @@ Partial Public Class ScheduleForm2
 
             Dim NewAttendingPhys As New ScheduleEngine()
 
-            If Reporting.MainForm.AppContext.GetMode() = 2 Then
+            If Reporting.MainForm.AppContext.GetSnapMode() = 2 Then
                 If Hidden = False Then
                     If Me.Visible = False Then ProcessEntry(NewAttendingPhys)
                 End If
             End If
 
-            If NoRefresh = False And AppSettings.Setting(StringDecoder.DecodeString("", 60873)) = StringDecoder.DecodeString("", 61084) Then
-                If CheckConflicts(selectedKey, NewAttendingPhys) = False Then
+            If NoRefresh = False And AppSettings.SettingValue(StringDecoder.DecodeString("", 60873)) = StringDecoder.DecodeString("", 61084) Then
+                If CheckConflicts(_sourceText, NewAttendingPhys) = False Then
                     If DisableMSG = False Then MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57508), StringDecoder.DecodeString("", 63012), "", "", "") & StringDecoder.DecodeString("", 59121) & AppSettings.FormatText(StringDecoder.DecodeString("", 58878), StringDecoder.DecodeString("", 61288), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-            ElseIf NoRefresh = False And AppSettings.Setting(StringDecoder.DecodeString("", 59601)) = StringDecoder.DecodeString("", 61084) Then
-                If CheckConflicts(selectedKey, NewAttendingPhys) = False Then
+            ElseIf NoRefresh = False And AppSettings.SettingValue(StringDecoder.DecodeString("", 59601)) = StringDecoder.DecodeString("", 61084) Then
+                If CheckConflicts(_sourceText, NewAttendingPhys) = False Then
 
                     If DisableMSG = False Then
                         If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59700), StringDecoder.DecodeString("", 63266), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
@@ -240,14 +240,14 @@ Partial Public Class ScheduleForm2
                 End If
             End If
 
-            If AppSettings.Setting(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then
                 If Len(FilterTextBox.Text) = 0 Then
                     If DisableMSG = False Then MessageBox.Show(StringDecoder.DecodeString("", 63493), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 ElseIf ShiftTimes(NewAttendingPhys) = False Then
                     Exit Sub
                 Else
-                    Dim TmpDate As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
+                    Dim TmpDate As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                     Dim TmpDuration As Double = FilterTextBox.Text
                     If CategoryComboBox.SelectedIndex = 1 Then TmpDuration = TmpDuration * 60
                     If CategoryComboBox.SelectedIndex = 2 Then TmpDuration = TmpDuration * 60 * 24
@@ -259,9 +259,9 @@ Partial Public Class ScheduleForm2
                         End If
                     End If
 
-                    Dim TmpDate2 As Date = CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
-                    NewAttendingPhys.UseItemDuration(CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), TmpDate2, CLng(TmpDuration), selectedKey)
-                    EndDatePicker.Value = CDate(FormatDateTime(TmpDate2, DateFormat.ShortDate))
+                    Dim TmpDate2 As Date = CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                    NewAttendingPhys.CalculateEndDate(CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), TmpDate2, CLng(TmpDuration), _sourceText)
+                    EndDatePicker.Value = CDate(FormatDateTime(TmpDate2, Microsoft.VisualBasic.DateFormat.ShortDate))
                     EndTimePicker.Value = TmpDate2
                 End If
 
@@ -305,7 +305,7 @@ Partial Public Class ScheduleForm2
                 LostMsg = ""
 
                 Dim RN() As String = (_category & StringDecoder.DecodeString("", 59212)).Split("|"c)
-                Dim AllFields As String = selectedKey
+                Dim AllFields As String = _sourceText
 
                 If RN(1) = StartDatePicker.Value.ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 61491) & CDate(StartTimePicker.Value.ToString(StringDecoder.DecodeString("", 61039))) & StringDecoder.DecodeString("", 60849) & EndDatePicker.Value.ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 61491) & CDate(EndTimePicker.Value.ToString(StringDecoder.DecodeString("", 61039))) Then
                     Dim ExcludeFields() As String = RN(0).Split(","c)
@@ -352,7 +352,7 @@ Partial Public Class ScheduleForm2
 
                 BusyMsg = ""
                 LostMsg = ""
-                VerifyDoubleBooking(selectedKey, LostMsg, BusyMsg, True, 0)
+                VerifyDoubleBooking(_sourceText, LostMsg, BusyMsg, True, 0)
                 If Len(LostMsg) > 0 Then
                     MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57508), StringDecoder.DecodeString("", 59226), "", "", "") & LostMsg, StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
@@ -367,12 +367,12 @@ Partial Public Class ScheduleForm2
             Dim CheckTryCase As New ArrayList
             Dim ModalityArray As New ArrayList
 
-            If Reporting.MainForm.AppContext.GetMode() = 2 Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 59593)) = StringDecoder.DecodeString("", 61084) Then
+            If Reporting.MainForm.AppContext.GetSnapMode() = 2 Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59593)) = StringDecoder.DecodeString("", 61084) Then
                     If NoMinReturn = False Then
                         If DontClear = False Then
                             Dim SlotEngine As New ScheduleEngine()
-                            SlotEngine.CollectSlots(CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)), selectedKey, CheckTryCase, ModalityArray)
+                            SlotEngine.FindFreePeriods(CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), _sourceText, CheckTryCase, ModalityArray)
                             SlotEngine = Nothing
                             If NoRefresh = False And CheckTryCase.Count = 0 Then
                                 If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 61813), StringDecoder.DecodeString("", 58306), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
@@ -397,7 +397,7 @@ Partial Public Class ScheduleForm2
             Dim ApptNote As String = ""
             Dim OtherInfoNotes As String = ""
             If _isAllDayEvent = False Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084) Or AppSettings.Setting(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) Or AppSettings.Setting(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
                     If UseAnyway = True Then
                         If NoMinReturn = True Then
                             OtherInfoNotes = AppSettings.FormatText(StringDecoder.DecodeString("", 61719), StringDecoder.DecodeString("", 60729), "", "", "")
@@ -411,7 +411,7 @@ Partial Public Class ScheduleForm2
                         Else
                             OtherInfoNotes = AppSettings.FormatText(StringDecoder.DecodeString("", 59850), StringDecoder.DecodeString("", 63308), "", "", "")
                         End If
-                        If AppSettings.Setting(StringDecoder.DecodeString("", 59980)) <> StringDecoder.DecodeString("", 60944) Then
+                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59980)) <> StringDecoder.DecodeString("", 60944) Then
                             Dim NoteTitle As String = ""
                             Dim NoteTemplate As String = ""
                             CustomNote.LoadTemplate(AppSettings.SourceFolder & StringDecoder.DecodeString("", 57902), NoteTitle, NoteTemplate)
@@ -422,11 +422,11 @@ Partial Public Class ScheduleForm2
             End If
 
             Try
-                If AppSettings.Setting(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
                     If CStr(_currentRow(StringDecoder.DecodeString("", 58741))) <> CStr(AppSettings.DisplayPage) Then
                         If CStr(_currentRow(StringDecoder.DecodeString("", 58607))) = StringDecoder.DecodeString("", 61084) And _buttonsLocked = False Then
                             Dim rsItemRes As DataRow() = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 57778) & CStr(_currentRow(StringDecoder.DecodeString("", 58741))).Replace("'", "''") & StringDecoder.DecodeString("", 60611), Nothing, False, False, False, False).Tables(0).Select
-                            If rsItemRes.GetUpperBound(0) >= 0 Then CustomNote.NotifyOtherUser(_currentRow, StringDecoder.DecodeString("", 59168) & AppSettings.Recipient & StringDecoder.DecodeString("", 57628), ApptNote, rsItemRes(0).Item(StringDecoder.DecodeString("", 63501)), AppSettings.Setting(StringDecoder.DecodeString("", 63379)), "")
+                            If rsItemRes.GetUpperBound(0) >= 0 Then CustomNote.NotifyOtherUser(_currentRow, StringDecoder.DecodeString("", 59168) & AppSettings.Recipient & StringDecoder.DecodeString("", 57628), ApptNote, rsItemRes(0).Item(StringDecoder.DecodeString("", 63501)), AppSettings.SettingValue(StringDecoder.DecodeString("", 63379)), "")
                             rsItemRes = Nothing
                         End If
                     End If
@@ -442,17 +442,17 @@ Partial Public Class ScheduleForm2
 
                 Dim ReNotify As Boolean = False
 
-                If _dayIdsSecondary <> selectedKey Or _isChanged = True Then ReNotify = True
+                If _dayIdsSecondary <> _sourceText Or _isChanged = True Then ReNotify = True
 
                 PropagateAppt(NoMinReturn)
 
-                Dim ApptNoteOLD As String = CustomNote.PropagateNotesAppointment(CurrentResults, selectedKey)
+                Dim ApptNoteOLD As String = CustomNote.PropagateNotesAppointment(CurrentResults, _sourceText)
 
                 If Convert.ToInt32(IdTextBox.Text) > 0 Then
                     If _isAllDayEvent = False Then
-                        If AppSettings.Setting(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084) Or AppSettings.Setting(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) Or AppSettings.Setting(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
+                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 60394)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 61031)) = StringDecoder.DecodeString("", 61084) Then
                             Dim Can As Boolean = False
-                            If NoRefresh = False And AppSettings.Setting(StringDecoder.DecodeString("", 59883)) = StringDecoder.DecodeString("", 61084) Then
+                            If NoRefresh = False And AppSettings.SettingValue(StringDecoder.DecodeString("", 59883)) = StringDecoder.DecodeString("", 61084) Then
                                 Dim popup As New PromptForm
                                 popup.Message = AppSettings.FormatText(StringDecoder.DecodeString("", 63662), StringDecoder.DecodeString("", 60333), "", "", "")
                                 popup.UserName = StringDecoder.DecodeString("", 59804)
@@ -464,9 +464,9 @@ Partial Public Class ScheduleForm2
                                 popup.Dispose()
                             End If
                             If Can = False Then
-                                Dim ApptNotePreSeries As String = CustomNote.PropagateNotesAppointmentSeries(CurrentResults, selectedKey)
+                                Dim ApptNotePreSeries As String = CustomNote.PropagateNotesAppointmentSeries(CurrentResults, _sourceText)
                                 Dim DoNotify As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Yes
-                                If UseAnyway = False And ReNotify = True And Len(ApptNotePreSeries & ApptNoteOLD) >= 3 And ApptNotePreSeries <> selectedKey Then
+                                If UseAnyway = False And ReNotify = True And Len(ApptNotePreSeries & ApptNoteOLD) >= 3 And ApptNotePreSeries <> _sourceText Then
                                     Dim popup As New PromptForm
                                     popup.Message = AppSettings.FormatText(StringDecoder.DecodeString("", 61562), StringDecoder.DecodeString("", 57617), "", "", "")
                                     popup.UserName = StringDecoder.DecodeString("", 62352)
@@ -477,9 +477,9 @@ Partial Public Class ScheduleForm2
                                 If DoNotify <> Windows.Forms.DialogResult.Yes Then
                                     If Len(ApptNotePreSeries) > 2 Then CustomNote.NewNoteText(_currentRow, ApptNotePreSeries, OtherInfoNotes, ApptNote)
                                 Else
-                                    If Len(selectedKey) > 2 Then CustomNote.NewNoteText(_currentRow, selectedKey, OtherInfoNotes, ApptNote)
+                                    If Len(_sourceText) > 2 Then CustomNote.NewNoteText(_currentRow, _sourceText, OtherInfoNotes, ApptNote)
                                 End If
-                                If AppSettings.Setting(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) And UseAnyway = False Then
+                                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59014)) = StringDecoder.DecodeString("", 61084) And UseAnyway = False Then
                                     Dim ItemStatusMsg As String = StringDecoder.DecodeString("", 63712) & CStr(_currentRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 57386) & BuildDateKey(CDate(_currentRow(StringDecoder.DecodeString("", 58441)))) & StringDecoder.DecodeString("", 57386) & BuildDateKey(CDate(_currentRow(StringDecoder.DecodeString("", 61984)))) & StringDecoder.DecodeString("", 58490)
                                     If Len(ItemStatusMsg) > 250 Then ItemStatusMsg = ItemStatusMsg.Substring(0, 250)
 
@@ -521,10 +521,10 @@ Partial Public Class ScheduleForm2
                         Dim rsLinked As DataRow() = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 61025) & CLng(Val(IdTextBox.Text)) & StringDecoder.DecodeString("", 61692) & CLng(Val(IdTextBox.Text)), Nothing, False, False, False, False).Tables(0).Select
                         For Each LinkedRow As DataRow In rsLinked
                             SeriesForm.LoadEntry(0, CInt(LinkedRow(StringDecoder.DecodeString("", 58281))), "", "")
-                            Dim DurationMinutes As Double = DateDiff(DateInterval.Minute, CDate(FormatDateTime(SeriesForm.StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(SeriesForm.StartTimePicker.Value, DateFormat.LongTime)), CDate(FormatDateTime(SeriesForm.EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(SeriesForm.EndTimePicker.Value, DateFormat.LongTime)))
-                            Dim BaseStart As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
+                            Dim DurationMinutes As Double = DateDiff(DateInterval.Minute, CDate(FormatDateTime(SeriesForm.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(SeriesForm.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), CDate(FormatDateTime(SeriesForm.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(SeriesForm.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
+                            Dim BaseStart As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                             BaseStart = AppSettings.AdjustForTimeZone(BaseStart, CodeBox.Text, False, False, True, False, False)
-                            Dim BaseEnd As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                            Dim BaseEnd As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                             BaseEnd = AppSettings.AdjustForTimeZone(BaseEnd, CodeBox.Text, False, False, True, False, False)
                             Dim NewStart As Date
                             If CInt(LinkedRow(StringDecoder.DecodeString("", 62406))) = 0 Then
@@ -532,11 +532,11 @@ Partial Public Class ScheduleForm2
                             Else
                                 NewStart = DateAdd(DateInterval.Minute, CDbl(LinkedRow(StringDecoder.DecodeString("", 59865))), BaseStart)
                             End If
-                            SeriesForm.StartDatePicker.Value = CDate(FormatDateTime(NewStart, DateFormat.ShortDate))
-                            SeriesForm.StartTimePicker.Value = CDate(FormatDateTime(NewStart, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(NewStart, DateFormat.LongTime))
+                            SeriesForm.StartDatePicker.Value = CDate(FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.ShortDate))
+                            SeriesForm.StartTimePicker.Value = CDate(FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.LongTime))
                             NewStart = DateAdd(DateInterval.Minute, DurationMinutes, NewStart)
-                            SeriesForm.EndDatePicker.Value = CDate(FormatDateTime(NewStart, DateFormat.ShortDate))
-                            SeriesForm.EndTimePicker.Value = CDate(FormatDateTime(NewStart, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(NewStart, DateFormat.LongTime))
+                            SeriesForm.EndDatePicker.Value = CDate(FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.ShortDate))
+                            SeriesForm.EndTimePicker.Value = CDate(FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(NewStart, Microsoft.VisualBasic.DateFormat.LongTime))
                             SeriesForm.AllowDelete = True
                             SeriesForm.SaveSchedule(False, False, False, False, True, False)
                         Next
@@ -558,17 +558,17 @@ Partial Public Class ScheduleForm2
 
                 If _isAllDay = False And _colorBackHex <> StringDecoder.DecodeString("", 60944) Then
                     If UseAnyway = True Then
-                        If AppSettings.Setting(StringDecoder.DecodeString("", 59708)) = StringDecoder.DecodeString("", 61084) Then
-                            If AppSettings.Setting(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
+                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59708)) = StringDecoder.DecodeString("", 61084) Then
+                            If AppSettings.SettingValue(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
                                 If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59416), StringDecoder.DecodeString("", 60677), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then UpdateLinkedEntries(False, "")
                             Else
                                 UpdateLinkedEntries(False, "")
                             End If
                         End If
                     Else
-                        If AppSettings.Setting(StringDecoder.DecodeString("", 61551)) = StringDecoder.DecodeString("", 61084) Then
+                        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61551)) = StringDecoder.DecodeString("", 61084) Then
                             If InStr(DescriptionTextBox2.Text, StringDecoder.DecodeString("", 63446) & IdTextBox.Text & StringDecoder.DecodeString("", 59505)) > 0 Then
-                                If AppSettings.Setting(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
+                                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
                                     If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59104), StringDecoder.DecodeString("", 59911), IdTextBox.Text, TypeComboBox.Text, ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then UpdateLinkedEntries(False, ApptNoteOLD)
                                 Else
                                     UpdateLinkedEntries(False, ApptNoteOLD)

@@ -35,13 +35,13 @@ Partial Public Class ScheduleForm2
         BuildSpecialDaysSummary = ""
 
         Try
-            Dim DateFrom As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate))
-            Dim DateUntil As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate))
-            Dim DateUntil1 As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+            Dim DateFrom As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))
+            Dim DateUntil As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))
+            Dim DateUntil1 As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
             If DateUntil = DateUntil1 Then
                 DateUntil = DateAdd(DateInterval.Minute, -1, DateAdd(DateInterval.Day, 0, DateUntil))
             Else
-                DateUntil = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate))
+                DateUntil = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))
             End If
 
             Dim ResultList() As DataRow = Global_DataTable_SpecialDays.Select(StringDecoder.DecodeString("", 58958) & DateFrom.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 62095) & DateUntil.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 60986))
@@ -51,10 +51,10 @@ Partial Public Class ScheduleForm2
                 If CBool(ResultLine(StringDecoder.DecodeString("", 59203))) Then
                     Dim tdate As New Date(DatePart(DateInterval.Year, DateFrom), DatePart(DateInterval.Month, CDate(ResultLine(StringDecoder.DecodeString("", 58441)))), DatePart(DateInterval.Day, CDate(ResultLine(StringDecoder.DecodeString("", 58441)))))
                     If tdate >= DateFrom And tdate <= DateUntil Then
-                        BuildSpecialDaysSummary = Convert.ToString(FormatDateTime(CDate(ResultLine(StringDecoder.DecodeString("", 58441))), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61880) & Convert.ToString(ResultLine(StringDecoder.DecodeString("", 61618))))
+                        BuildSpecialDaysSummary = Convert.ToString(FormatDateTime(CDate(ResultLine(StringDecoder.DecodeString("", 58441))), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61880) & Convert.ToString(ResultLine(StringDecoder.DecodeString("", 61618))))
                     End If
                 Else
-                    BuildSpecialDaysSummary = Convert.ToString(FormatDateTime(CDate(ResultLine(StringDecoder.DecodeString("", 58441))), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61880) & Convert.ToString(ResultLine(StringDecoder.DecodeString("", 61618))))
+                    BuildSpecialDaysSummary = Convert.ToString(FormatDateTime(CDate(ResultLine(StringDecoder.DecodeString("", 58441))), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61880) & Convert.ToString(ResultLine(StringDecoder.DecodeString("", 61618))))
                 End If
                 rowIndex = rowIndex + 1
             End While

@@ -31,12 +31,12 @@ Partial Public Class ScheduleForm2
                 End If
             Next
             If found = 1 Then 'Since results were found search for all appointments in the reservations that match
-                endTime = Convert.ToDateTime(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime))
-                startTime = Convert.ToDateTime(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime))
+                endTime = Convert.ToDateTime(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                startTime = Convert.ToDateTime(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                 endTime = AppSettings.AdjustForTimeZone(endTime, Me.CodeBox.Text, False, False, True, False, False)
                 startTime = AppSettings.AdjustForTimeZone(startTime, Me.CodeBox.Text, False, False, True, False, False)
                 'Get the length of the time buffer
-                bufferMinutes = CLng(AppSettings.Setting("Settings:AppointmentBuffer"))
+                bufferMinutes = CLng(AppSettings.SettingValue("Settings:AppointmentBuffer"))
                 endTime = DateAdd(DateInterval.Minute, bufferMinutes, endTime)
                 startTime = DateAdd(DateInterval.Minute, -bufferMinutes, startTime)
                 query = ""

@@ -118,20 +118,20 @@ Partial Public Class ScheduleForm2
         Try
             If AlarmFromComboBox.SelectedIndex = 0 Then
                 alarmDate = DateAdd(intervalText, -intervalCount,
-                            Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) + " " +
-                                               FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)))
+                            Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                               FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 1 Then
                 alarmDate = DateAdd(intervalText, -intervalCount,
-                            Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) + " " +
-                                               FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)))
+                            Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                               FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 2 Then
                 alarmDate = DateAdd(intervalText, intervalCount,
-                            Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) + " " +
-                                               FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)))
+                            Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                               FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 3 Then
                 alarmDate = DateAdd(intervalText, intervalCount,
-                            Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) + " " +
-                                               FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)))
+                            Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                               FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             End If
         Catch ex As Exception
             MsgBox("Day Filter Field is empty. Reset to All.", MsgBoxStyle.Information)
@@ -152,8 +152,8 @@ Partial Public Class ScheduleForm2
         row(StringDecoder.DecodeString("", 60432)) = "" + _editedText
         row(StringDecoder.DecodeString("", 63266)) = CodeBox.Text
         row(StringDecoder.DecodeString("", 59729)) = TypeComboBox.Text
-        If Len(AppSettings.Label2) > 24 Then
-            If AppSettings.Label2.Substring(24, 1) = StringDecoder.DecodeString("", 57356) Then
+        If Len(AppSettings.Comment) > 24 Then
+            If AppSettings.Comment.Substring(24, 1) = StringDecoder.DecodeString("", 57356) Then
                 row(StringDecoder.DecodeString("", 58421)) = row(StringDecoder.DecodeString("", 58421))
             Else
                 row(StringDecoder.DecodeString("", 58421)) = DescriptionTextBox2.Text
@@ -161,10 +161,10 @@ Partial Public Class ScheduleForm2
         Else
             row(StringDecoder.DecodeString("", 58421)) = DescriptionTextBox2.Text
         End If
-        row(StringDecoder.DecodeString("", 58441)) = FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) + " " +
-                                FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)
-        row(StringDecoder.DecodeString("", 61984)) = FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) + " " +
-                                 FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)
+        row(StringDecoder.DecodeString("", 58441)) = FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)
+        row(StringDecoder.DecodeString("", 61984)) = FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
+                                 FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)
 
         row(StringDecoder.DecodeString("", 58441)) = AppSettings.AdjustForTimeZone(CDate(row(StringDecoder.DecodeString("", 58441))), CStr(row(StringDecoder.DecodeString("", 63266))), False, False, True, False, False)
         row(StringDecoder.DecodeString("", 61984)) = AppSettings.AdjustForTimeZone(CDate(row(StringDecoder.DecodeString("", 61984))), CStr(row(StringDecoder.DecodeString("", 63266))), False, False, True, False, False)
@@ -175,7 +175,7 @@ Partial Public Class ScheduleForm2
 
         If _dayIdsSecondary <> _sourceText Then
             _isChanged = True
-            _emailAddress = AppSettings.EncodeDate(_sourceText, _editedText, StringDecoder.DecodeString("", 60849))
+            _emailAddress = AppSettings.BuildGroupList(_sourceText, _editedText, StringDecoder.DecodeString("", 60849))
             _dayIdsSecondary = _sourceText
         End If
 
@@ -196,16 +196,16 @@ Partial Public Class ScheduleForm2
             itms(1) = CStr(CInt(itms(1)) + 1)
         End If
         itms(2) = BuildDateKey(Now)
-        row(StringDecoder.DecodeString("", 63724)) = Now.ToString() + StringDecoder.DecodeString("", 57628) + AppSettings.Tag + StringDecoder.DecodeString("", 58050) +
-                                 CStr(AppSettings.CurrentUserId) + StringDecoder.DecodeString("", 63318) + itms(1) + StringDecoder.DecodeString("", 57386) + itms(2) +
+        row(StringDecoder.DecodeString("", 63724)) = Now.ToString() + StringDecoder.DecodeString("", 57628) + AppSettings.Subject + StringDecoder.DecodeString("", 58050) +
+                                 CStr(AppSettings.DisplayPage) + StringDecoder.DecodeString("", 63318) + itms(1) + StringDecoder.DecodeString("", 57386) + itms(2) +
                                  StringDecoder.DecodeString("", 57386) + itms(3) + StringDecoder.DecodeString("", 57386)
         NameLabel.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 60827), StringDecoder.DecodeString("", 63173), "", "",
-                            "") + StringDecoder.DecodeString("", 60875) + AppSettings.ShortenText(CStr(row(StringDecoder.DecodeString("", 63724))))
+                            "") + StringDecoder.DecodeString("", 60875) + AppSettings.CleanValue(CStr(row(StringDecoder.DecodeString("", 63724))))
 
-        row(StringDecoder.DecodeString("", 63210)) = AppSettings.CurrentUserId
+        row(StringDecoder.DecodeString("", 63210)) = AppSettings.DisplayPage
 
         If DetailLabel.Text = "" Then
-            row(StringDecoder.DecodeString("", 58741)) = AppSettings.CurrentUserId
+            row(StringDecoder.DecodeString("", 58741)) = AppSettings.DisplayPage
 
             row(StringDecoder.DecodeString("", 60046)) = AppSettings.FormatText(StringDecoder.DecodeString("", 63201), StringDecoder.DecodeString("", 59782), "",
                                         "", "") + StringDecoder.DecodeString("", 60875) +
@@ -248,7 +248,7 @@ Partial Public Class ScheduleForm2
         row(StringDecoder.DecodeString("", 58192)) = _currentKey2
 
         row(StringDecoder.DecodeString("", 58189)) = 0
-        row(StringDecoder.DecodeString("", 61606)) = AppSettings.ConvertImagePath(_imagePath)
+        row(StringDecoder.DecodeString("", 61606)) = AppSettings.CleanValue(_imagePath)
         If IsNumeric(IdTextBox.Text) And IsNumeric(row(StringDecoder.DecodeString("", 58281))) Then
             If (CLng(IdTextBox.Text) > 0) Then
                 If CLng(IdTextBox.Text) = CLng(row(StringDecoder.DecodeString("", 58281))) Then

@@ -19,24 +19,24 @@ Partial Public Class ScheduleForm2
 
             'Got the parent calendar item get the duration
             If foundRows.GetUpperBound(0) >= 0 Then
-                Dim NewStartDate As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " @ " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-                Dim NewEndDate As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " @ " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                Dim NewStartDate As Date = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " @ " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                Dim NewEndDate As Date = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " @ " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
                 If GetSelectedOption() = 0 Then
 
                     'Parent appt vs. New Appt
                     ComputeDurationMinutes = DateDiff(DateInterval.Minute, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventStartDate"))), NewStartDate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1)
-                    If AppSettings.Setting("WorkingHoursOnly") = "True" Then
-                        If AppSettings.Setting("WorkingDaysOnly") = "True" Then
-                            NewStartDate = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " @ " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
+                    If AppSettings.SettingValue("WorkingHoursOnly") = "True" Then
+                        If AppSettings.SettingValue("WorkingDaysOnly") = "True" Then
+                            NewStartDate = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " @ " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
                             'Parent interval vs New appt interval
                             foundRows(0)("EventStartDate") = AppSettings.AdjustForTimeZone(CDate(foundRows(0)("EventStartDate")), CodeBox.Text, False, False, True, False, True)
                             Dim EndDateTime As New ScheduleEngine
                             If DateDiff(DateInterval.Minute, CDate(foundRows(0)("EventStartDate")), NewStartDate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1) < 0 Then
-                                ComputeDurationMinutes = -(EndDateTime.CountMinutes(NewStartDate, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventStartDate"))), "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing))
+                                ComputeDurationMinutes = -(EndDateTime.GetAvailableMinutes(NewStartDate, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventStartDate"))), "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing))
                             Else
-                                ComputeDurationMinutes = EndDateTime.CountMinutes(Convert.ToDateTime(Convert.ToString(foundRows(0)("EventStartDate"))), NewStartDate, "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing)
+                                ComputeDurationMinutes = EndDateTime.GetAvailableMinutes(Convert.ToDateTime(Convert.ToString(foundRows(0)("EventStartDate"))), NewStartDate, "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing)
                             End If
                             EndDateTime = Nothing
                         End If
@@ -45,17 +45,17 @@ Partial Public Class ScheduleForm2
 
                     'Parent appt vs New Appt
                     ComputeDurationMinutes = DateDiff(DateInterval.Minute, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventEndDate"))), NewEndDate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1)
-                    If AppSettings.Setting("WorkingHoursOnly") = "True" Then
-                        If AppSettings.Setting("WorkingDaysOnly") = "True" Then
-                            NewEndDate = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " @ " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                    If AppSettings.SettingValue("WorkingHoursOnly") = "True" Then
+                        If AppSettings.SettingValue("WorkingDaysOnly") = "True" Then
+                            NewEndDate = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " @ " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
                             'Parent interval vs New appt interval
                             foundRows(0)("EventEndDate") = AppSettings.AdjustForTimeZone(CDate(foundRows(0)("EventEndDate")), CodeBox.Text, False, False, True, False, True)
                             Dim EndDateTime As New ScheduleEngine
                             If DateDiff(DateInterval.Minute, CDate(foundRows(0)("EventEndDate")), NewEndDate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1) < 0 Then
-                                ComputeDurationMinutes = -(EndDateTime.CountMinutes(NewEndDate, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventEndDate"))), "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing))
+                                ComputeDurationMinutes = -(EndDateTime.GetAvailableMinutes(NewEndDate, Convert.ToDateTime(Convert.ToString(foundRows(0)("EventEndDate"))), "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing))
                             Else
-                                ComputeDurationMinutes = EndDateTime.CountMinutes(Convert.ToDateTime(Convert.ToString(foundRows(0)("EventEndDate"))), NewEndDate, "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing)
+                                ComputeDurationMinutes = EndDateTime.GetAvailableMinutes(Convert.ToDateTime(Convert.ToString(foundRows(0)("EventEndDate"))), NewEndDate, "1/1/1900 " & _sourceText & "1/1/1900 ", True, Nothing, Nothing)
                             End If
                             EndDateTime = Nothing
                         End If
@@ -202,14 +202,14 @@ Partial Public Class ScheduleForm2
             End If
         Next
 
-        If Len(AppSettings.Label2) > 3 Then
-            If AppSettings.Label2.Substring(2, 1) = "0" Then
+        If Len(AppSettings.Comment) > 3 Then
+            If AppSettings.Comment.Substring(2, 1) = "0" Then
                 ApplyButton3.Enabled = False
             End If
-            If AppSettings.Label2.Substring(0, 1) = "0" And AppSettings.Label2.Substring(1, 1) = "0" Then
+            If AppSettings.Comment.Substring(0, 1) = "0" And AppSettings.Comment.Substring(1, 1) = "0" Then
                 EditButton.Enabled = False
             End If
-            If AppSettings.Label2.Substring(0, 1) = "0" Then
+            If AppSettings.Comment.Substring(0, 1) = "0" Then
                 ContextDeleteItem.Enabled = False
                 ContextEditItem.Enabled = False
                 PasteMenuItem.Enabled = False
@@ -245,25 +245,25 @@ Partial Public Class ScheduleForm2
             Cursor = Cursors.Default
         End Try
     End Sub
-    Private Sub RefreshRoomList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshRoomList(ByVal sender As Object, ByVal e As System.EventArgs) Handles ViewCombo.DropDown
         Call FillComboBox(ViewCombo, "EVENT_GROUP")
     End Sub
-    Private Sub RefreshTeacherList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshTeacherList(ByVal sender As Object, ByVal e As System.EventArgs) Handles OperatorCombo.DropDown
         Call FillComboBox(OperatorCombo, "EVENT_LOCATION")
     End Sub
-    Private Sub RefreshCourseList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshCourseList(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilterComboBox.DropDown
         Call FillComboBox(FilterComboBox, "EVENT_PROVIDERREFERENCE")
     End Sub
-    Private Sub RefreshClassList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshClassList(ByVal sender As Object, ByVal e As System.EventArgs) Handles RegionCombo.DropDown
         Call FillComboBox(RegionCombo, "EVENT_TYPE")
     End Sub
-    Private Sub RefreshPeriodList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshPeriodList(ByVal sender As Object, ByVal e As System.EventArgs) Handles CategoryCombo.DropDown
         Call FillComboBox(CategoryCombo, "VIEW_CATEGORY")
     End Sub
-    Private Sub RefreshDayList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshDayList(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusCombo.DropDown
         Call FillComboBox(StatusCombo, "VIEW_DETAIL")
     End Sub
-    Private Sub EnableOkWhenEditable(ByVal sender As Object, ByVal e As System.EventArgs) Handles AlarmModeComboBox.SelectedIndexChanged, AlarmCountTextBox.TextChanged, AlarmMessageTextBox.TextChanged, AlarmSoundTextBox.TextChanged, AlarmRepeatComboBox.SelectedIndexChanged, GroupComboBox.SelectedIndexChanged, AlarmPeriodComboBox.SelectedIndexChanged, AlarmFromComboBox.SelectedIndexChanged, AlarmToComboBox.SelectedIndexChanged
+    Private Sub EnableOkWhenEditable(ByVal sender As Object, ByVal e As System.EventArgs) Handles LanguageCombo.SelectedIndexChanged, TypeComboBox.TextChanged, DescriptionTextBox2.TextChanged, FolderCombo.TextChanged, SortCombo.SelectedIndexChanged, GroupCombo.SelectedIndexChanged, AlarmPeriodComboBox.SelectedIndexChanged, AlarmFromComboBox.SelectedIndexChanged, AlarmTypeComboBox.SelectedIndexChanged
         If _allowCollapse = False Then
             SaveButton.Enabled = True
         End If

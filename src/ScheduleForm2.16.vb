@@ -9,27 +9,27 @@ Partial Public Class ScheduleForm2
 
         If _allowCollapse = False Then
             SaveButton.Enabled = True
-            If AllDayCheck.Checked And AppSettings.CurrentUserId = 0 Then
+            If AllDayCheck.Checked And AppSettings.DisplayPage = 0 Then
                 MsgBox(StringDecoder.DecodeString("", 60850), MsgBoxStyle.Exclamation)
             End If
         End If
     End Sub
 
-    Private Sub EnableSearchButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles jn.TextChanged
+    Private Sub EnableSearchButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NameBox.TextChanged
         If _allowCollapse = False Then SaveButton.Enabled = True
     End Sub
 
-    Private Sub FilterNumericKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles kf.KeyPress
+    Private Sub FilterNumericKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CodeTextBox.KeyPress
         If InStr(1, StringDecoder.DecodeString("", 63446), e.KeyChar) <= 0 And Convert.ToInt32(e.KeyChar) <> 8 Then e.Handled = True
     End Sub
 
-    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kf.LostFocus
+    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodeTextBox.LostFocus
         If MainTabs.SelectedIndex = 5 Then
             TimedSave()
         End If
     End Sub
 
-    Private Sub EnableSearchButtonOnLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kf.TextChanged
+    Private Sub EnableSearchButtonOnLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodeTextBox.TextChanged
         SaveButton.Enabled = True
     End Sub
 
@@ -101,7 +101,7 @@ Partial Public Class ScheduleForm2
 
                 Dim Indis As String = StringDecoder.DecodeString("", 60849)
 
-                rdata = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 59093) & AppSettings.BuildFilterClause(Nothing, Nothing, _highlightKeys, False) & StringDecoder.DecodeString("", 58980), Nothing, False, False, False, False)
+                rdata = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 59093) & AppSettings.JoinColumnValues(Nothing, Nothing, _highlightKeys, False) & StringDecoder.DecodeString("", 58980), Nothing, False, False, False, False)
 
                 For Each r In rdata.Tables(0).Select()
                     If CInt(r.Item(StringDecoder.DecodeString("", 61298))) >= i Then Indis = Indis & CStr(r.Item(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)
@@ -109,7 +109,7 @@ Partial Public Class ScheduleForm2
 
                 Indis = Indis & StringDecoder.DecodeString("", 60849)
 
-                sdata = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 61559) & AppSettings.BuildFilterClause(Nothing, Nothing, _sourceText, False) & StringDecoder.DecodeString("", 59505), Nothing, False, False, False, False)
+                sdata = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 61559) & AppSettings.JoinColumnValues(Nothing, Nothing, _sourceText, False) & StringDecoder.DecodeString("", 59505), Nothing, False, False, False, False)
                 For Each s In sdata.Tables(0).Select(StringDecoder.DecodeString("", 61234))
 
                     If Not Indis.Contains(StringDecoder.DecodeString("", 60849) & CStr(s.Item(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)) Then

@@ -10,13 +10,13 @@ Partial Public Class ScheduleForm2
         _allowCollapse = True
         GroupTree.Nodes.Clear()
         Dim ln As String = ""
-        If Len(AppSettings.FilterText) > 2 Then
-            If AppSettings.FilterText.Substring(0, 1) = "-" Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "-" Then
                 ln = ""
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "_" Then
-                ln = " AND dtblgroups.groupname Like " & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & " "
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "_" Then
+                ln = " AND dtblgroups.groupname Like " & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & " "
             Else
-                ln = " AND dtblgroups.groupname Like " & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & " "
+                ln = " AND dtblgroups.groupname Like " & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & " "
             End If
         End If
         Try
@@ -25,7 +25,7 @@ Partial Public Class ScheduleForm2
             For I As Integer = 0 To lr.Length - 1
                 Dim lp As DataRow = lr(I)
                 If _selectedGroupId = 0 Then _selectedGroupId = CInt(lp("gid"))
-                Dim lo As TreeNode = GroupTree.Nodes.Add(Convert.ToString(lp("gid")), AppSettings.DefaultLanguage(Convert.ToString(lp("groupname"))))
+                Dim lo As TreeNode = GroupTree.Nodes.Add(Convert.ToString(lp("gid")), AppSettings.CleanValue(Convert.ToString(lp("groupname"))))
                 lo.ImageIndex = 0
                 lo.SelectedImageIndex = 0
                 lo.Nodes.Add(Convert.ToString(lp("gid")), "â")
@@ -87,7 +87,7 @@ Partial Public Class ScheduleForm2
 
     Private Sub OnFromDateChanged(ByVal a As Object, ByVal lm As System.EventArgs) Handles StartDatePicker.ValueChanged, StartTimePicker.ValueChanged
         If Not _allowCollapse Then SaveButton.Enabled = True
-        Dim ln As Boolean = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))) > 0
+        Dim ln As Boolean = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))) > 0
         If ln Then
             EndDatePicker.Value = StartDatePicker.Value
             EndTimePicker.Value = StartTimePicker.Value
@@ -95,7 +95,7 @@ Partial Public Class ScheduleForm2
         SaveButton.Enabled = True
         _isDirty2 = True
         If Me.Visible Then
-            If AppSettings.Setting("") = "0" Then
+            If AppSettings.SettingValue("") = "0" Then
                 RunSearch()
             End If
         End If
@@ -103,7 +103,7 @@ Partial Public Class ScheduleForm2
 
     Private Sub OnToDateChanged(ByVal a As Object, ByVal lm As System.EventArgs) Handles EndTimePicker.ValueChanged, EndDatePicker.ValueChanged
         If Not _allowCollapse Then SaveButton.Enabled = True
-        Dim ln As Boolean = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))) > 0
+        Dim ln As Boolean = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))) > 0
         If ln Then
             EndDatePicker.Value = StartDatePicker.Value
             EndTimePicker.Value = StartTimePicker.Value
@@ -115,7 +115,7 @@ Partial Public Class ScheduleForm2
 
     Private Function ApplyGroupColor(ByVal a As String) As Boolean
 
-        Dim lt As DataRow() = _dataSet.Tables(0).Select("lid = " & AppSettings.BuildFilterClause(Nothing, Nothing, a, False) & " ")
+        Dim lt As DataRow() = _dataSet.Tables(0).Select("lid = " & AppSettings.JoinColumnValues(Nothing, Nothing, a, False) & " ")
 
         If lt.GetUpperBound(0) >= 0 Then
             If IsNumeric(CStr(lt(0).Item("lbm"))) And IsNumeric(CStr(lt(0).Item("lfc"))) Then

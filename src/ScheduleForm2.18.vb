@@ -3,15 +3,6 @@ Imports JallaTo
 Partial Public Class ScheduleForm2
     Inherits System.Windows.Forms.Form
 
-    Public Property IsFiltered As Boolean
-    Public Property IsDirty As Boolean
-    Public Property AllowExport As Boolean
-    Public Property IsDirty2 As Boolean
-    Public Property IsEnabled As Boolean
-    Public Property RowLimit As Integer
-    Public Property AllowEdit As Boolean
-    Public Property AllowDelete As Boolean
-    Public Property AllowAdd As Boolean
 
     Private Sub RefreshHours(Optional ByVal roundTotal As Boolean = False)
         _priceAmount = 0.0
@@ -22,7 +13,7 @@ Partial Public Class ScheduleForm2
             If Convert.ToInt32(IdTextBox.Text) > 0 Then
                 Try
                     Dim userFilter As String = ""
-                    If AppSettings.IsOffline = False Then userFilter = userFilter & "AND (Project_ID = " & AppSettings.CurrentUserId & " OR Project_ID = " & AppSettings.CurrentUserId & ")"
+                    If AppSettings.IsOffline = False Then userFilter = userFilter & "AND (Project_ID = " & AppSettings.DisplayPage & " OR Project_ID = " & AppSettings.DisplayPage & ")"
                     If _dataSet3 Is Nothing Then _dataSet3 = modSQL.SQL_Read_DataSet("SELECT * FROM Projects_Employees WHERE Project_Employee_ID = " & Convert.ToInt32(IdTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture) & " " & userFilter, Nothing, False, False, False, False)
 
                     Dim rate As Double = 0.0
@@ -39,7 +30,7 @@ Partial Public Class ScheduleForm2
                             End If
                             ResultsGrid.Rows.Add()
                             ResultsGrid.Item(0, ResultsGrid.Rows.Count - 1).Value = Convert.ToString(row("Project_ID"))
-                            ResultsGrid.Item(1, ResultsGrid.Rows.Count - 1).Value = Convert.ToString(FormatDateTime(row("Start_Date"), DateFormat.ShortDate))
+                            ResultsGrid.Item(1, ResultsGrid.Rows.Count - 1).Value = Convert.ToString(FormatDateTime(row("Start_Date"), Microsoft.VisualBasic.DateFormat.ShortDate))
                             ResultsGrid.Item(2, ResultsGrid.Rows.Count - 1).Value = Convert.ToString(row("Activity"))
                             ResultsGrid.Item(3, ResultsGrid.Rows.Count - 1).Value = Convert.ToString(row("Is_On_Leave"))
                             ResultsGrid.Item(4, ResultsGrid.Rows.Count - 1).Value = rate.ToString("c")
@@ -114,14 +105,14 @@ Partial Public Class ScheduleForm2
                                 Case "FIXED"
                                     description = "Fixed: " & rate.ToString("c")
                                 Case "HOURLY"
-                                    hours = engine.h(CType(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", False, DateTime.MinValue, DateTime.MinValue)
+                                    hours = engine.GetAvailableMinutes(CType(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", False, DateTime.MinValue, DateTime.MinValue)
                                     hours /= 60
                                     description = "Hours " & hours & " @ " & rate.ToString("c")
                                     cost = rate * hours
                                 Case "NONE"
                                     description = ""
                                 Case "PERSON"
-                                    hours = engine.h(CType(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", True, DateTime.MinValue, DateTime.MinValue)
+                                    hours = engine.GetAvailableMinutes(CType(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", True, DateTime.MinValue, DateTime.MinValue)
                                     hours /= 60
                                     Dim keys As New ArrayList
                                     Dim values As New ArrayList
@@ -131,7 +122,7 @@ Partial Public Class ScheduleForm2
                                     description = "People " & people & " @ " & rate.ToString("c")
                                     cost = people * rate
                                 Case "PERSON_HOURLY"
-                                    hours = engine.h(CType(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", True, DateTime.MinValue, DateTime.MinValue)
+                                    hours = engine.GetAvailableMinutes(CType(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), CType(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime), DateTime), "'" & Convert.ToString(row("Project_ID")) & "'", True, DateTime.MinValue, DateTime.MinValue)
                                     hours /= 60
                                     Dim keys As New ArrayList
                                     Dim values As New ArrayList
@@ -195,7 +186,7 @@ Partial Public Class ScheduleForm2
         End Try
     End Sub
 
-    Private Sub OnHoursGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnHoursGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
         If _isLoading2 = True Then
             MessageBox.Show("Not Available in Trial Version", "JallaTo Trial", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub

@@ -171,16 +171,12 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Public Property IsFiltered() As Boolean
 
 
-    Public Property AllowExport() As Boolean
 
 
-    Public Property AllowDelete() As Boolean
 
 
-    Public Property DateFormat() As String
 
 
 End Class

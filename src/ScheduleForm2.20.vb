@@ -193,12 +193,12 @@ Partial Public Class ScheduleForm2
         tn.Expand()
     End Sub
 
-    Private Sub OnTreeBeforeExpand(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub OnTreeBeforeExpand(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles ResultTree.BeforeExpand
         _isLoading = True
         RefreshTimer3.Enabled = True
     End Sub
 
-    Private Sub OnTreeBeforeCollapse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub OnTreeBeforeCollapse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles ResultTree.BeforeCollapse
         _isLoading = True
         RefreshTimer3.Enabled = True
     End Sub

@@ -13,7 +13,7 @@ Partial Public Class ScheduleForm2
     Friend WithEvents DetailGrid As System.Windows.Forms.DataGridView
 #End Region
 
-    Private Sub OnActionClick(ByVal a As Object, ByVal lm As System.EventArgs)
+    Private Sub OnActionClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles ResultTree.Click
 
         If _isLoading = True Then Exit Sub
 
@@ -203,7 +203,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub FilterKeyPress(ByVal a As Object, ByVal lm As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub FilterKeyPress(ByVal a As Object, ByVal lm As System.Windows.Forms.KeyPressEventArgs) Handles ValueBox.KeyPress
 
         Dim ln As String
 
@@ -218,7 +218,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub RefreshOnTabChanged(ByVal a As Object, ByVal lm As System.EventArgs)
+    Private Sub RefreshOnTabChanged(ByVal a As Object, ByVal lm As System.EventArgs) Handles ValueBox.LostFocus
 
         Dim ln As Boolean
 
@@ -232,7 +232,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub EnableOkButton(ByVal a As Object, ByVal lm As System.EventArgs)
+    Private Sub EnableOkButton(ByVal a As Object, ByVal lm As System.EventArgs) Handles ValueBox.TextChanged
 
         SaveButton.Enabled = True
 
@@ -240,7 +240,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub CloseForm(ByVal a As Object, ByVal lm As System.EventArgs) Handles CloseButton.Click
+    Private Sub CloseForm(ByVal a As Object, ByVal lm As System.EventArgs) Handles ApplyButton.Click
         Dim gh As ScheduleForm2
         gh = Me
 
@@ -300,7 +300,7 @@ Partial Public Class ScheduleForm2
         Exit Sub
     End Sub
 
-    Private Sub OnRefreshClicked(ByVal a As Object, ByVal lm As System.EventArgs) Handles ApplyButton.Click
+    Private Sub OnRefreshClicked(ByVal a As Object, ByVal lm As System.EventArgs) Handles ApplyButton3.Click
         Dim gh As ScheduleForm2
         gh = Me
 

@@ -110,7 +110,7 @@ Partial Public Class ScheduleForm2
 
             Call AppSettings.AddToList(Convert.ToInt32(Me.IdTextBox.Text))
 
-            If AppSettings.gMinCoord(StringDecoder.DecodeString("", &HEBEA)) = StringDecoder.DecodeString("", &HEE9C) Or AppSettings.gMinCoord(StringDecoder.DecodeString("", &HE686)) = StringDecoder.DecodeString("", &HEE9C) Or AppSettings.gMinCoord(StringDecoder.DecodeString("", &HEE67)) = StringDecoder.DecodeString("", &HEE9C) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", &HEBEA)) = StringDecoder.DecodeString("", &HEE9C) Or AppSettings.SettingValue(StringDecoder.DecodeString("", &HE686)) = StringDecoder.DecodeString("", &HEE9C) Or AppSettings.SettingValue(StringDecoder.DecodeString("", &HEE67)) = StringDecoder.DecodeString("", &HEE9C) Then
                 Dim objBrief As New DateFormatter
                 Dim strComment As String = ""
                 If Modal Then
@@ -120,7 +120,7 @@ Partial Public Class ScheduleForm2
                 End If
 
                 Dim blnCancelled As Boolean = False
-                If AppSettings.gMinCoord(StringDecoder.DecodeString("", &HE9EB)) = StringDecoder.DecodeString("", &HEE9C) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", &HE9EB)) = StringDecoder.DecodeString("", &HEE9C) Then
                     Dim objTestMode As New PromptForm
                     objTestMode.Message = AppSettings.FormatText(StringDecoder.DecodeString("", &HF8AE), StringDecoder.DecodeString("", &HEBAD), "", "", "")
                     objTestMode.UserName = StringDecoder.DecodeString("", &HE576)
@@ -137,7 +137,7 @@ Partial Public Class ScheduleForm2
                     strComment = StringDecoder.DecodeString("", &HF8E0) & CStr(_currentRow(StringDecoder.DecodeString("", &HE3A9))) & StringDecoder.DecodeString("", &HE02A) & Me.BuildDateKey(CDate(_currentRow(StringDecoder.DecodeString("", &HE449)))) & StringDecoder.DecodeString("", &HE02A) & Me.BuildDateKey(CDate(_currentRow(StringDecoder.DecodeString("", &HF220)))) & StringDecoder.DecodeString("", &HE66F) & strComment
                     If Len(strComment) > 250 Then strComment = strComment.Substring(0, 250)
 
-                    objBrief.WriteChangeHistory(_currentRow, CStr(_currentRow(StringDecoder.DecodeString("", &HF466))), strComment, "")
+                    objBrief.NewNoteText(_currentRow, CStr(_currentRow(StringDecoder.DecodeString("", &HF466))), strComment, "")
                 End If
 
                 '******************************
@@ -147,10 +147,10 @@ Partial Public Class ScheduleForm2
             End If
 
             Try
-                If AppSettings.gMinCoord(StringDecoder.DecodeString("", &HF06F)) = StringDecoder.DecodeString("", &HEE9C) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", &HF06F)) = StringDecoder.DecodeString("", &HEE9C) Then
                     If InStr(DescriptionTextBox2.Text, StringDecoder.DecodeString("", &HF7D6) & IdTextBox.Text & StringDecoder.DecodeString("", &HE871)) > 0 Then
                         Dim dlgResult As DialogResult
-                        If AppSettings.gMinCoord(StringDecoder.DecodeString("", &HEF84)) = StringDecoder.DecodeString("", &HEE9C) Then
+                        If AppSettings.SettingValue(StringDecoder.DecodeString("", &HEF84)) = StringDecoder.DecodeString("", &HEE9C) Then
                             dlgResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", &HF52C), StringDecoder.DecodeString("", &HF553), "", "", ""), StringDecoder.DecodeString("", &HE2E5), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If dlgResult = Windows.Forms.DialogResult.Yes Then
                                 OFRMCHANGEHISTORY(True, _sourceText)
@@ -177,9 +177,9 @@ Partial Public Class ScheduleForm2
             Fields.Add(StringDecoder.DecodeString("", &HE234) & Me.IdTextBox.Text)
             Fields.Add(StringDecoder.DecodeString("", &HEFAF) & Me.IdTextBox.Text)
             Fields.Add(StringDecoder.DecodeString("", &HEDC8) & Me.IdTextBox.Text)
-            Fields.Add(StringDecoder.DecodeString("", &HF391) & Me.IdTextBox.Text & StringDecoder.DecodeString("", &HEB62) & AppSettings.ProtectString(AppSettings.NormalizeSegments(AppSettings.getelementvalue(_sourceText, "", StringDecoder.DecodeString("", &HEDB1)), True)) & StringDecoder.DecodeString("", &HED48) & AppSettings.ProtectString(AppSettings.Recipient & StringDecoder.DecodeString("", &HE11C) & AppSettings.Subject) & StringDecoder.DecodeString("", &HF36B) & Now.ToString(StringDecoder.DecodeString("", &HE48F)) & StringDecoder.DecodeString("", &HE91C))
+            Fields.Add(StringDecoder.DecodeString("", &HF391) & Me.IdTextBox.Text & StringDecoder.DecodeString("", &HEB62) & AppSettings.AddSingleQuotes(AppSettings.NormalizeSegments(AppSettings.BuildGroupList(_sourceText, "", StringDecoder.DecodeString("", &HEDB1)), True)) & StringDecoder.DecodeString("", &HED48) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("", &HE11C) & AppSettings.Subject) & StringDecoder.DecodeString("", &HF36B) & Now.ToString(StringDecoder.DecodeString("", &HE48F)) & StringDecoder.DecodeString("", &HE91C))
             If Not NoHistory Then
-                Fields.Add(StringDecoder.DecodeString("", &HF737) & Me.IdTextBox.Text & StringDecoder.DecodeString("", &HF4A8) & AppSettings.ProtectString(AppSettings.Recipient & StringDecoder.DecodeString("", &HE11C) & AppSettings.Subject) & StringDecoder.DecodeString("", &HF36B) & Now.ToString(StringDecoder.DecodeString("", &HE48F)) & StringDecoder.DecodeString("", &HE91C))
+                Fields.Add(StringDecoder.DecodeString("", &HF737) & Me.IdTextBox.Text & StringDecoder.DecodeString("", &HF4A8) & AppSettings.AddSingleQuotes(AppSettings.Recipient & StringDecoder.DecodeString("", &HE11C) & AppSettings.Subject) & StringDecoder.DecodeString("", &HF36B) & Now.ToString(StringDecoder.DecodeString("", &HE48F)) & StringDecoder.DecodeString("", &HE91C))
             End If
             If modSQL.SQL_Write_DataSet("", "", Fields, Nothing, False) Then
                 AppSettings.PageSize = 0
@@ -191,8 +191,8 @@ Partial Public Class ScheduleForm2
                 _isPendingDelete = True
 
                 If Len(_completeText) > 0 And Not NoHistory Then
-                    Dim strType As String = AppSettings.getElement(StringDecoder.DecodeString("", &HF045), StringDecoder.DecodeString("", &HE08F))
-                    If Not (strType = "" Or strType = StringDecoder.DecodeString("", &HEBDD) Or strType = StringDecoder.DecodeString("", &HF351) Or AppSettings.gMinCoord(StringDecoder.DecodeString("", &HF6A0)) = StringDecoder.DecodeString("", &HEE9C)) Then
+                    Dim strType As String = AppSettings.IniValue(StringDecoder.DecodeString("", &HF045), StringDecoder.DecodeString("", &HE08F))
+                    If Not (strType = "" Or strType = StringDecoder.DecodeString("", &HEBDD) Or strType = StringDecoder.DecodeString("", &HF351) Or AppSettings.SettingValue(StringDecoder.DecodeString("", &HF6A0)) = StringDecoder.DecodeString("", &HEE9C)) Then
                         Dim objPDF As New OptionsDialog
                         objPDF.SilentMode = True
                         objPDF.DoModalPOD = True

@@ -6,9 +6,6 @@ Partial Public Class ScheduleForm2
     Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
 
-    Public Property IsFiltered As Boolean
-    Public Property AllowEdit As Boolean
-    Public Property AllowDelete As Boolean
 
 #Region " Sync Date Pickers "
 
@@ -16,19 +13,19 @@ Partial Public Class ScheduleForm2
         Try
 
             If StartArray.Count > 0 Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 61378)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61378)) = StringDecoder.DecodeString("", 61084) Then
                     Dim sPrompt As Boolean
                     sPrompt = False
-                    If CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate)) = CDate(FormatDateTime(CDate(StartArray(0)), DateFormat.ShortDate)) Then
+                    If CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate)) = CDate(FormatDateTime(CDate(StartArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate)) Then
                         sPrompt = True
-                    ElseIf CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate)) = _
-                    CDate(FormatDateTime(CDate(EndArray(0)), DateFormat.ShortDate)) Then
+                    ElseIf CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate)) = _
+                    CDate(FormatDateTime(CDate(EndArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate)) Then
                         sPrompt = True
-                    ElseIf CDate(FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)) = _
-                    CDate(FormatDateTime(CDate(StartArray(0)), DateFormat.LongTime)) Then
+                    ElseIf CDate(FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)) = _
+                    CDate(FormatDateTime(CDate(StartArray(0)), Microsoft.VisualBasic.DateFormat.LongTime)) Then
                         sPrompt = True
-                    ElseIf CDate(FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)) = _
-                    CDate(FormatDateTime(CDate(EndArray(0)), DateFormat.LongTime)) Then
+                    ElseIf CDate(FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)) = _
+                    CDate(FormatDateTime(CDate(EndArray(0)), Microsoft.VisualBasic.DateFormat.LongTime)) Then
                         sPrompt = True
                     End If
 
@@ -46,10 +43,10 @@ Partial Public Class ScheduleForm2
             End If
 
             If StartArray.Count > 0 Then
-                StartDatePicker.Value = CDate(FormatDateTime(CDate(StartArray(0)), DateFormat.ShortDate))
-                EndDatePicker.Value = CDate(FormatDateTime(CDate(EndArray(0)), DateFormat.ShortDate))
-                StartTimePicker.Value = CDate(FormatDateTime(CDate(StartArray(0)), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(StartArray(0)), DateFormat.LongTime))
-                EndTimePicker.Value = CDate(FormatDateTime(CDate(EndArray(0)), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(EndArray(0)), DateFormat.LongTime))
+                StartDatePicker.Value = CDate(FormatDateTime(CDate(StartArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate))
+                EndDatePicker.Value = CDate(FormatDateTime(CDate(EndArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate))
+                StartTimePicker.Value = CDate(FormatDateTime(CDate(StartArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(StartArray(0)), Microsoft.VisualBasic.DateFormat.LongTime))
+                EndTimePicker.Value = CDate(FormatDateTime(CDate(EndArray(0)), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(EndArray(0)), Microsoft.VisualBasic.DateFormat.LongTime))
             End If
         Catch ex As Exception
             MsgBox(StringDecoder.DecodeString("", 62218) & Err.Description)
@@ -71,10 +68,10 @@ Partial Public Class ScheduleForm2
                             oForm = New ScheduleForm2
                             oForm.LoadEntry(0, 0, "", "")
                             oForm.SetRowLocked(CInt(IdTextBox.Text), True)
-                            oForm.StartDatePicker.Value = CDate(FormatDateTime(CDate(StartArray(i)), DateFormat.ShortDate))
-                            oForm.EndDatePicker.Value = CDate(FormatDateTime(CDate(EndArray(i)), DateFormat.ShortDate))
-                            oForm.StartTimePicker.Value = CDate(FormatDateTime(CDate(StartArray(i)), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(StartArray(i)), DateFormat.LongTime))
-                            oForm.EndTimePicker.Value = CDate(FormatDateTime(CDate(EndArray(i)), DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(EndArray(i)), DateFormat.LongTime))
+                            oForm.StartDatePicker.Value = CDate(FormatDateTime(CDate(StartArray(i)), Microsoft.VisualBasic.DateFormat.ShortDate))
+                            oForm.EndDatePicker.Value = CDate(FormatDateTime(CDate(EndArray(i)), Microsoft.VisualBasic.DateFormat.ShortDate))
+                            oForm.StartTimePicker.Value = CDate(FormatDateTime(CDate(StartArray(i)), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(StartArray(i)), Microsoft.VisualBasic.DateFormat.LongTime))
+                            oForm.EndTimePicker.Value = CDate(FormatDateTime(CDate(EndArray(i)), Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(CDate(EndArray(i)), Microsoft.VisualBasic.DateFormat.LongTime))
                             oForm.AllowDelete = True
                             oForm.SaveSchedule(False, False, True, True, False, False)
                             oForm.Dispose()
@@ -96,8 +93,8 @@ Partial Public Class ScheduleForm2
         Dim oFormat As New DateFormatter
 
         sText = sText & StringDecoder.DecodeString("", 57594) & IdTextBox.Text
-        sText = sText & StringDecoder.DecodeString("", 61800) & oFormat.FormatDateShort(CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)))
-        sText = sText & StringDecoder.DecodeString("", 60359) & oFormat.FormatDateShort(CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)))
+        sText = sText & StringDecoder.DecodeString("", 61800) & oFormat.FormatDateShort(CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
+        sText = sText & StringDecoder.DecodeString("", 60359) & oFormat.FormatDateShort(CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
         oFormat = Nothing
         sText = sText & StringDecoder.DecodeString("", 62453) & TypeComboBox.Text
         sText = sText & StringDecoder.DecodeString("", 57418) & DescriptionTextBox2.Text

@@ -7,17 +7,6 @@ Partial Public Class ScheduleForm2
 
 #Region "Properties"
 
-    Public Property IsFiltered As Boolean
-
-    Public Property IsDirty As Boolean
-
-    Public Property AllowExport As Boolean
-
-    Public Property AllowDelete As Boolean
-
-    Public Property AllowAdd As Boolean
-
-    Public Property DateFormat As String
 
 #End Region
 
@@ -164,7 +153,7 @@ Partial Public Class ScheduleForm2
                     formatter.SetFilterValue(_currentRow, "#UID_2537", "#NUMR_69", input)
                 Else
                     If Len(FolderCombo.Text) > 3 Then
-                        formatter.SetLookupFilter(_currentRow, "#UID_2537", "117", FolderCombo.Text, AppSettings.TableName(StringDecoder.DecodeString("", 63379)), "list=true,height=225,nopinwin=true,width=400,readOnly=true")
+                        formatter.SetLookupFilter(_currentRow, "#UID_2537", "117", FolderCombo.Text, AppSettings.SettingValue(StringDecoder.DecodeString("", 63379)), "list=true,height=225,nopinwin=true,width=400,readOnly=true")
                         answer = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 62667), StringDecoder.DecodeString("", 59631), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     Else
                         answer = Windows.Forms.DialogResult.Yes
@@ -173,7 +162,7 @@ Partial Public Class ScheduleForm2
                     If answer = Windows.Forms.DialogResult.Yes Then
                         If Len(_sourceText) > 2 Then
                             formatter.SetFilterValue(_currentRow, "#UID_2537", "#NUMR_69", _sourceText)
-                            formatter.SetSecondaryFilterValue(_currentRow, "#UID_2537", "#NUMR_70", _sourceText)
+                            formatter.SetFilterValue(_currentRow, "#UID_2537", "#NUMR_70", _sourceText)
                         End If
                     End If
                 End If
@@ -183,14 +172,14 @@ Partial Public Class ScheduleForm2
                 MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 61783), StringDecoder.DecodeString("", 63416), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                 Dim sqlCmd As String = ""
-                JallaTo.modSQL.SQL_Write_DataSet(sqlCmd, StringDecoder.DecodeString("", 63036) + AppSettings.EscapeQuotes(IdTextBox.Text) + StringDecoder.DecodeString("", 61092) + AppSettings.EscapeQuotes(FolderCombo.Text) + StringDecoder.DecodeString("", 62315) + AppSettings.EscapeQuotes(AppSettings.Tag + StringDecoder.DecodeString("", 57628) + AppSettings.HostName) + StringDecoder.DecodeString("", 62315) + Now.ToString(StringDecoder.DecodeString("", 58511)) + StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
+                JallaTo.modSQL.SQL_Write_DataSet(sqlCmd, StringDecoder.DecodeString("", 63036) + AppSettings.AddSingleQuotes(IdTextBox.Text) + StringDecoder.DecodeString("", 61092) + AppSettings.AddSingleQuotes(FolderCombo.Text) + StringDecoder.DecodeString("", 62315) + AppSettings.AddSingleQuotes(AppSettings.Subject + StringDecoder.DecodeString("", 57628) + AppSettings.HostName) + StringDecoder.DecodeString("", 62315) + Now.ToString(StringDecoder.DecodeString("", 58511)) + StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
             Catch ex As Exception
                 MsgBox(StringDecoder.DecodeString("", 57833) + Err.Description)
             End Try
         End If
     End Sub
 
-    Private Sub EditSelectedPage(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub EditSelectedPage(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles EntriesGrid.CellClick
         If _isLoading2 Then
             MessageBox.Show(StringDecoder.DecodeString("", 59623), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else

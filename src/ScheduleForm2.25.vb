@@ -110,7 +110,7 @@ Partial Public Class ScheduleForm2
                         If IsNumeric(cgb_element) Then itemCount += 1
                     Next
 
-                    Dim uv_title As String = String.Concat(StringDecoder.DecodeString("", 62962), AppSettings.NormalizeSegments(_emailAddress, False), StringDecoder.DecodeString("", 57432), CStr(itemCount), StringDecoder.DecodeString("", 59041), AppSettings.NormalizeSegments(AppSettings.FormatKeyList(selectedKeys, "", StringDecoder.DecodeString("", 60849)), False), StringDecoder.DecodeString("", 62106))
+                    Dim uv_title As String = String.Concat(StringDecoder.DecodeString("", 62962), AppSettings.NormalizeSegments(_emailAddress, False), StringDecoder.DecodeString("", 57432), CStr(itemCount), StringDecoder.DecodeString("", 59041), AppSettings.NormalizeSegments(AppSettings.BuildGroupList(selectedKeys, "", StringDecoder.DecodeString("", 60849)), False), StringDecoder.DecodeString("", 62106))
                     Dim uv_response As Windows.Forms.DialogResult = MessageBox.Show(uv_title, StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
                     Dim bgd_write As String = ""
@@ -158,11 +158,11 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub ShowButtonMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowButtonMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditButton.Click
         ButtonMenu.Show(EditButton, New Point(1, EditButton.Height))
     End Sub
 
-    Private Sub AssignItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AssignItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextViewItem.Click
 
         If SaveButton.Enabled = True Then
             MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57503), StringDecoder.DecodeString("", 60549), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -179,10 +179,10 @@ Partial Public Class ScheduleForm2
         End If
 
         Try
-            If AppSettings.Setting(StringDecoder.DecodeString("", 58501)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 58501)) = StringDecoder.DecodeString("", 61084) Then
                 'this data add only...
                 Dim groupSetting As String
-                groupSetting = AppSettings.Setting(StringDecoder.DecodeString("", 61744))
+                groupSetting = AppSettings.SettingValue(StringDecoder.DecodeString("", 61744))
                 Dim matched As Boolean = False
                 If groupSetting.Contains(StringDecoder.DecodeString("", 61277)) Then
                     matched = True
@@ -226,7 +226,7 @@ Partial Public Class ScheduleForm2
 
 
                     Dim formatter As New DateFormatter
-                    formatter.LoadTemplates(String.Concat(AppSettings.SourceFolder, StringDecoder.DecodeString("", 62730)), groupTemplate, writeTemplate)
+                    formatter.LoadTemplate(String.Concat(AppSettings.SourceFolder, StringDecoder.DecodeString("", 62730)), groupTemplate, writeTemplate)
 
                     Dim groupText As String = formatter.RenderTemplate(Nothing, 0, groupTemplate, _currentRow)
                     Dim writeText As String = formatter.RenderTemplate(Nothing, 0, writeTemplate, _currentRow)
@@ -268,19 +268,19 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub NotesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NotesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextEditItem.Click
         Call ShowNotes()
     End Sub
 
-    Private Sub CopyItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
         Call CopyToGroups()
     End Sub
 
-    Private Sub ChooseFileItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChooseFileItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMenuItem.Click
         Call ChooseFile()
     End Sub
 
-    Private Sub SavePagesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SavePagesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextDeleteItem.Click
         Call SavePages("")
     End Sub
 

@@ -83,7 +83,7 @@ Partial Public Class ScheduleForm2
         msc = msc.Replace("[CurrentCategory]", CategoryComboBox2.Text)
         msc = msc.Replace("[CurrentSort]", SortCombo.Text)
 
-        msc0 = AppSettings.PrepareScript(msc).Split(CChar(vbCr))
+        msc0 = AppSettings.Char10ToCRLF(msc).Split(CChar(vbCr))
         If msc0.GetUpperBound(0) >= 0 Then
             For Each mscl In msc0
                 mscl = mscl.Trim & "|"
@@ -113,16 +113,16 @@ Partial Public Class ScheduleForm2
                     End If
                     If rvalbl Then
                         msc1(3) = msc1(3).Replace("[CurrentScheduleId]", IdTextBox.Text)
-                        msc1(3) = msc1(3).Replace("[PreviousStartTime]", CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime)).ToString("yyyy-MM-dd HH:mm:ss"))
-                        msc1(3) = msc1(3).Replace("[PreviousEndTime]", CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime)).ToString("yyyy-MM-dd HH:mm:ss"))
-                        fdow = CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate)).DayOfWeek
+                        msc1(3) = msc1(3).Replace("[PreviousStartTime]", CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)).ToString("yyyy-MM-dd HH:mm:ss"))
+                        msc1(3) = msc1(3).Replace("[PreviousEndTime]", CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)).ToString("yyyy-MM-dd HH:mm:ss"))
+                        fdow = CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate)).DayOfWeek
                         If fdow = 0 Then fdow = 7
-                        msc1(3) = msc1(3).Replace("[PreviousWeekSunday]", DateAdd(DateInterval.Day, -fdow + 1, CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate))).ToString("yyyy-MM-dd HH:mm:ss"))
-                        msc1(3) = msc1(3).Replace("[PreviousWeekSaturday]", DateAdd(DateInterval.Day, -fdow + 8, CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate))).ToString("yyyy-MM-dd HH:mm:ss"))
+                        msc1(3) = msc1(3).Replace("[PreviousWeekSunday]", DateAdd(DateInterval.Day, -fdow + 1, CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))).ToString("yyyy-MM-dd HH:mm:ss"))
+                        msc1(3) = msc1(3).Replace("[PreviousWeekSaturday]", DateAdd(DateInterval.Day, -fdow + 8, CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))).ToString("yyyy-MM-dd HH:mm:ss"))
 
                         If IsNumeric(msc1(2)) Then 'Dont calculate if not numeric
-                            msc1(3) = msc1(3).Replace("[EndPrevious]", DateAdd(DateInterval.Minute, CDbl(msc1(2)), CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
-                            msc1(3) = msc1(3).Replace("[StartAfter]", DateAdd(DateInterval.Minute, CDbl(msc1(2)), CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
+                            msc1(3) = msc1(3).Replace("[EndPrevious]", DateAdd(DateInterval.Minute, CDbl(msc1(2)), CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
+                            msc1(3) = msc1(3).Replace("[StartAfter]", DateAdd(DateInterval.Minute, CDbl(msc1(2)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
                         End If
 
                         msc1(3) = msc1(3).Replace("[TOP]", "TOP 20000")
@@ -201,18 +201,18 @@ Partial Public Class ScheduleForm2
                             _totalAmount *= CInt(msc1(2))
                         ElseIf msc1(1) = "TOTALMINUTES" Or msc1(1) = "TOTALHOURS" Then
                             If msc1(3).Contains("[StartAfter") Then
-                                msc1(3) = msc1(3).Replace("[StartAfter", DateAdd(DateInterval.Minute, 0 - CInt(msc1(4)), CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
+                                msc1(3) = msc1(3).Replace("[StartAfter", DateAdd(DateInterval.Minute, 0 - CInt(msc1(4)), CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
                             End If
                             If msc1(3).Contains("[EndPrevious") Then
-                                msc1(3) = msc1(3).Replace("[EndPrevious", DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
+                                msc1(3) = msc1(3).Replace("[EndPrevious", DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
                             End If
                             If Using_SQL_Server Then
                                 msc1(3) = msc1(3).Replace("[DECRYPT]", "ENCRYPTBYPASSPHRASE")
                             End If
-                            tmpdt5 = DateAdd(DateInterval.Minute, 0 - CInt(msc1(4)), CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime)))
-                            tmpdt6 = DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime)))
-                            tmpdt7 = CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime))
-                            tmpdt3 = CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime))
+                            tmpdt5 = DateAdd(DateInterval.Minute, 0 - CInt(msc1(4)), CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
+                            tmpdt6 = DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
+                            tmpdt7 = CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                            tmpdt3 = CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
                             ds = SQL_Read_DataSet(msc1(3), Nothing, False, False, False, False)
                             For Each dr In ds.Tables(0).Select()
                                 If CDate(dr("ScheduleStartTime")) < tmpdt5 Then dr("ScheduleStartTime") = tmpdt5
@@ -278,9 +278,9 @@ Partial Public Class ScheduleForm2
                             Next
                         ElseIf msc1(1) = "MINUTES" Or msc1(1) = "HOURS" Then
                             If msc1(1).Substring(0, 1) = "M" Then
-                                _totalAmount += DateDiff(DateInterval.Minute, CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime)), CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime)), Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+                                _totalAmount += DateDiff(DateInterval.Minute, CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
                             Else
-                                _totalAmount -= DateDiff(DateInterval.Minute, CDate(FormatDateTime(Me.StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, DateFormat.LongTime)), CDate(FormatDateTime(Me.EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, DateFormat.LongTime)), Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+                                _totalAmount -= DateDiff(DateInterval.Minute, CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
                             End If
                         ElseIf msc1(1) = "ISNUMERIC" Or msc1(1) = "TOTAL" Then
                             For Each ctl In Controls.Find(msc1(2), True)
@@ -478,7 +478,7 @@ Partial Public Class ScheduleForm2
                                     End If
                                 ElseIf msg.Substring(0, 11) = "CUSTSTATUS:" Then
                                     Try
-                                        SQL_Write_DataSet("", "INSERT INTO CustomerRef (CustomerID, CustomerRefVar, CustomerRefMod, CustomerRefDTS) VALUES ('" & IdTextBox.Text.Replace("'", "''") & "', '" & AppSettings.SqlText(msg.Substring(11)) & "', '" & AppSettings.SqlText(AppSettings.Recipient & "@" & AppSettings.Subject) & "', '" & Now().ToString("yyyy-MM-dd HH:mm:ss") & "')", Nothing, Nothing, False)
+                                        SQL_Write_DataSet("", "INSERT INTO CustomerRef (CustomerID, CustomerRefVar, CustomerRefMod, CustomerRefDTS) VALUES ('" & IdTextBox.Text.Replace("'", "''") & "', '" & AppSettings.AddSingleQuotes(msg.Substring(11)) & "', '" & AppSettings.AddSingleQuotes(AppSettings.Recipient & "@" & AppSettings.Subject) & "', '" & Now().ToString("yyyy-MM-dd HH:mm:ss") & "')", Nothing, Nothing, False)
                                     Catch ex
                                         MsgBox("Error updating Statistics: " & Err.Description)
                                     End Try

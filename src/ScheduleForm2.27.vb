@@ -12,7 +12,7 @@ Partial Public Class ScheduleForm2
     Friend WithEvents DeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
 
     Private Sub ImportRecords()
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63309)) <> StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 63309)) <> StringDecoder.DecodeString("", 61084) Then
             Me.AllowDelete = True
         End If
 
@@ -92,7 +92,7 @@ Partial Public Class ScheduleForm2
         Me.OpenReport()
     End Sub
 
-    Private Sub ClearFilterClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ClearFilterClick(ByVal sender As Object, ByVal e As EventArgs) Handles DescriptionTextBox.GotFocus
         Me._allowCollapse = True
 
         If Me.DescriptionTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 62800), StringDecoder.DecodeString("", 58822), "", "", "") Then
@@ -103,7 +103,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub FilterTimerTick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FilterTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles DescriptionTextBox.TextChanged
         If Me._allowCollapse = False Then
             If Me.DescriptionTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 62800), StringDecoder.DecodeString("", 58822), "", "", "") Then
                 Exit Sub
@@ -116,7 +116,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub ExpandTreeNodes(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExpandTreeNodes(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
         Me._allowCollapse = True
         Me.RefreshTimer.Enabled = False
 
@@ -140,7 +140,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub AddRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AddRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles ExitMenuItem.Click
 
         Dim t As New EntryEditorForm
 
@@ -157,7 +157,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub EditRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub EditRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles ExportMenuItem.Click
         Dim t As New EntryEditorForm
         t.ParentId = -1
         t.EntryId = -1
@@ -172,7 +172,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub DuplicateRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DuplicateRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenuItem.Click
         Dim t As New EntryEditorForm
         t.ParentId = -1
 
@@ -186,7 +186,7 @@ Partial Public Class ScheduleForm2
         Me.RefreshGrid()
     End Sub
 
-    Private Sub CopyRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CopyRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles ClearMenuItem.Click
         Dim t As New EntryEditorForm
         t.ParentId = -1
         t.EntryId = -3
@@ -200,7 +200,7 @@ Partial Public Class ScheduleForm2
         Me.RefreshGrid()
     End Sub
 
-    Private Sub ViewRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ViewRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles CollapseItem.Click
         Dim appt_state As String
         Try
             appt_state = CStr(Me.DetailGrid.CurrentRow.Cells(0).Value).Substring(0, 1)
@@ -220,7 +220,7 @@ Partial Public Class ScheduleForm2
         End Try
     End Sub
 
-    Private Sub EditCellClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub EditCellClick(ByVal sender As Object, ByVal e As EventArgs) Handles ImportItem.Click
         Dim appt_state As String
         Dim t As EntryEditorForm
 
@@ -246,7 +246,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub DeleteRecordClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DeleteRecordClick(ByVal sender As Object, ByVal e As EventArgs) Handles ExpandItem.Click
 
         If Me._isLoading2 = True Then
             MessageBox.Show(StringDecoder.DecodeString("", 59623), "JallaTo", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -273,7 +273,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub ConfirmDeleteClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ConfirmDeleteClick(ByVal sender As Object, ByVal e As EventArgs) Handles MoveItem.Click
         If Me._isLoading2 = True Then
             Dim result As DialogResult = MessageBox.Show(StringDecoder.DecodeString("", 59623), "JallaTo", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -294,7 +294,7 @@ Partial Public Class ScheduleForm2
         Me.RefreshGrid()
     End Sub
 
-    Private Sub ShowRowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub ShowRowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DetailGrid.CellClick
 
         If IsNumeric(Convert.ToInt32(Me.DetailGrid.CurrentRow.Cells(0).Value)) = True _
                               Then
@@ -309,7 +309,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub CellClickMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub CellClickMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DetailsGrid.CellClick
         Dim appt_state As String
         Dim t As EntryEditorForm
 

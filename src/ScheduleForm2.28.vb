@@ -9,7 +9,7 @@ Partial Public Class ScheduleForm2
 
 #Region "GROUPS"
 
-    Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportItem.Click
         If _isLoading2 = True Then
             MessageBox.Show(StringDecoder.DecodeString("The 'Edit Grouping' switch is disabled in Read-Only Mode.", 59623), StringDecoder.DecodeString("Read-Only Mode", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -49,7 +49,7 @@ Partial Public Class ScheduleForm2
         LoadGroups()
     End Sub
 
-    Private Sub OnEditClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnEditClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMenuItem2.Click
         Dim xForm As New EntryEditorForm
         xForm.Mode = -1
         xForm.EntryId = -5
@@ -63,7 +63,7 @@ Partial Public Class ScheduleForm2
 
 #Region "ROOMS"
 
-    Private Sub OnAfterCollapse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnAfterCollapse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles GroupTree.AfterCollapse
         If e.Node.ImageIndex = 2 Then 'Safety
             e.Node.ImageIndex = 0
             e.Node.SelectedImageIndex = 0
@@ -72,7 +72,7 @@ Partial Public Class ScheduleForm2
         _currentKey = _currentKey.Replace(StringDecoder.DecodeString(Chr(34) & "<", 60849) & e.Node.Name & StringDecoder.DecodeString(">" & Chr(34), 60849), "")
     End Sub
 
-    Private Sub OnNodeSelected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnNodeSelected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles GroupTree.AfterExpand
         If Not e.Node Is Nothing Then
             If e.Node.ImageIndex = 0 Then
                 e.Node.ImageIndex = 2
@@ -81,7 +81,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub OnBeforeExpand(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub OnBeforeExpand(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles GroupTree.BeforeExpand
         If _allowCollapse = False Then
             If e.Action = TreeViewAction.Expand Then
                 GroupTree.CollapseAll()
@@ -109,7 +109,7 @@ Partial Public Class ScheduleForm2
         For Each xMIT As TreeNode In xGroupNode.Nodes
             PopulateGroupNodes(xMIT, xData)
             For Each xRow As DataRow In xData.Tables(0).Select(StringDecoder.DecodeString("RoomUID  ='", 62319) & xMIT.Name, StringDecoder.DecodeString("Weight", 62085))
-                Dim xRoom As TreeNode = xMIT.Nodes.Add(CStr(xRow(StringDecoder.DecodeString("UID", 57465))), AppSettings.FormatName(CStr(xRow(StringDecoder.DecodeString("name", 61316)))))
+                Dim xRoom As TreeNode = xMIT.Nodes.Add(CStr(xRow(StringDecoder.DecodeString("UID", 57465))), AppSettings.CleanValue(CStr(xRow(StringDecoder.DecodeString("name", 61316)))))
                 xRoom.ToolTipText = toolsButton(xRow)
                 xRoom.ImageIndex = 1
                 xRoom.SelectedImageIndex = 1

@@ -119,22 +119,22 @@ Partial Public Class ScheduleForm2
             End If
 
             Dim tq As String = ""
-            If Len(AppSettings.FilterText) > 2 Then
-                If AppSettings.FilterText.Substring(0, 1) = "7" Then
+            If Len(AppSettings.ExtraFilter) > 2 Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = "7" Then
                     tq = ""
-                ElseIf AppSettings.FilterText.Substring(0, 1) = "6" Then
-                    tq = StringDecoder.DecodeString("", 60665) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & StringDecoder.DecodeString("", 59505)
+                ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "6" Then
+                    tq = StringDecoder.DecodeString("", 60665) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & StringDecoder.DecodeString("", 59505)
                 Else
-                    tq = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505)
+                    tq = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505)
                 End If
             End If
-            appobj = AppSettings.JoinColumnValues(SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 61585) & t.Name & strRedEvents & chtview_w & _filterText & tq, Nothing, False, False, False, False).Tables(0).Select(), StringDecoder.DecodeString("", 57465), "", False)
+            appobj = AppSettings.JoinColumnValues(SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 61585) & t.Name & strRedEvents & chtview_w & _filterText & tq, Nothing, False, False, False, False).Tables(0).Select(), StringDecoder.DecodeString("", 57465), "", False)
 
             Dim appts As DataRow()
             If True Or SaveMenuItem3.Checked Then
                 _flaggedNodes.Clear()
-                Dim d1 As Date = CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-                Dim d2 As Date = CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+                Dim d1 As Date = CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                Dim d2 As Date = CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
 
                 Dim sXF As String = StringDecoder.DecodeString("", 60493) & IdTextBox.Text & StringDecoder.DecodeString("", 59874) & d2.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 59718) & d1.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 60560) & appobj & StringDecoder.DecodeString("", 59505)
@@ -153,7 +153,7 @@ Partial Public Class ScheduleForm2
                 If SaveMenuItem3.Checked Then
                     appobj = AppSettings.JoinColumnValues(Nothing, Nothing, appobj_new, False)
                     dstr = Nothing
-                    Dim sSQLS As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 61556) & stmp & StringDecoder.DecodeString("", 59505)
+                    Dim sSQLS As String = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 61556) & stmp & StringDecoder.DecodeString("", 59505)
                     Dim RID As String = AppSettings.JoinColumnValues(SQL_Read_DataSet(sSQLS, Nothing, False, False, False, False).Tables(0).Select(), StringDecoder.DecodeString("", 58281), "", False)
 
                     appobj = AppSettings.JoinColumnValues(Nothing, Nothing, appobj & StringDecoder.DecodeString("", 60849) & RID, False)
@@ -196,7 +196,7 @@ Partial Public Class ScheduleForm2
                 For Each dr In appts
 
 
-                    tNode = t.Nodes.Add(Convert.ToString(dr(StringDecoder.DecodeString("", 58281))), AppSettings.RemoveAllTags(Convert.ToString(dr(StringDecoder.DecodeString("", 61316)))))
+                    tNode = t.Nodes.Add(Convert.ToString(dr(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(Convert.ToString(dr(StringDecoder.DecodeString("", 61316)))))
                     tNode.ToolTipText = toolsButton(dr)
                     tNode.ImageIndex = 1
                     tNode.SelectedImageIndex = 1
@@ -251,8 +251,8 @@ Partial Public Class ScheduleForm2
                         FillTreeView(tNode, 0, False)
                     End If
                 Next
-                If appts.GetUpperBound(0) >= (AppSettings.RecordLimit - 1) Then
-                    aNode = t.Nodes.Add(StringDecoder.DecodeString("", 60944), StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RecordLimit) & StringDecoder.DecodeString("", 59505))
+                If appts.GetUpperBound(0) >= (AppSettings.RetryCount - 1) Then
+                    aNode = t.Nodes.Add(StringDecoder.DecodeString("", 60944), StringDecoder.DecodeString("", 58101) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59505))
                     aNode.ImageIndex = 1
                     aNode.SelectedImageIndex = 1
                 End If

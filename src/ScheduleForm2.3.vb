@@ -23,7 +23,7 @@ Partial Public Class ScheduleForm2
     Private _isPrivate As Boolean = False
     Private _isAllDay As Boolean = False
     Private _category As String = ""
-    Private _colorBackHex As String = AppSettings.i(StringDecoder.DecodeString("", 62162), StringDecoder.DecodeString("", 57550))
+    Private _colorBackHex As String = AppSettings.IniValue(StringDecoder.DecodeString("", 62162), StringDecoder.DecodeString("", 57550))
     Private _colorTextHex As String = ""
     Private _categoryText As String = ""
     Private _isLoading2 As Boolean = True
@@ -93,29 +93,29 @@ Partial Public Class ScheduleForm2
         'Add any initialization after the InitializeComponent() call
         InitializeControls()
 
-        If AppSettings.ac(StringDecoder.DecodeString("", 60037)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 60037)) = StringDecoder.DecodeString("", 61084) Then
             _isDragging = True
         End If
 
-        If AppSettings.ac(StringDecoder.DecodeString("", 58614)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 58614)) = StringDecoder.DecodeString("", 61084) Then
             _hasLinkChanges = True
         End If
 
-        If AppSettings.ac(StringDecoder.DecodeString("", 58287)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 58287)) = StringDecoder.DecodeString("", 61084) Then
             _isLoaded = True
         End If
 
-        If AppSettings.ac(StringDecoder.DecodeString("", 58377)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 58377)) = StringDecoder.DecodeString("", 61084) Then
             _suppressRefresh = True
         End If
 
-        If AppSettings.ac(StringDecoder.DecodeString("", 60912)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 60912)) = StringDecoder.DecodeString("", 61084) Then
             _isResizing = True
         End If
 
-        If IsNumeric(AppSettings.ac(StringDecoder.DecodeString("", 59528))) Then
+        If IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 59528))) Then
 
-            _displayOrder = CShort(AppSettings.ac(StringDecoder.DecodeString("", 59528)))
+            _displayOrder = CShort(AppSettings.SettingValue(StringDecoder.DecodeString("", 59528)))
 
         End If
 

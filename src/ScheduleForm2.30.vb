@@ -19,7 +19,7 @@ Partial Public Class ScheduleForm2
             'Add To Tree
             Dim treeNode As TreeNode = AttachTonode.Nodes.Add( _
                                                              Convert.ToString(Row("")), _
-                                                             AppSettings.BuildRoomDisplay(Convert.ToString(Row(""))) _
+                                                             AppSettings.CleanValue(Convert.ToString(Row(""))) _
                                                              )
 
             treeNode.ImageIndex = 0
@@ -83,7 +83,7 @@ Partial Public Class ScheduleForm2
     End Sub
 
 
-    Private Sub OnGroupTreeBeforeSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub OnGroupTreeBeforeSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles GroupTree.BeforeSelect
         If e.Action = TreeViewAction.ByMouse And e.Node.Name <> "Rooms" Then
             'Stop checking of our root directories
             e.Cancel = Not TryOpenNode(e.Node)

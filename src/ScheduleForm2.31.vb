@@ -12,51 +12,9 @@ Imports JallaTo.modMain
 Partial Public Class ScheduleForm2
     Inherits Form
 
-    Private _dataSet As System.Data.DataSet
-    Private _flaggedNodes As ArrayList
-    Private _addedItems As ArrayList
-    Private _loadedTable As System.Data.DataTable
-    Private _expensesDataSet As System.Data.DataSet
-    Private _isNewEvent As Boolean
-    Private _isChanged As Boolean
-    Private _selectedId As Integer
-    Private _imagePath As String
-    Private _sourceText As String
-    Private _highlightKeys As String
-    Private _editedText As String
-    Private _allowCollapse As Boolean
 
 #Region " Windows Form Designer generated code "
 
-    Friend WithEvents ColorSwatch As Windows.Forms.PictureBox
-    Friend WithEvents AppState As System.Windows.Forms.CheckBox
-    Friend WithEvents FilterComboBox As Windows.Forms.ComboBox
-
-    Friend WithEvents TreeContextMenu As Windows.Forms.ContextMenuStrip
-
-    Friend WithEvents GroupTree As System.Windows.Forms.TreeView
-    Friend WithEvents FilterTree As System.Windows.Forms.TreeView
-
-    Friend WithEvents ImagePicture As Windows.Forms.PictureBox
-
-    Friend WithEvents DeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents StatusLabel4 As System.Windows.Forms.Label
-    Friend WithEvents TypeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DateColumn2 As Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents AddMenuItem As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CloseMenuItem As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CollapseMenuItem As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PrefsMenuItem As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MenuSeparator3 As Windows.Forms.ToolStripSeparator
-    Friend WithEvents GeneralTab As Windows.Forms.TabPage
-    Friend WithEvents ExportMenuItem2 As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TreeMenu As Windows.Forms.ContextMenuStrip
-    Friend WithEvents SearchTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ClearMenuItem2 As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ExportMenuItem5 As Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SaveButton As System.Windows.Forms.Button
-    Friend WithEvents IconList As System.Windows.Forms.ImageList
-    Friend WithEvents IdTextBox As System.Windows.Forms.TextBox
 #End Region
 
     Private Function TryOpenNode(node As TreeNode) As Boolean
@@ -232,7 +190,7 @@ Partial Public Class ScheduleForm2
         Return True
     End Function
 
-    Private Sub OnTreeMouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub OnTreeMouseUp(sender As Object, e As MouseEventArgs) Handles GroupTree.MouseUp
         _selectedId = 0
         If e.Button = MouseButtons.Right Then
             Dim node As TreeNode
@@ -266,18 +224,18 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub ShowSelectedNodeText(sender As Object, e As TreeViewEventArgs)
+    Private Sub ShowSelectedNodeText(sender As Object, e As TreeViewEventArgs) Handles FilterTree.AfterCollapse
         SearchTextBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 62800), StringDecoder.DecodeString("", 58822), "", "", "")
     End Sub
 
-    Private Sub OnBeforeCollapse(sender As Object, e As TreeViewCancelEventArgs)
+    Private Sub OnBeforeCollapse(sender As Object, e As TreeViewCancelEventArgs) Handles FilterTree.BeforeExpand
         If Not _allowCollapse Then
             FilterTree.CollapseAll()
             LoadPageNodes(e.Node, 0)
         End If
     End Sub
 
-    Private Sub ToggleNodeMark(sender As Object, e As TreeViewCancelEventArgs)
+    Private Sub ToggleNodeMark(sender As Object, e As TreeViewCancelEventArgs) Handles FilterTree.BeforeSelect
         If e.Action = TreeViewAction.ByMouse Then
             _isNewEvent = True
             If _expensesDataSet.Tables(0).Select(StringDecoder.DecodeString("", 62319) & e.Node.Name).GetUpperBound(0) < 0 Then
@@ -311,7 +269,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub ChoosePhoto(sender As Object, e As EventArgs)
+    Private Sub ChoosePhoto(sender As Object, e As EventArgs) Handles ImagePicture.Click
         Dim photoDialog As MainForm2
         photoDialog = New MainForm2()
         photoDialog.ImagePath = ImagePicture.ImageLocation

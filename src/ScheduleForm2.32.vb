@@ -3,7 +3,7 @@ Imports JallaTo
 Partial Public Class ScheduleForm2
     Inherits System.Windows.Forms.Form
 
-    Private Sub ApplyNodeFilter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ApplyNodeFilter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
         Dim rs() As System.Data.DataRow
         Dim r As String
 
@@ -50,7 +50,7 @@ Partial Public Class ScheduleForm2
         Dim ColorString As System.String
         Dim i As Short
 
-        Dim SavePos As New IniFile(AppSettings.ConfigPath2 & "\MySQL-Vardata.fil")
+        Dim SavePos As New IniFile(AppSettings.AppDataDirectory & "\MySQL-Vardata.fil")
         ColorString = System.Convert.ToString(SavePos.ReadString("SETTING", "defcolors", "")) 'LOAD
 
         Try
@@ -98,7 +98,7 @@ Partial Public Class ScheduleForm2
         Dim ColorString As System.String
         Dim i As Short
 
-        Dim SavePos As New IniFile(AppSettings.ConfigPath2 & "\MySQL-Vardata.fil")
+        Dim SavePos As New IniFile(AppSettings.AppDataDirectory & "\MySQL-Vardata.fil")
         ColorString = System.Convert.ToString(SavePos.ReadString("SETTING", "defcolors", "")) 'LOAD
 
         Try
@@ -153,11 +153,11 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub ResetFilter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetFilterButton.Click
+    Private Sub ResetFilter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenMenuItem.Click
         SavePages("")
     End Sub
 
-    Private Sub SearchAndFillList(ByVal sender As Object, ByVal e As System.EventArgs) Handles SearchListButton.Click
+    Private Sub SearchAndFillList(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
@@ -220,7 +220,7 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub EditOptionsAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditEntryButton.Click
+    Private Sub EditOptionsAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditMenuItem.Click
         Dim ColorBox As New EntryEditorForm
         ColorBox.Mode = -1
         ColorBox.EntryId = -7
@@ -234,7 +234,7 @@ Partial Public Class ScheduleForm2
         Me.RefreshResults()
     End Sub
 
-    Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportButton.Click
+    Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton2.Click
         Me.OpenReport()
     End Sub
 
@@ -253,14 +253,14 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub SaveColorsOnConfirm(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveColorsButton.Click
+    Private Sub SaveColorsOnConfirm(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddMenuItem.Click
         Dim confirmResult As DialogResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 62520), StringDecoder.DecodeString("", 59396), "", "", ""), StringDecoder.DecodeString("K2CRqfk6/OX0q/IfQSmKtA==", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If (confirmResult = DialogResult.Yes) Then
-            AppSettings.Setting(StringDecoder.DecodeString("", 61774) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(ColorTranslator.ToWin32(Me.StatusLabel.BackColor))
-            AppSettings.Setting(StringDecoder.DecodeString("", 58012) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(ColorTranslator.ToWin32(AccentLabel.BackColor))
-            AppSettings.Setting(StringDecoder.DecodeString("", 62166) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(LanguageCombo.SelectedIndex)
-            AppSettings.Setting(StringDecoder.DecodeString("", 59060) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(Me.GroupCombo.SelectedIndex)
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 61774) & CStr(AppSettings.DisplayPage)) = Convert.ToString(ColorTranslator.ToWin32(Me.StatusLabel.BackColor))
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 58012) & CStr(AppSettings.DisplayPage)) = Convert.ToString(ColorTranslator.ToWin32(AccentLabel.BackColor))
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 62166) & CStr(AppSettings.DisplayPage)) = Convert.ToString(LanguageCombo.SelectedIndex)
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 59060) & CStr(AppSettings.DisplayPage)) = Convert.ToString(Me.GroupCombo.SelectedIndex)
             MsgBox(AppSettings.FormatText(StringDecoder.DecodeString("", 60968), StringDecoder.DecodeString("", 59835), "", "", ""))
         End If
 

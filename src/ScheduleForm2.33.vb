@@ -9,20 +9,20 @@ Partial Public Class ScheduleForm2
 
 #Region "Class Methods"
 
-    Private Sub ConfirmSaveSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAlarmsButton.Click
+    Private Sub ConfirmSaveSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CollapseMenuItem.Click
         Dim result As DialogResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 62654), StringDecoder.DecodeString("", 60962), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If result = Windows.Forms.DialogResult.Yes Then
-            AppSettings.Setting(StringDecoder.DecodeString("", 59063) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(AlarmTypeComboBox.SelectedIndex)
-            AppSettings.Setting(StringDecoder.DecodeString("", 61246) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(AlarmPeriodComboBox.SelectedIndex)
-            AppSettings.Setting(StringDecoder.DecodeString("", 59701) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(AlarmFromComboBox.SelectedIndex)
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 59063) & CStr(AppSettings.DisplayPage)) = Convert.ToString(AlarmTypeComboBox.SelectedIndex)
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 61246) & CStr(AppSettings.DisplayPage)) = Convert.ToString(AlarmPeriodComboBox.SelectedIndex)
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 59701) & CStr(AppSettings.DisplayPage)) = Convert.ToString(AlarmFromComboBox.SelectedIndex)
             MsgBox(AppSettings.FormatText(StringDecoder.DecodeString("", 60968), StringDecoder.DecodeString("", 59835), "", "", ""))
         End If
     End Sub
 
-    Private Sub ConfirmSaveSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveOptionButton.Click
+    Private Sub ConfirmSaveSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrefsMenuItem.Click
         Dim result As DialogResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 62114), StringDecoder.DecodeString("", 58656), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If result = Windows.Forms.DialogResult.Yes Then
-            AppSettings.Setting(StringDecoder.DecodeString("", 60547) & CStr(AppSettings.CurrentUserId)) = Convert.ToString(GetSelectedOption())
+            AppSettings.SettingValue(StringDecoder.DecodeString("", 60547) & CStr(AppSettings.DisplayPage)) = Convert.ToString(GetSelectedOption())
             MsgBox(AppSettings.FormatText(StringDecoder.DecodeString("", 60968), StringDecoder.DecodeString("", 59835), "", "", ""))
         End If
     End Sub
@@ -32,7 +32,7 @@ Partial Public Class ScheduleForm2
         Dim row As DataRow
         Try
             If _dataSet2 Is Nothing Then
-                _dataSet2 = SQL_Read_DataSet(StringDecoder.DecodeString("", 58014) & AppSettings.SqlEscape(IdTextBox.Text) & StringDecoder.DecodeString("", 59075), Nothing, False, False, False, False)
+                _dataSet2 = SQL_Read_DataSet(StringDecoder.DecodeString("", 58014) & AppSettings.AddSingleQuotes(IdTextBox.Text) & StringDecoder.DecodeString("", 59075), Nothing, False, False, False, False)
             End If
             For Each row In _dataSet2.Tables(0).Select("", StringDecoder.DecodeString("", 61492))
                 ResultsGrid2.ColumnHeadersVisible = True
@@ -57,10 +57,10 @@ Partial Public Class ScheduleForm2
             EnabledCheckBox.Checked = False
         Else
             Dim importType As String = AppSettings.IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487))
-            If importType = "" Or importType = StringDecoder.DecodeString("", 60381) Or importType = StringDecoder.DecodeString("", 62289) Or AppSettings.Setting(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084) Then
+            If importType = "" Or importType = StringDecoder.DecodeString("", 60381) Or importType = StringDecoder.DecodeString("", 62289) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084) Then
             Else
                 Dim list = New ArrayList
-                list.Add(StringDecoder.DecodeString("", 59172) & AppSettings.SqlEscape(IdTextBox.Text) & "")
+                list.Add(StringDecoder.DecodeString("", 59172) & AppSettings.AddSingleQuotes(IdTextBox.Text) & "")
                 SQL_Write_DataSet("", "", list, Nothing, False)
                 Dim dlg As New OptionsDialog
                 dlg.ImportMode = True
@@ -77,13 +77,13 @@ Partial Public Class ScheduleForm2
         Else
             Try
                 Dim list = New ArrayList
-                list.Add(StringDecoder.DecodeString("", 59172) & AppSettings.SqlEscape(IdTextBox.Text) & "")
-                list.Add(StringDecoder.DecodeString("", 63287) & AppSettings.SqlEscape(IdTextBox.Text) & StringDecoder.DecodeString("", 62632) & AppSettings.SqlEscape(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
-                list.Add(StringDecoder.DecodeString("", 58733) & AppSettings.SqlEscape(IdTextBox.Text) & "")
+                list.Add(StringDecoder.DecodeString("", 59172) & AppSettings.AddSingleQuotes(IdTextBox.Text) & "")
+                list.Add(StringDecoder.DecodeString("", 63287) & AppSettings.AddSingleQuotes(IdTextBox.Text) & StringDecoder.DecodeString("", 62632) & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676))
+                list.Add(StringDecoder.DecodeString("", 58733) & AppSettings.AddSingleQuotes(IdTextBox.Text) & "")
                 If SQL_Write_DataSet("", "", list, Nothing, False) = True Then
                     _completeText = ""
                     Dim importType As String = AppSettings.IniValue(StringDecoder.DecodeString("", 61509), StringDecoder.DecodeString("", 57487))
-                    If importType = "" Or importType = StringDecoder.DecodeString("", 60381) Or importType = StringDecoder.DecodeString("", 62289) Or AppSettings.Setting(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084) Then
+                    If importType = "" Or importType = StringDecoder.DecodeString("", 60381) Or importType = StringDecoder.DecodeString("", 62289) Or AppSettings.SettingValue(StringDecoder.DecodeString("", 63136)) = StringDecoder.DecodeString("", 61084) Then
                     Else
                         Dim dlg As New OptionsDialog
                         dlg.ImportMode = True : dlg.AddMode = True
@@ -98,7 +98,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub EditSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditCodeButton.Click
+    Private Sub EditSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMenuItem3.Click
         Dim parts As String()
         If SaveButton.Enabled = True Then
             MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57503), StringDecoder.DecodeString("", 60549), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -125,13 +125,13 @@ Partial Public Class ScheduleForm2
                 viewer.Dispose()
             End If
             _currentRow(StringDecoder.DecodeString("", 63266)) = CodeBox.Text
-            parts = New String() {StringDecoder.DecodeString("", 57488), AppSettings.SqlEscape(CStr(_currentRow(StringDecoder.DecodeString("", 63266)))), StringDecoder.DecodeString("", 58811), AppSettings.SqlEscape(IdTextBox.Text), ""} : Dim saved As Boolean
+            parts = New String() {StringDecoder.DecodeString("", 57488), AppSettings.AddSingleQuotes(CStr(_currentRow(StringDecoder.DecodeString("", 63266)))), StringDecoder.DecodeString("", 58811), AppSettings.AddSingleQuotes(IdTextBox.Text), ""} : Dim saved As Boolean
             saved = SQL_Write_DataSet("", String.Concat(parts), Nothing, Nothing, False)
             If saved = True Then SaveButton.Enabled = False
         End If
     End Sub
 
-    Private Sub ConfigureTree(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TreeOptionsButton.Click
+    Private Sub ConfigureTree(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem2.Click
         Dim dlg As New MainForm4
         With dlg
             .ShowRecord(_selectedId)

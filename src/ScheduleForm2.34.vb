@@ -19,18 +19,18 @@ Partial Public Class ScheduleForm2
 
         Try
             Dim oldcnt As String = Replace(cnt, StringDecoder.DecodeString("", 58462), Convert.ToString(row.Item(StringDecoder.DecodeString("", 58281))))
-            cnt = Replace(oldcnt, StringDecoder.DecodeString("", 57535), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 61316)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 58924), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 63501)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 57376), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 60542)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 59660), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 62508)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 60839), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 58488)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 63278), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 59205)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 57557), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 62828)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 61907), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 58466)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 60510), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 59435)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 57979), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 61322)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 61057), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 57739)))))
-            cnt = Replace(cnt, StringDecoder.DecodeString("", 58077), AppSettings.DefaultLanguage("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 57814)))))
+            cnt = Replace(oldcnt, StringDecoder.DecodeString("", 57535), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 61316)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 58924), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 63501)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 60542)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 62508)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 58488)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 59205)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 62828)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 58466)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 59435)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 61322)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 57739)))))
+            cnt = Replace(cnt, StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(row.Item(StringDecoder.DecodeString("", 57814)))))
             cnt = cnt.Trim
 
             Do While (cnt.Substring(Len(cnt) - 1, 1) = StringDecoder.DecodeString("", 60849) Or cnt.Substring(Len(cnt) - 1, 1) = StringDecoder.DecodeString("", 61491))
@@ -63,7 +63,7 @@ Partial Public Class ScheduleForm2
 
             For Each row As DataRow In _loadedTable.Select("", StringDecoder.DecodeString("", 63449))
                 If Not added.Contains(CStr(row.Item(StringDecoder.DecodeString("", 58281)))) Then
-                    Dim node As TreeNode = FolderTree.Nodes.Add(CStr(row.Item(StringDecoder.DecodeString("", 58281))), AppSettings.DefaultLanguage(CStr(row.Item(StringDecoder.DecodeString("", 61316)))))
+                    Dim node As TreeNode = FolderTree.Nodes.Add(CStr(row.Item(StringDecoder.DecodeString("", 58281))), AppSettings.CleanValue(CStr(row.Item(StringDecoder.DecodeString("", 61316)))))
                     node.ToolTipText = toolsButton(row)
                     added.Add(CStr(row.Item(StringDecoder.DecodeString("", 58281))))
 
@@ -107,10 +107,10 @@ Partial Public Class ScheduleForm2
     Private Sub filterItem(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditMenuItem2.Click
         If EditMenuItem2.Checked = False Then
             EditMenuItem2.Checked = True
-            AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = StringDecoder.DecodeString("", 61084)
+            AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = StringDecoder.DecodeString("", 61084)
         Else
             EditMenuItem2.Checked = False
-            AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = StringDecoder.DecodeString("", 60944)
+            AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = StringDecoder.DecodeString("", 60944)
         End If
 
         If Not _allowCollapse Then
@@ -120,7 +120,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub SelectPagesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectPagesButton.Click
+    Private Sub SelectPagesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddMenuItem2.Click
         If Len(_highlightKeys) < 2 Then
             MsgBox(AppSettings.FormatText(StringDecoder.DecodeString("", 59996), StringDecoder.DecodeString("", 59275), "", "", ""), MsgBoxStyle.OkOnly, AppSettings.FormatText(StringDecoder.DecodeString("", 58747), StringDecoder.DecodeString("", 61502), "", "", ""))
             Return
@@ -130,8 +130,8 @@ Partial Public Class ScheduleForm2
         With d
             .SelectedIds = _sourceText
             .PageIds = _highlightKeys
-            .StartDate = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime))
-            .EndDate = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
+            .StartDate = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+            .EndDate = Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
             d.ShowDialog()
             d.Dispose()
             If _sourceText <> d.SelectedIds Then
@@ -146,10 +146,10 @@ Partial Public Class ScheduleForm2
     Private Sub SaveMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem3.Click
         If SaveMenuItem3.Checked = False Then
             SaveMenuItem3.Checked = True
-            AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = StringDecoder.DecodeString("", 61084)
+            AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = StringDecoder.DecodeString("", 61084)
         Else
             SaveMenuItem3.Checked = False
-            AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = StringDecoder.DecodeString("", 60944)
+            AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = StringDecoder.DecodeString("", 60944)
         End If
 
         If Not _allowCollapse Then

@@ -13,7 +13,7 @@ Partial Public Class ScheduleForm2
 
 #Region "Conext menu"
 
-    Private Sub OnResetTreeClick(ByVal a As Object, ByVal lm As EventArgs) Handles ResetTreeMenuItem.Click
+    Private Sub OnResetTreeClick(ByVal a As Object, ByVal lm As EventArgs) Handles ReportMenuItem.Click
         _sourceText = ""
         _emailAddress = ""
         _editedText = ""
@@ -146,12 +146,12 @@ Partial Public Class ScheduleForm2
             MsgBox("There was an error updating the user information - " & Err.Description)
         End Try
     End Sub
-    Private Sub RefreshSaveState(ByVal a As Object, ByVal lm As EventArgs)
+    Private Sub RefreshSaveState(ByVal a As Object, ByVal lm As EventArgs) Handles ViewCombo.TextChanged, OperatorCombo.TextChanged, FilterComboBox.TextChanged, RegionCombo.TextChanged, CategoryCombo.TextChanged, StatusCombo.TextChanged, AppState.CheckedChanged, ActiveCheck.CheckedChanged, ShowHiddenCheck.CheckedChanged, CategoryComboBox2.TextChanged
         If Not _allowCollapse Then
             SaveButton.Enabled = True
         End If
     End Sub
-    Private Sub ShowOptionsOnce(ByVal a As Object, ByVal lm As EventArgs)
+    Private Sub ShowOptionsOnce(ByVal a As Object, ByVal lm As EventArgs) Handles MyBase.Shown
         If Not _dialogShown Then
             Dim fe As New TipDialog
             If fe.LoadEntry(14, "", "") > 0 Then

@@ -1,7 +1,7 @@
 Partial Public Class ScheduleForm2
     Inherits System.Windows.Forms.Form
     Friend WithEvents TreeContextMenu As System.Windows.Forms.ContextMenuStrip
-    Private Sub OnApplyClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles ApplyMenuItem.Click
+    Private Sub OnApplyClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles MarkFinalMenuItem.Click
         Try
             If Convert.ToInt32(_selectedId) > 0 Then
                 If _sourceText.Contains(StringDecoder.DecodeString("" & Chr(34) & "", 60849) & _selectedId & StringDecoder.DecodeString("" & Chr(34) & "", 60849)) Then
@@ -63,10 +63,10 @@ Partial Public Class ScheduleForm2
         If Not _allowCollapse Then
             Dim ln As Boolean = ClearMenuItem2.Checked
             If ln Then
-                AppSettings.Setting(StringDecoder.DecodeString("" & Chr(34) & "", 61566), StringDecoder.DecodeString("" & Chr(34) & "", 60764)) = StringDecoder.DecodeString("" & Chr(34) & "", 60944)
+                AppSettings.IniValue(StringDecoder.DecodeString("" & Chr(34) & "", 61566), StringDecoder.DecodeString("" & Chr(34) & "", 60764)) = StringDecoder.DecodeString("" & Chr(34) & "", 60944)
                 ClearMenuItem2.Checked = False
             Else
-                AppSettings.Setting(StringDecoder.DecodeString("" & Chr(34) & "", 61566), StringDecoder.DecodeString("" & Chr(34) & "", 60764)) = StringDecoder.DecodeString("" & Chr(34) & "", 61084)
+                AppSettings.IniValue(StringDecoder.DecodeString("" & Chr(34) & "", 61566), StringDecoder.DecodeString("" & Chr(34) & "", 60764)) = StringDecoder.DecodeString("" & Chr(34) & "", 61084)
                 ClearMenuItem2.Checked = True
             End If
             _allowCollapse = True
@@ -201,7 +201,7 @@ Partial Public Class ScheduleForm2
     Private Sub OnOptionZeroClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles EditMenuItem4.Click
         Call SetOption(0)
     End Sub
-    Private Sub OnClearClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles ClearMenuItem.Click
+    Private Sub OnClearClick(ByVal a As Object, ByVal lm As System.EventArgs) Handles CopyMenuItem2.Click
         If CodeTextBox.Text <> "" And Not CodeTextBox.Text = StringDecoder.DecodeString("" & Chr(34) & "", 60944) Then
             If Not MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("" & Chr(34) & "", 57495), StringDecoder.DecodeString("" & Chr(34) & "", 60598), "", "", ""), StringDecoder.DecodeString("" & Chr(34) & "", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then Exit Sub
         End If

@@ -94,7 +94,7 @@ Partial Public Class ScheduleForm2
         RebuildTree()
     End Sub
 
-    Private Sub ShowResultsMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ShowResultsMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ResultsGrid.MouseUp
         Dim HT As DataGridView.HitTestInfo
 
         HT = Me.ResultsGrid.HitTest(e.X, e.Y)
@@ -104,7 +104,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub ShowDetailsMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ShowDetailsMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DetailsGrid.MouseUp
         Dim HT As DataGridView.HitTestInfo
 
         HT = DetailsGrid.HitTest(e.X, e.Y)
@@ -129,7 +129,7 @@ Partial Public Class ScheduleForm2
         End Try
     End Sub
 
-    Private Sub SelectSideNode(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub SelectSideNode(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ResultTree.MouseDown
         Dim NodeClicked As TreeNode
         Dim x, y As Integer
 
@@ -199,7 +199,7 @@ Partial Public Class ScheduleForm2
     End Sub
 
     Private Sub RestoreLeftPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainSplitter.VisibleChanged
-        Dim distance As String = AppSettings.ReadSetting(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 62643))
+        Dim distance As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 62643))
 
         If distance = "" Then
             distance = StringDecoder.DecodeString("", 59159)
@@ -211,7 +211,7 @@ Partial Public Class ScheduleForm2
     End Sub
 
     Private Sub RestoreRightPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailSplitter.VisibleChanged
-        Dim distance As String = AppSettings.ReadSetting(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 63300))
+        Dim distance As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 63300))
 
         If distance = "" Then
             distance = StringDecoder.DecodeString("", 58499)
@@ -223,7 +223,7 @@ Partial Public Class ScheduleForm2
     End Sub
 
     Private Sub RestoreBottomPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomSplit.VisibleChanged
-        Dim distance As String = AppSettings.ReadSetting(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 62593))
+        Dim distance As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59806), StringDecoder.DecodeString("", 62593))
 
         If distance = "" Then
             distance = StringDecoder.DecodeString("", 59913)
@@ -238,27 +238,27 @@ Partial Public Class ScheduleForm2
         Me.OpenRecordEditor(False)
     End Sub
 
-    Private Sub ShowStatus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ic.Click
+    Private Sub ShowStatus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwelfthMenuItem.Click
         Me.OpenRecordEditor(True)
     End Sub
 
-    Private Sub ResetList(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles id.Click
+    Private Sub ResetList(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirteenthMenuItem.Click
         Me.DuplicateRecord()
     End Sub
 
-    Private Sub HideDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ij.Click
+    Private Sub HideDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixteenthMenuItem.Click
         Me.ShowEditor(False)
     End Sub
 
-    Private Sub ShowDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles il.Click
+    Private Sub ShowDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighteenthMenuItem.Click
         Me.ShowEditor(True)
     End Sub
 
-    Private Sub ClearZones(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ik.Click
+    Private Sub ClearZones(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventeenthMenuItem.Click
         Me.AddEntry()
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DetailGrid.CellContentClick
 
     End Sub
 End Class

@@ -163,15 +163,15 @@ Partial Class ScheduleForm2
             blnMatch = ((alngStartDate = alngEndDate) And (alngStartTime = alngEndTime))
 
             If blnMatch Then
-                StartDatePicker.Value = CDate(CStr(AppSettings.GetDateFromNumber(alngStartDate)) & " " & StartTimePicker.Value.ToLongTimeString)
-                StartTimePicker.Value = CDate(CStr(AppSettings.GetDateFromNumber(alngStartDate)) & " " & StartTimePicker.Value.ToLongTimeString)
+                StartDatePicker.Value = CDate(CStr(AppSettings.DateFromNumber(alngStartDate)) & " " & StartTimePicker.Value.ToLongTimeString)
+                StartTimePicker.Value = CDate(CStr(AppSettings.DateFromNumber(alngStartDate)) & " " & StartTimePicker.Value.ToLongTimeString)
                 EndDatePicker.Value = DateAdd(DateInterval.Minute, _lastModifiedTicks, StartDatePicker.Value)
                 EndTimePicker.Value = DateAdd(DateInterval.Minute, _lastModifiedTicks, StartDatePicker.Value)
             Else
-                StartDatePicker.Value = AppSettings.GetDateFromNumber(alngStartDate)
-                EndDatePicker.Value = AppSettings.GetDateFromNumber(alngEndDate)
-                StartTimePicker.Value = System.Convert.ToDateTime(AppSettings.GetTimeFromNumber(alngStartTime))
-                EndTimePicker.Value = System.Convert.ToDateTime(AppSettings.GetTimeFromNumber(alngEndTime))
+                StartDatePicker.Value = AppSettings.DateFromNumber(alngStartDate)
+                EndDatePicker.Value = AppSettings.DateFromNumber(alngEndDate)
+                StartTimePicker.Value = System.Convert.ToDateTime(AppSettings.MinutesToTime(alngStartTime))
+                EndTimePicker.Value = System.Convert.ToDateTime(AppSettings.MinutesToTime(alngEndTime))
             End If
 
             datHold1 = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
@@ -247,7 +247,7 @@ Partial Class ScheduleForm2
         Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
 
             If ablnIsRecurring Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
                     FilterTextBox.Text = CStr(_lastModifiedTicks)
                     ApptDuration()
                 End If
@@ -277,7 +277,7 @@ Partial Class ScheduleForm2
                     MsgBox(StringDecoder.DecodeString("", 62239) & Err.Description)
                 End Try
             Else
-                If AppSettings.Setting(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
                     dblDuration = CDbl(FilterTextBox.Text)
                     If CategoryComboBox.SelectedIndex = 1 Then
                         dblDuration *= 60
@@ -295,7 +295,7 @@ Partial Class ScheduleForm2
     End Sub
 
 
-    Private Sub HandleShortcutKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandleShortcutKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         If e.KeyValue = Keys.F6 Then   'F6
             Try
@@ -342,7 +342,7 @@ Partial Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub FocusSchemeOnVisible(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FocusSchemeOnVisible(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.VisibleChanged
         If Me.Visible Then
             Me.TypeComboBox.Focus()
         End If

@@ -8,8 +8,8 @@ Partial Public Class ScheduleForm2
     Friend WithEvents CaptionLabel As Label
     Friend WithEvents DescriptionTextBox As TextBox
 
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs)
-        Dim settingsFile As New IniFile(AppSettings.ConfigPath2 & "frmAppointment_Size.ini")
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & "frmAppointment_Size.ini")
         Dim sizeMode As String = settingsFile.ReadString("Sizes", "iWindowState", "MAXIMIZED")
         Select Case sizeMode
             Case "MAXIMIZED"
@@ -51,17 +51,17 @@ Partial Public Class ScheduleForm2
                     End If
                 End If
         End Select
-        If AppSettings.ConfigValue("bOutlook") = "TRUE" Then
+        If AppSettings.SettingValue("bOutlook") = "TRUE" Then
             _isCustomizing = True
         End If
         If _isCustomizing Then
-            If (AppSettings.IsOffline Or InStr(DetailLabel.Text, "CreatorID_" & CType(AppSettings.CurrentUserId, String) & "]:") > 0 Or InStr(NameLabel.Text, "CreatorID_" & CType(AppSettings.CurrentUserId, String) & "]:") > 0) Then
+            If (AppSettings.IsOffline Or InStr(DetailLabel.Text, "CreatorID_" & CType(AppSettings.DisplayPage, String) & "]:") > 0 Or InStr(NameLabel.Text, "CreatorID_" & CType(AppSettings.DisplayPage, String) & "]:") > 0) Then
                 SaveMenuItem2.Enabled = True
             Else
                 SaveMenuItem2.Enabled = False
             End If
         End If
-        If AppSettings.ConfigValue("AppointmentGroup") = "TRUE" Then
+        If AppSettings.SettingValue("AppointmentGroup") = "TRUE" Then
             TitleLabel3.Text = AppSettings.FormatText("Appointment_And_Attendee_Detail", "Attendee_Detail", "", "", "") & ":"
             LoadAttendees()
         Else
@@ -78,12 +78,12 @@ Partial Public Class ScheduleForm2
             engine = Nothing
             Dim rows As DataRow() = SQL_Read_DataSet("SELECT * FROM am_appointment WHERE idam_appointment = " & IdTextBox.Text, Nothing, True, False, True, False).Tables(0).Select()
             If rows.GetUpperBound(0) >= 0 Then
-                If CType(rows(0)("use"), String) <> "session_" & AppSettings.CurrentUserId & "@" & System.Environment.MachineName Or rows.GetUpperBound(0) > 0 Then
+                If CType(rows(0)("use"), String) <> "session_" & AppSettings.DisplayPage & "@" & System.Environment.MachineName Or rows.GetUpperBound(0) > 0 Then
                     MessageBox.Show("The appointment: " & IdTextBox.Text & " is currently being edited by " & CType(rows(0)("use"), String) & " " & CType(rows(0)("Computer"), String) & " You will not be able to Modify it at this time.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     _hasChanges = True
                 End If
             Else
-                SQL_Write_DataSet("", "INSERT INTO am_appointment (idam_appointment,use,Computer,ProgramName,LastEdit) VALUES (" & IdTextBox.Text & "," & AppSettings.CurrentUserId & "@" & System.Environment.MachineName & "," & AppSettings.LoginNameValue(AppSettings.Tag & " " & AppSettings.HostName) & "," & Now.ToString("yyyy-MM-dd HH:mm:ss") & ")", Nothing, Nothing, False)
+                SQL_Write_DataSet("", "INSERT INTO am_appointment (idam_appointment,use,Computer,ProgramName,LastEdit) VALUES (" & IdTextBox.Text & "," & AppSettings.DisplayPage & "@" & System.Environment.MachineName & "," & AppSettings.AddSingleQuotes(AppSettings.Subject & " " & AppSettings.HostName) & "," & Now.ToString("yyyy-MM-dd HH:mm:ss") & ")", Nothing, Nothing, False)
             End If
             rows = Nothing
         End If
@@ -97,7 +97,7 @@ Partial Public Class ScheduleForm2
     Public Sub LoadEntry(Optional ByVal newId As Integer = 0, Optional ByVal entryId As Integer = 0, Optional ByVal colorText As String = "", Optional ByVal actionText As String = "")
         Try
             _colorTextHex = colorText
-            If AppSettings.Locked Then
+            If AppSettings.IsLocked Then
                 ResetForm(False)
             End If
             _isLoading2 = False
@@ -108,7 +108,7 @@ Partial Public Class ScheduleForm2
                 If AppSettings.SelectedEntryId > 0 And entryId = 0 Then
                     LoadRecord(AppSettings.SelectedEntryId, False)
                 Else
-                    If AppSettings.Locked = False Then
+                    If AppSettings.IsLocked = False Then
                         _isLoading2 = True
                         _isChanged = True
                         AppSettings.SelectedEntryId = 0
@@ -131,17 +131,17 @@ Partial Public Class ScheduleForm2
                                 ds = Nothing
                                 IdTextBox.Text = recordId.ToString
                                 ResetForm(True)
-                                _currentRow.Item("CreatorID") = AppSettings.CurrentUserId
+                                _currentRow.Item("CreatorID") = AppSettings.DisplayPage
                                 If Len(actionText) > 0 Then
                                     _currentRow.Item("action_log") = actionText
                                     DetailLabel.Text = AppSettings.FormatText("First_Action_Taken", "Action", "", "", "") & ": " & actionText
                                     _categoryText = actionText
                                 Else
-                                    _currentRow.Item("action_log") = Now.ToString & " " & AppSettings.Tag & "]:CreatorID_" & CType(AppSettings.CurrentUserId, String) & "]:"
-                                    DetailLabel.Text = AppSettings.FormatText("First_Action_Taken", "Action", "", "", "") & ": " & Now.ToString & " " & AppSettings.FormatName(AppSettings.Tag) & "]:CreatorID_" & CType(AppSettings.CurrentUserId, String) & "]:"
+                                    _currentRow.Item("action_log") = Now.ToString & " " & AppSettings.Subject & "]:CreatorID_" & CType(AppSettings.DisplayPage, String) & "]:"
+                                    DetailLabel.Text = AppSettings.FormatText("First_Action_Taken", "Action", "", "", "") & ": " & Now.ToString & " " & AppSettings.CleanValue(AppSettings.Subject) & "]:CreatorID_" & CType(AppSettings.DisplayPage, String) & "]:"
                                 End If
                                 If Len(AppSettings.Notes) >= 3 Then
-                                    If AppSettings.ConfigValue("SingleResourceField") = "TRUE" Then
+                                    If AppSettings.SettingValue("SingleResourceField") = "TRUE" Then
                                         FolderCombo.Text = AppSettings.Notes
                                     End If
                                 End If
@@ -156,7 +156,7 @@ Partial Public Class ScheduleForm2
                     End If
                 End If
             End If
-            If AppSettings.Locked = True Then
+            If AppSettings.IsLocked = True Then
                 DisableEditing()
                 SaveMenuItem2.Enabled = False
                 SaveButton.Enabled = False

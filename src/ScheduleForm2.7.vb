@@ -12,12 +12,12 @@ Partial Public Class ScheduleForm2
     Private Sub ApplyFieldRestrictions()
         Try
             'permissions
-            If Len(AppSettings.Label2) > 0 Then
-                AppSettings.Label2 = AppSettings.Label2 & Chr(2)
+            If Len(AppSettings.Comment) > 0 Then
+                AppSettings.Comment = AppSettings.Comment & Chr(2)
 
-                If AppSettings.Label2.Substring(4, 1) = Chr(0) Then AllDayCheck.Enabled = False
+                If AppSettings.Comment.Substring(4, 1) = Chr(0) Then AllDayCheck.Enabled = False
 
-                If AppSettings.Label2.Substring(5, 1) = Chr(0) Then
+                If AppSettings.Comment.Substring(5, 1) = Chr(0) Then
                     StartDatePicker.Enabled = False
                     EndDatePicker.Enabled = False
                     StartTimePicker.Enabled = False
@@ -26,31 +26,31 @@ Partial Public Class ScheduleForm2
                     CategoryComboBox.Enabled = False
                 End If
 
-                If AppSettings.Label2.Substring(6, 1) = Chr(0) Then TypeComboBox.Enabled = False
+                If AppSettings.Comment.Substring(6, 1) = Chr(0) Then TypeComboBox.Enabled = False
 
-                If AppSettings.Label2.Substring(7, 1) = Chr(0) Or AppSettings.Label2.Substring(24, 1) = Chr(0) Then DescriptionTextBox2.Enabled = False
+                If AppSettings.Comment.Substring(7, 1) = Chr(0) Or AppSettings.Comment.Substring(24, 1) = Chr(0) Then DescriptionTextBox2.Enabled = False
 
-                If AppSettings.Label2.Substring(8, 1) = Chr(0) Then SortCombo.Enabled = False
+                If AppSettings.Comment.Substring(8, 1) = Chr(0) Then SortCombo.Enabled = False
 
-                If AppSettings.Label2.Substring(9, 1) = Chr(0) Then CategoryComboBox2.Enabled = False
+                If AppSettings.Comment.Substring(9, 1) = Chr(0) Then CategoryComboBox2.Enabled = False
 
-                If AppSettings.Label2.Substring(10, 1) = Chr(0) Then FolderCombo.Enabled = False
+                If AppSettings.Comment.Substring(10, 1) = Chr(0) Then FolderCombo.Enabled = False
 
-                If AppSettings.Label2.Substring(11, 1) = Chr(0) Then HeaderGroup.Enabled = False
+                If AppSettings.Comment.Substring(11, 1) = Chr(0) Then HeaderGroup.Enabled = False
 
-                If AppSettings.Label2.Substring(12, 1) = Chr(0) Then DateGroup.Enabled = False
+                If AppSettings.Comment.Substring(12, 1) = Chr(0) Then DateGroup.Enabled = False
 
-                If AppSettings.Label2.Substring(13, 1) = Chr(0) Then ActionsGroup.Enabled = False
+                If AppSettings.Comment.Substring(13, 1) = Chr(0) Then ActionsGroup.Enabled = False
 
-                If AppSettings.Label2.Substring(16, 1) = Chr(0) Then ContactGroup.Enabled = False
+                If AppSettings.Comment.Substring(16, 1) = Chr(0) Then ContactGroup.Enabled = False
 
-                If AppSettings.Label2.Substring(18, 1) = Chr(0) Then AttachmentGroup.Enabled = False
+                If AppSettings.Comment.Substring(18, 1) = Chr(0) Then AttachmentGroup.Enabled = False
 
-                If AppSettings.Label2.Substring(19, 1) = Chr(0) Then
+                If AppSettings.Comment.Substring(19, 1) = Chr(0) Then
                     FilterGroupBox.Enabled = False
                 End If
 
-                If AppSettings.Label2.Substring(20, 1) = Chr(0) Then
+                If AppSettings.Comment.Substring(20, 1) = Chr(0) Then
                     AddressGroup.Enabled = False
                     InputGroup.Enabled = False
                 End If
@@ -62,13 +62,13 @@ Partial Public Class ScheduleForm2
         End Try
     End Sub
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         'autosave when closing
         If SaveButton.Enabled Then
             Dim result As System.Windows.Forms.DialogResult
 
-            If AppSettings.Setting("resources", "Auto_Save") = "Y" Then
+            If AppSettings.IniValue("resources", "Auto_Save") = "Y" Then
                 'auto save without asking
                 result = System.Windows.Forms.DialogResult.Yes
             Else
@@ -81,7 +81,7 @@ Partial Public Class ScheduleForm2
             ElseIf result = Windows.Forms.DialogResult.Yes Then
                 SaveSchedule(False, False, False, False, False, False)      'save it if yes to prompt. no will cancel any changes since the last save
                 If Not _isPendingSave Then
-                    If AppSettings.Setting("resources", "Auto_Save") = "Y" Then
+                    If AppSettings.IniValue("resources", "Auto_Save") = "Y" Then
                         result = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 60007), StringDecoder.DecodeString("", 60898), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Error)   'Prompt for Save (Y/N)
                         If result = Windows.Forms.DialogResult.No Then
                             e.Cancel = True
@@ -98,10 +98,10 @@ Partial Public Class ScheduleForm2
         End If
 
         If Not _hasChanges Then
-            modSQL.SQL_Write_DataSet("", StringDecoder.DecodeString("", 57627) & CStr(AppSettings.CurrentUserId) & StringDecoder.DecodeString("", 61940) & System.Environment.MachineName & StringDecoder.DecodeString("", 61665) & IdTextBox.Text & "", Nothing, Nothing, False)
+            modSQL.SQL_Write_DataSet("", StringDecoder.DecodeString("", 57627) & CStr(AppSettings.DisplayPage) & StringDecoder.DecodeString("", 61940) & System.Environment.MachineName & StringDecoder.DecodeString("", 61665) & IdTextBox.Text & "", Nothing, Nothing, False)
         End If
 
-        Dim ini As New IniFile(AppSettings.ConfigPath2 & "\schedules.ini")
+        Dim ini As New IniFile(AppSettings.AppDataDirectory & "\schedules.ini")
 
         ini.WriteString("Window", "WinState", Convert.ToString(WindowState))
         ini.WriteString("Window", "WinWidth", Convert.ToString(Width))
@@ -121,9 +121,9 @@ Partial Public Class ScheduleForm2
         End If
 
         If MainTabs.SelectedIndex = 1 Then
-            If AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = "Y" Then EditMenuItem2.Checked = True
-            If AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = "Y" Then SaveMenuItem3.Checked = True
-            If AppSettings.Setting(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 60764)) = "Y" Then ClearMenuItem2.Checked = True
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58441)) = "Y" Then EditMenuItem2.Checked = True
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 58947)) = "Y" Then SaveMenuItem3.Checked = True
+            If AppSettings.IniValue(StringDecoder.DecodeString("", 61566), StringDecoder.DecodeString("", 60764)) = "Y" Then ClearMenuItem2.Checked = True
 
             If Len(_notesText) = 0 Then
                 If File.Exists(AppSettings.SourceFolder & "Holiday.ini") Then
@@ -137,7 +137,7 @@ Partial Public Class ScheduleForm2
 
             LoadGroups(False)
 
-            If Len(_sourceText) > 3 And Not AppSettings.Locked Then
+            If Len(_sourceText) > 3 And Not AppSettings.IsLocked Then
                 Dim tip As New TipDialog
                 If tip.LoadEntry(1, "", "") > 0 Then
                     tip.ShowDialog()
@@ -152,7 +152,7 @@ Partial Public Class ScheduleForm2
         ElseIf MainTabs.SelectedIndex = 3 Then
             RefreshHours(True)
 
-            If Not AppSettings.Locked And EntriesGrid.RowCount > 0 Then
+            If Not AppSettings.IsLocked And EntriesGrid.RowCount > 0 Then
                 Dim tip As New TipDialog
                 If tip.LoadEntry(7, "", "") > 0 Then
                     tip.ShowDialog()
@@ -162,7 +162,7 @@ Partial Public Class ScheduleForm2
             End If
 
         ElseIf MainTabs.SelectedIndex = 4 Then
-            If Not AppSettings.Locked Then
+            If Not AppSettings.IsLocked Then
                 Dim tip As New TipDialog
                 If tip.LoadEntry(9, "", "") > 0 Then
                     tip.ShowDialog()
@@ -189,16 +189,16 @@ Partial Public Class ScheduleForm2
                 PasteMenuItem.Enabled = True
             End If
 
-            If Len(AppSettings.Label2) > 3 Then
-                If AppSettings.Label2.Substring(2, 1) = Chr(0) Then
+            If Len(AppSettings.Comment) > 3 Then
+                If AppSettings.Comment.Substring(2, 1) = Chr(0) Then
                     ApplyButton3.Enabled = False
                 End If
 
-                If AppSettings.Label2.Substring(0, 1) = Chr(0) And AppSettings.Label2.Substring(1, 1) = Chr(0) Then
+                If AppSettings.Comment.Substring(0, 1) = Chr(0) And AppSettings.Comment.Substring(1, 1) = Chr(0) Then
                     EditButton.Enabled = False
                 End If
 
-                If AppSettings.Label2.Substring(0, 1) = Chr(0) Then
+                If AppSettings.Comment.Substring(0, 1) = Chr(0) Then
                     ContextDeleteItem.Enabled = False
                     ContextEditItem.Enabled = False
                     PasteMenuItem.Enabled = False
@@ -212,7 +212,7 @@ Partial Public Class ScheduleForm2
     End Sub
 
 
-    Private Sub DrawTabIcon(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles IconTabs.DrawItem
+    Private Sub DrawTabIcon(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles MainTabs.DrawItem
         If Not e.Index = -1 Then
             e.Graphics.DrawImage(Me.IconList.Images(e.Index), e.Bounds.Left, e.Bounds.Top)
         End If

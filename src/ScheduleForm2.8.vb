@@ -18,19 +18,19 @@ Partial Public Class ScheduleForm2
         StartTimePicker.Value = Convert.ToDateTime("01/01/1900")
         EndTimePicker.Value = Convert.ToDateTime("01/01/1900")
 
-        StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.dptDate.Value, DateFormat.ShortDate))
-        EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(DateAdd(DateInterval.Day, 1, Reporting.MainForm.AppContext.dptDate.Value), DateFormat.ShortDate))
+        StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.DatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate))
+        EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(DateAdd(DateInterval.Day, 1, Reporting.MainForm.AppContext.DatePicker.Value), Microsoft.VisualBasic.DateFormat.ShortDate))
 
         AppSettings.GetDayWindow(startHour, endHour, dayMode)
 
         If dayMode <> 1 Then
-            StartTimePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.dptDate.Value, DateFormat.ShortDate) & " " & AppSettings.HourText(startHour))
-            StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.dptDate.Value, DateFormat.ShortDate) & " " & AppSettings.HourText(startHour))
-            EndTimePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.dptDate.Value, DateFormat.ShortDate) & " " & AppSettings.HourText(endHour))
-            EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.dptDate.Value, DateFormat.ShortDate) & " " & AppSettings.HourText(endHour))
+            StartTimePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.DatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & AppSettings.MinutesToTime(startHour))
+            StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.DatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & AppSettings.MinutesToTime(startHour))
+            EndTimePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.DatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & AppSettings.MinutesToTime(endHour))
+            EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(Reporting.MainForm.AppContext.DatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & AppSettings.MinutesToTime(endHour))
         End If
 
-        If AppSettings.UserSetting(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
             FilterTextBox.Text = StringDecoder.DecodeString("", 58938)
             CategoryComboBox.SelectedIndex = 1
         End If
@@ -64,43 +64,43 @@ Partial Public Class ScheduleForm2
         CodeTextBox.Text = "N/A"
         ValueBox.Text = "N/A"
 
-        If AppSettings.UserSetting(StringDecoder.DecodeString("", 62472)) = StringDecoder.DecodeString("", 61084) Then EnabledCheckBox.Checked = True
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62472)) = StringDecoder.DecodeString("", 61084) Then EnabledCheckBox.Checked = True
         SetOption(2)
 
         Dim WindowSize As String
-        WindowSize = AppSettings.UserSetting(StringDecoder.DecodeString("", 60547) & CStr(AppSettings.CurrentUserId))
+        WindowSize = AppSettings.SettingValue(StringDecoder.DecodeString("", 60547) & CStr(AppSettings.DisplayPage))
         If Len(WindowSize) > 0 Then SetOption(CInt(WindowSize))
 
         Dim NewColor As String
         NewColor = ""
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 61774) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 61774) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then
             TypeComboBox.BackColor = ColorTranslator.FromWin32(CInt(NewColor))
             StatusLabel.BackColor = TypeComboBox.BackColor
         End If
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 58012) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 58012) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then
             TypeComboBox.ForeColor = ColorTranslator.FromWin32(CInt(NewColor))
             AccentLabel.BackColor = TypeComboBox.ForeColor
         End If
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 62166) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 62166) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then LanguageCombo.SelectedIndex = CInt(NewColor)
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 59060) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 59060) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then GroupCombo.SelectedIndex = CInt(NewColor)
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 59063) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 59063) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then AlarmTypeComboBox.SelectedIndex = CInt(NewColor)
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 61246) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 61246) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then AlarmPeriodComboBox.SelectedIndex = CInt(NewColor)
 
-        NewColor = AppSettings.UserSetting(StringDecoder.DecodeString("", 59701) & CStr(AppSettings.CurrentUserId))
+        NewColor = AppSettings.SettingValue(StringDecoder.DecodeString("", 59701) & CStr(AppSettings.DisplayPage))
         If Len(NewColor) > 0 Then AlarmFromComboBox.SelectedIndex = CInt(NewColor)
 
-        Dim Type_CompanyTimeZone As String = AppSettings.ConfigValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 60861))
+        Dim Type_CompanyTimeZone As String = AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 60861))
         If IsNumeric(Type_CompanyTimeZone) And Not (JallaTo.modSQL.Global_DataTable_TimeZones Is Nothing) Then
             Try
                 Dim zoneRows As DataRow() = JallaTo.modSQL.Global_DataTable_TimeZones.Select(StringDecoder.DecodeString("", 61053) & Type_CompanyTimeZone)
@@ -152,7 +152,7 @@ Partial Public Class ScheduleForm2
 
                 If _buttonsLocked Then
                     Me.DisableEditing()
-                ElseIf Not AppSettings.Locked Then
+                ElseIf Not AppSettings.IsLocked Then
                     Me.EnableEditing()
                     ApplyButton3.Enabled = True
                     EditButton.Enabled = True
@@ -160,10 +160,10 @@ Partial Public Class ScheduleForm2
                     ContextEditItem.Enabled = True
                     PasteMenuItem.Enabled = True
 
-                    If Len(AppSettings.Label2) > 3 Then
-                        If AppSettings.Label2.Substring(2, 1) = StringDecoder.DecodeString("", 57356) Then ApplyButton3.Enabled = False
-                        If AppSettings.Label2.Substring(0, 1) = StringDecoder.DecodeString("", 57356) And AppSettings.Label2.Substring(1, 1) = StringDecoder.DecodeString("", 57356) Then EditButton.Enabled = False
-                        If AppSettings.Label2.Substring(0, 1) = StringDecoder.DecodeString("", 57356) Then
+                    If Len(AppSettings.Comment) > 3 Then
+                        If AppSettings.Comment.Substring(2, 1) = StringDecoder.DecodeString("", 57356) Then ApplyButton3.Enabled = False
+                        If AppSettings.Comment.Substring(0, 1) = StringDecoder.DecodeString("", 57356) And AppSettings.Comment.Substring(1, 1) = StringDecoder.DecodeString("", 57356) Then EditButton.Enabled = False
+                        If AppSettings.Comment.Substring(0, 1) = StringDecoder.DecodeString("", 57356) Then
                             ContextDeleteItem.Enabled = False
                             ContextEditItem.Enabled = False
                             PasteMenuItem.Enabled = False

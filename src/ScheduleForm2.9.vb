@@ -42,9 +42,9 @@ Partial Public Class ScheduleForm2
         End If
 
         _editedText = Convert.ToString(dr(StringDecoder.DecodeString("", 60432)))
-        _emailAddress = AppSettings.Alpha(Convert.ToString(dr(StringDecoder.DecodeString("", 62642))))
-        TypeComboBox.Text = AppSettings.Alpha(Convert.ToString(dr(ALPHAKEY1)))
-        DescriptionTextBox2.Text = AppSettings.Alpha(Convert.ToString(dr(ALPHAKEY2)))
+        _emailAddress = AppSettings.CleanValue(Convert.ToString(dr(StringDecoder.DecodeString("", 62642))))
+        TypeComboBox.Text = AppSettings.CleanValue(Convert.ToString(dr(ALPHAKEY1)))
+        DescriptionTextBox2.Text = AppSettings.CleanValue(Convert.ToString(dr(ALPHAKEY2)))
         If Len(AppSettings.Comment) > 24 Then
             If AppSettings.Comment.Substring(24, 1) = "," Then
                 DescriptionTextBox2.Text = ""
@@ -70,32 +70,32 @@ Partial Public Class ScheduleForm2
         Dim dstartdateGMT As DateTime = AppSettings.AdjustForTimeZone(CDate(dr(STARTDATE)), CStr(dr(TIMEZONECODE)), False, False, True, False, True)
         Dim denddateGMT As DateTime = AppSettings.AdjustForTimeZone(CDate(dr(ENDDATE)), CStr(dr(TIMEZONECODE)), False, False, True, False, True)
 
-        StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(dstartdateGMT, DateFormat.ShortDate))
-        EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(denddateGMT, DateFormat.ShortDate))
-        StartTimePicker.Value = Convert.ToDateTime(FormatDateTime(dstartdateGMT, DateFormat.ShortDate) & " " & FormatDateTime(dstartdateGMT, DateFormat.LongTime))
-        EndTimePicker.Value = Convert.ToDateTime(FormatDateTime(denddateGMT, DateFormat.ShortDate) & " " & FormatDateTime(denddateGMT, DateFormat.LongTime))
+        StartDatePicker.Value = Convert.ToDateTime(FormatDateTime(dstartdateGMT, Microsoft.VisualBasic.DateFormat.ShortDate))
+        EndDatePicker.Value = Convert.ToDateTime(FormatDateTime(denddateGMT, Microsoft.VisualBasic.DateFormat.ShortDate))
+        StartTimePicker.Value = Convert.ToDateTime(FormatDateTime(dstartdateGMT, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(dstartdateGMT, Microsoft.VisualBasic.DateFormat.LongTime))
+        EndTimePicker.Value = Convert.ToDateTime(FormatDateTime(denddateGMT, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(denddateGMT, Microsoft.VisualBasic.DateFormat.LongTime))
 
         ' recalc length
-        If AppSettings.Setting(StringDecoder.DecodeString("", 61885)) = GlobalSDefaultunassignedrecordskey Then
-            If AppSettings.Setting(StringDecoder.DecodeString("", 58452)) = GlobalSDefaultunassignedrecordskey Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = GlobalSDefaultunassignedrecordskey Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 58452)) = GlobalSDefaultunassignedrecordskey Then
                 Dim cc As New ScheduleEngine
 
-                Dim BreakDuration As Long = cc.DurationOfBreaks(Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)), _sourceText, False, DateTime.MinValue, DateTime.MinValue)
+                Dim BreakDuration As Long = cc.GetAvailableMinutes(Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), _sourceText, False, DateTime.MinValue, DateTime.MinValue)
                 CategoryComboBox.SelectedIndex = 0
                 FilterTextBox.Text = CStr(BreakDuration)
-                Dim tempupdt As DateTime = CDate(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))
-                cc.UpdateEndTime(CDate(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), tempupdt, BreakDuration, _sourceText)
-                EndDatePicker.Value = CDate(FormatDateTime(tempupdt, DateFormat.ShortDate))
+                Dim tempupdt As DateTime = CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+                cc.CalculateEndDate(CDate(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), tempupdt, BreakDuration, _sourceText)
+                EndDatePicker.Value = CDate(FormatDateTime(tempupdt, Microsoft.VisualBasic.DateFormat.ShortDate))
                 EndTimePicker.Value = tempupdt
                 cc = Nothing
                 UpdateDurationDisplay()
             Else
-                FilterTextBox.Text = CStr(DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime))))
+                FilterTextBox.Text = CStr(DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))))
                 UpdateDurationDisplay()
             End If
         End If
 
-        _lastModifiedTicks = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, DateFormat.LongTime)))
+        _lastModifiedTicks = DateDiff(DateInterval.Minute, Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)), Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
         LanguageCombo.SelectedIndex = Convert.ToInt32(Convert.ToString(dr(StringDecoder.DecodeString("", 63283)))) - 1
 
         TypeComboBox.BackColor = ColorTranslator.FromWin32(Convert.ToInt32(dr(BACKCOLOR)))
@@ -105,11 +105,11 @@ Partial Public Class ScheduleForm2
         AccentLabel.BackColor = TypeComboBox.ForeColor
         If Convert.ToInt32(dr(APPOINTMENTTYPENUMBER)) - 1 >= 0 Then GroupCombo.SelectedIndex = Convert.ToInt32(dr(APPOINTMENTTYPENUMBER)) - 1
         DetailLabel.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 63201), StringDecoder.DecodeString("", 59782), "", "", "") & StringDecoder.DecodeString("", 60875) & Convert.ToString(dr(StringDecoder.DecodeString("", 60046)))
-        DetailLabel.Text = AppSettings.Alpha(DetailLabel.Text)
+        DetailLabel.Text = AppSettings.CleanValue(DetailLabel.Text)
         DetailLabel.Text = DetailLabel.Text.Replace(AppSettings.FormatText(StringDecoder.DecodeString("", 63201), StringDecoder.DecodeString("", 59782), "", "", "") & StringDecoder.DecodeString("", 60875) & AppSettings.FormatText(StringDecoder.DecodeString("", 63201), StringDecoder.DecodeString("", 59782), "", "", "") & StringDecoder.DecodeString("", 60875), AppSettings.FormatText(StringDecoder.DecodeString("", 63201), StringDecoder.DecodeString("", 59782), "", "", "") & StringDecoder.DecodeString("", 60875))
 
         NameLabel.Text = Convert.ToString(dr(SUBJECT))
-        NameLabel.Text = AppSettings.Alpha(NameLabel.Text)
+        NameLabel.Text = AppSettings.CleanValue(NameLabel.Text)
         NameLabel.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 60827), StringDecoder.DecodeString("", 63173), "", "", "") & StringDecoder.DecodeString("", 60875) & NameLabel.Text
         If Len(_colorTextHex) > 0 Then NameLabel.Text = _colorTextHex
 
@@ -164,10 +164,10 @@ Partial Public Class ScheduleForm2
         Else
             SortCombo.SelectedIndex = 5
         End If
-        ViewCombo.Text = AppSettings.Alpha(Convert.ToString(dr(Alpha4LABEL)))
-        OperatorCombo.Text = AppSettings.Alpha(Convert.ToString(dr(AlphaA_LABEL)))
-        FilterComboBox.Text = AppSettings.Alpha(Convert.ToString(dr(Alpha10LABEL)))
-        NameBox.Text = AppSettings.Alpha(Convert.ToString(dr(PHONE)))
+        ViewCombo.Text = AppSettings.CleanValue(Convert.ToString(dr(Alpha4LABEL)))
+        OperatorCombo.Text = AppSettings.CleanValue(Convert.ToString(dr(AlphaA_LABEL)))
+        FilterComboBox.Text = AppSettings.CleanValue(Convert.ToString(dr(Alpha10LABEL)))
+        NameBox.Text = AppSettings.CleanValue(Convert.ToString(dr(PHONE)))
         If CInt(dr(SEPARATETIMES)) = 1 Then
             AppState.Checked = True
         Else
@@ -178,9 +178,9 @@ Partial Public Class ScheduleForm2
         Else
             ActiveCheck.Checked = False
         End If
-        RegionCombo.Text = AppSettings.Alpha(Convert.ToString(dr(ALPHAKEY5)))
-        CategoryCombo.Text = AppSettings.Alpha(Convert.ToString(dr(ALPHAKEY6)))
-        StatusCombo.Text = AppSettings.Alpha(Convert.ToString(dr(ALPHAKEY8)))
+        RegionCombo.Text = AppSettings.CleanValue(Convert.ToString(dr(ALPHAKEY5)))
+        CategoryCombo.Text = AppSettings.CleanValue(Convert.ToString(dr(ALPHAKEY6)))
+        StatusCombo.Text = AppSettings.CleanValue(Convert.ToString(dr(ALPHAKEY8)))
         CodeTextBox.Text = "" & Convert.ToString(dr(SEQUENCENUMBER))
         SetOption(CInt(dr(NOOFRECURRANCES)))
         If CInt(dr(INTERVALNUMBER)) < 30 Then
@@ -192,7 +192,7 @@ Partial Public Class ScheduleForm2
         AlarmTypeComboBox.SelectedIndex = CInt(dr(DURATIONTYPENUMBER))
         AlarmFromComboBox.SelectedIndex = CInt(dr(INTERVALNUMBER))
         If Not dr(WEBLINK) Is DBNull.Value Then _currentKey2 = CStr(dr(WEBLINK))
-        _imagePath = AppSettings.Alpha(CStr(dr(BENUMBERS)))
+        _imagePath = AppSettings.CleanValue(CStr(dr(BENUMBERS)))
         If File.Exists(_imagePath) Then
             ImagePicture.ImageLocation = _imagePath
         ElseIf Len(_imagePath) > 22 Then

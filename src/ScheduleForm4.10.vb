@@ -36,7 +36,7 @@ Partial Public Class ScheduleForm4
                 _scheduleData.Tables(0).ImportRow(newRow)
             Next
 
-            If AppSettings.UserSetting(StringDecoder.DecodeString("XX", 60852) & CStr(AppSettings.CurrentUserId)) = StringDecoder.DecodeString("XX", 61084) And Not AppSettings.SelectedIds.Contains(StringDecoder.DecodeString("XX", 62633)) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("XX", 60852) & CStr(AppSettings.DisplayPage)) = StringDecoder.DecodeString("XX", 61084) And Not AppSettings.SelectedIds.Contains(StringDecoder.DecodeString("XX", 62633)) Then
 
                 sql = StringDecoder.DecodeString("XX XX", 62718) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.SelectedIds, False) & StringDecoder.DecodeString("XX", 60600)
                 Dim userRows() As DataRow = JallaTo.modSQL.SQL_Read_DataSet(sql, Nothing, True, False, False, False).Tables(0).Select
@@ -116,7 +116,7 @@ Partial Public Class ScheduleForm4
                             Next
                         Next
                         Call RemoveNonNumericBars()
-                        If _checkActiveEvents = False And _checkDuplicateEvents = False Then LoadResource(Convert.ToInt64(p), 0)
+                        If _checkActiveEvents = False And _checkDuplicateEvents = False Then DateFill(Convert.ToInt64(p), 0)
                     End If
                 End If
             Next

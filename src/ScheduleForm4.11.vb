@@ -49,12 +49,12 @@ Partial Public Class ScheduleForm4
 
             'set start/end date
             If keepDateRange = False Then
-                .DateStart = CInt(AppSettings.ToNumber(startDate)) - 90
-                .DateEnd = CInt(AppSettings.ToNumber(endDate)) + 90
-                .DateStart = .DateStart + 8 - Weekday(AppSettings.ToDate(.DateStart), FirstDayOfWeek.Monday) 'backtrack to monday so whole weeks will be displayed
+                .DateStart = CInt(AppSettings.ToDayNumber(startDate)) - 90
+                .DateEnd = CInt(AppSettings.ToDayNumber(endDate)) + 90
+                .DateStart = .DateStart + 8 - Weekday(AppSettings.DateFromNumber(.DateStart), FirstDayOfWeek.Monday) 'backtrack to monday so whole weeks will be displayed
             End If
 
-            If skipSetView = False Then .SetView(0, 1440, CInt(AppSettings.ToNumber(startDate)), CInt(AppSettings.ToNumber(endDate)), 0)
+            If skipSetView = False Then .SetView(0, 1440, CInt(AppSettings.ToDayNumber(startDate)), CInt(AppSettings.ToDayNumber(endDate)), 0)
             l = 1
             timeDistance = .TimeDistance
 
@@ -158,7 +158,7 @@ Partial Public Class ScheduleForm4
             endMinute = 1440 - i
 
             'if just showing hours set hours to business hours
-            If _scaleFactor <> 1 And AppSettings.ToNumber(startDate) = AppSettings.ToNumber(endDate) Then
+            If _scaleFactor <> 1 And AppSettings.ToDayNumber(startDate) = AppSettings.ToDayNumber(endDate) Then
                 startMinute = _barOffset
                 endMinute = _dayEndMinute
                 _disableScaling = True
@@ -166,7 +166,7 @@ Partial Public Class ScheduleForm4
                 _disableScaling = False
             End If
 
-            If skipSetView = False Then .SetView(startMinute, endMinute, CInt(AppSettings.ToNumber(startDate)), CInt(AppSettings.ToNumber(endDate)), 0)
+            If skipSetView = False Then .SetView(startMinute, endMinute, CInt(AppSettings.ToDayNumber(startDate)), CInt(AppSettings.ToDayNumber(endDate)), 0)
 
             'adjust gridlines to the ruler divisions
             If divisions > 0 Then
@@ -285,7 +285,7 @@ jResort:
         Dim n As Integer
         ThisOrder = 1
         k = 0
-        n = Reporting.MainForm.AppContext.RowOrderBase + AppSettings.ToNumber(Reporting.MainForm.AppContext.OrderUpDown.Value) 'roworder
+        n = Reporting.MainForm.AppContext.RowOrderBase + AppSettings.ToDayNumber(Reporting.MainForm.AppContext.DatePicker.Value) 'roworder
         ScheduleControl.AddItem(StringDecoder.DecodeString("", 62853))
 
         Do While ThisOrder < ScheduleControl.ListCount + 1

@@ -7,7 +7,6 @@ Partial Public Class ScheduleForm4
 
 #Region "Controls"
 
-    Friend WithEvents Calendar As AxCTSCHEDULELib.AxctSchedule
 
 #End Region
 
@@ -31,7 +30,7 @@ Partial Public Class ScheduleForm4
                             .StartDate = Reporting.MainForm.AppContext.DatePicker.Value
                             .ShowDialog()
                             If .DialogResult = DialogResult.OK Then
-                                _barDateStart = AppSettings.GetDateNumber(CDate(.DateStartPicker.Value.ToShortDateString()))
+                                _barDateStart = AppSettings.ToDayNumber(CDate(.DateStartPicker.Value.ToShortDateString()))
                             Else
                                 Exit Sub
                             End If
@@ -95,14 +94,14 @@ Partial Public Class ScheduleForm4
 
 #Region " BAR SELECT"
 
-    Private Sub OnBarAdded(ByVal sender As Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarAddedEvent) Handles Calendar.BarAdded
+    Private Sub OnBarAdded(ByVal sender As Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarAddedEvent) Handles ScheduleControl.BarAdded
         If _isDirty Then Exit Sub
         If e.bMouseBar Then
 
-            If Len(AppSettings.Label2) > 5 Then
+            If Len(AppSettings.Comment) > 5 Then
 
-                If AppSettings.Label2.Substring(5, 1) = "p" Then
-                    Calendar.Undo()
+                If AppSettings.Comment.Substring(5, 1) = "p" Then
+                    ScheduleControl.Undo()
                     Exit Sub
                 End If
             End If
@@ -116,10 +115,10 @@ Partial Public Class ScheduleForm4
                 DeleteMenuItem.Enabled = False
             End If
 
-            _barDateStart = Calendar.get_BarDateStart(e.nIndex, e.nBar)
-            _endDate = Calendar.get_BarDateEnd(e.nIndex, e.nBar)
-            _startTime = Calendar.get_BarTimeStart(e.nIndex, e.nBar)
-            _endTime = Calendar.get_BarTimeEnd(e.nIndex, e.nBar)
+            _barDateStart = ScheduleControl.get_BarDateStart(e.nIndex, e.nBar)
+            _endDate = ScheduleControl.get_BarDateEnd(e.nIndex, e.nBar)
+            _startTime = ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar)
+            _endTime = ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar)
 
             Dim barmdtimestart As Integer
             If _scaleFactor <> 1 And _disableScaling = False Then
@@ -140,24 +139,24 @@ Partial Public Class ScheduleForm4
                 _endTime = diffMinutes2
             End If
 
-            _barCargo = StringDecoder.DecodeString("", 60849) & Calendar.get_ItemCargo(Calendar.ListIndex) & StringDecoder.DecodeString("", 60849)
+            _barCargo = StringDecoder.DecodeString("", 60849) & ScheduleControl.get_ItemCargo(ScheduleControl.ListIndex) & StringDecoder.DecodeString("", 60849)
 
-            BarInfoMenuItem.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 57759), StringDecoder.DecodeString("", 60700), "", "", "") & " (" & CDate(AppSettings.Getlongdatetime(_barDateStart) & " " & AppSettings.ConvertMinutesToTimeOfDay(_startTime)) & " - " & CDate(AppSettings.Getlongdatetime(_endDate) & " " & AppSettings.ConvertMinutesToTimeOfDay(_endTime)) & ")"
+            BarInfoMenuItem.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 57759), StringDecoder.DecodeString("", 60700), "", "", "") & " (" & CDate(AppSettings.DateFromNumber(_barDateStart) & " " & AppSettings.MinutesToTime(_startTime)) & " - " & CDate(AppSettings.DateFromNumber(_endDate) & " " & AppSettings.MinutesToTime(_endTime)) & ")"
 
             BarAddedMenu.Show(Reporting.MainForm.AppContext, MousePosition.X - Reporting.MainForm.AppContext.Left + 6, MousePosition.Y - Reporting.MainForm.AppContext.Top - 29)
 
         End If
     End Sub
 
-    Private Sub OnBarDoubleClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarDblClickEvent) Handles Calendar.BarDblClick
+    Private Sub OnBarDoubleClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarDblClickEvent) Handles ScheduleControl.BarDblClick
 
         If Len(AppSettings.Caption) > 2 Then
             Me.ClearState()
         End If
 
-        Calendar.ListIndex = e.nIndex
-        Calendar.Bar = e.nBar
-        AppSettings.SelectedEntryId = Convert.ToInt32(Calendar.get_BarKeyID(e.nIndex, e.nBar))
+        ScheduleControl.ListIndex = e.nIndex
+        ScheduleControl.Bar = e.nBar
+        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
         RefreshTimer.Enabled = True
 
     End Sub
@@ -169,16 +168,16 @@ Partial Public Class ScheduleForm4
     End Sub
 
 #Region " CONTROL BAR LEFT CLICK"
-    Private Sub OnBarLeftClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarLeftClickEvent) Handles Calendar.BarLeftClick
+    Private Sub OnBarLeftClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarLeftClickEvent) Handles ScheduleControl.BarLeftClick
         Me._isBarSelectionPending = True
-        Calendar.ListIndex = e.nIndex
-        Calendar.Bar = e.nBar
+        ScheduleControl.ListIndex = e.nIndex
+        ScheduleControl.Bar = e.nBar
 
         Dim rst2 As System.Data.DataTable
         Dim rstID2 As DataSet
         Dim strSQL2 As String
 
-        strSQL2 = StringDecoder.DecodeString("", 59335) & Calendar.get_BarKeyID(Calendar.ListIndex, Calendar.Bar) & """"
+        strSQL2 = StringDecoder.DecodeString("", 59335) & ScheduleControl.get_BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar) & """"
 
         rstID2 = Nothing
         rst2 = JallaTo.modSQL.SQL_Read_DataSet(strSQL2, rstID2, False, False, False, False).Tables(0)
@@ -189,20 +188,20 @@ Partial Public Class ScheduleForm4
             rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984)) = AppSettings.AdjustForTimeZone(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))), CStr(rst2.Rows(0).Item(StringDecoder.DecodeString("", 63266))), True, True, False, True, False)
 
             _barSpanMinutes = DateDiff(DateInterval.Minute, CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 58441))), CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))))
-            _barRange(0) = AppSettings.GetDateNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 58441))))
-            _barRange(1) = AppSettings.GetDateNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))))
-            _barRange(2) = AppSettings.GetTimeNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 58441))))
-            _barRange(3) = AppSettings.GetTimeNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))))
+            _barRange(0) = AppSettings.ToDayNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 58441))))
+            _barRange(1) = AppSettings.ToDayNumber(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))))
+            _barRange(2) = AppSettings.MinutesFromMidnight(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 58441))))
+            _barRange(3) = AppSettings.MinutesFromMidnight(CDate(rst2.Rows(0).Item(StringDecoder.DecodeString("", 61984))))
         End If
 
         rst2 = Nothing
         Dim temparr(3) As Integer
 
-        temparr(0) = Calendar.get_BarDateStart(Calendar.ListIndex, Calendar.Bar)
-        temparr(1) = Calendar.get_BarDateEnd(Calendar.ListIndex, Calendar.Bar)
+        temparr(0) = ScheduleControl.get_BarDateStart(ScheduleControl.ListIndex, ScheduleControl.Bar)
+        temparr(1) = ScheduleControl.get_BarDateEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)
 
-        temparr(2) = Calendar.get_BarTimeStart(Calendar.ListIndex, Calendar.Bar)
-        temparr(3) = Calendar.get_BarTimeEnd(Calendar.ListIndex, Calendar.Bar)
+        temparr(2) = ScheduleControl.get_BarTimeStart(ScheduleControl.ListIndex, ScheduleControl.Bar)
+        temparr(3) = ScheduleControl.get_BarTimeEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)
 
         If temparr(2) = 1440 Then
             temparr(0) = temparr(0) + 1
@@ -213,7 +212,7 @@ Partial Public Class ScheduleForm4
             temparr(3) = 0
         End If
 
-        _barLengthMinutes = CInt(DateDiff(DateInterval.Minute, CDate(AppSettings.Getlongdatetime(Calendar.get_BarDateStart(Calendar.ListIndex, Calendar.Bar)) & " " & AppSettings.ConvertMinutesToTimeOfDay(Calendar.get_BarTimeStart(Calendar.ListIndex, Calendar.Bar))), CDate(AppSettings.Getlongdatetime(Calendar.get_BarDateEnd(Calendar.ListIndex, Calendar.Bar)) & " " & AppSettings.ConvertMinutesToTimeOfDay(Calendar.get_BarTimeEnd(Calendar.ListIndex, Calendar.Bar)))))
+        _barLengthMinutes = CInt(DateDiff(DateInterval.Minute, CDate(AppSettings.DateFromNumber(ScheduleControl.get_BarDateStart(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.MinutesToTime(ScheduleControl.get_BarTimeStart(ScheduleControl.ListIndex, ScheduleControl.Bar))), CDate(AppSettings.DateFromNumber(ScheduleControl.get_BarDateEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.MinutesToTime(ScheduleControl.get_BarTimeEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)))))
 
         _barLengthMinutes = (1440 * (temparr(1) - temparr(0))) + (temparr(3) - temparr(2))
 
@@ -221,11 +220,11 @@ Partial Public Class ScheduleForm4
             _barLengthMinutes = 1440 + _barLengthMinutes
         End If
 
-        AppSettings.SelectedEntryId = Convert.ToInt32(Calendar.get_BarKeyID(e.nIndex, e.nBar))
+        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
 
         If AppSettings.SelectedEntryId > 0 And _dragStartX = 17 Then
             UpdateToolTip()
-            Calendar.set_BarBorderColor(e.nIndex, e.nBar, 255)
+            ScheduleControl.set_BarBorderColor(e.nIndex, e.nBar, 255)
             Exit Sub
         End If
 
@@ -237,21 +236,21 @@ Partial Public Class ScheduleForm4
         RefreshTimer.Enabled = False
         Dim blnMove2 As Boolean = False
 
-        Dim MinuteInt As Int64 = Convert.ToInt64(Calendar.TimeDistance / Calendar.GridFrequency) 'if equals 15,
+        Dim MinuteInt As Int64 = Convert.ToInt64(ScheduleControl.TimeDistance / ScheduleControl.GridFrequency) 'if equals 15,
         ' then 240/15=16 rows.  16 rows that are fixed.  This wil return the number of rows.
         If MinuteInt = 4 Then
-            If Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 360 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 720 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 1080 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 360 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 720 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 1080 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
+            If ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 360 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 720 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 1080 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 360 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 720 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 1080 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
 
                 blnMove2 = True
 
             End If
         ElseIf MinuteInt = 2 Then
-            If Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 720 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 720 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
+            If ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 720 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 720 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
 
                 blnMove2 = True
             End If
         ElseIf MinuteInt = 1 Then
-            If Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And Calendar.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
+            If ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeStart(e.nIndex, e.nBar) <> 1440 Or ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 0 And ScheduleControl.get_BarTimeEnd(e.nIndex, e.nBar) <> 1440 Then
 
                 blnMove2 = True
             End If
@@ -259,34 +258,34 @@ Partial Public Class ScheduleForm4
         If blnMove2 And (Reporting.MainForm.AppContext.GetSnapMode() > 0) Then
 
             If Reporting.MainForm.AppContext.GetSnapMode() = 1 Then
-                Calendar.SnapToGrid = True
+                ScheduleControl.SnapToGrid = True
             Else
-                Calendar.SnapToGrid = False
+                ScheduleControl.SnapToGrid = False
             End If
         Else
             If Reporting.MainForm.AppContext.GetSnapMode() = 0 Then
-                Calendar.SnapToGrid = False
+                ScheduleControl.SnapToGrid = False
             Else
-                Calendar.SnapToGrid = True
+                ScheduleControl.SnapToGrid = True
             End If
             If Reporting.MainForm.AppContext.GetSnapMode() = 1 Then
-                Calendar.SnapToGrid = True
+                ScheduleControl.SnapToGrid = True
             End If
         End If
 
     End Sub
 #End Region
 
-    Private Sub OnBarRightClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarRightClickEvent) Handles Calendar.BarRightClick
+    Private Sub OnBarRightClick(ByVal sender As System.Object, ByVal e As AxCTSCHEDULELib._DctScheduleEvents_BarRightClickEvent) Handles ScheduleControl.BarRightClick
         If Len(AppSettings.Caption) > 2 Then
             Me.ClearState()
         End If
 
         AppSettings.Caption = "" 'ok this lets bar left click have access to this
         _isAutoScroll = True
-        Calendar.ListIndex = e.nIndex
-        Calendar.Bar = e.nBar
-        AppSettings.SelectedEntryId = Convert.ToInt32(Calendar.get_BarKeyID(e.nIndex, e.nBar))
+        ScheduleControl.ListIndex = e.nIndex
+        ScheduleControl.Bar = e.nBar
+        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
         BarContextMenu.Show(Reporting.MainForm.AppContext, MousePosition.X - Reporting.MainForm.AppContext.Left + 6, MousePosition.Y - Reporting.MainForm.AppContext.Top - 29)
 
     End Sub

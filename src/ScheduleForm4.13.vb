@@ -25,14 +25,14 @@ Partial Public Class ScheduleForm4
         _dragRow = eventArgs.nRow
         _canDrop = False
 
-        If Reporting.MainForm.AppContext.GetUserType() = 2 Then
+        If Reporting.MainForm.AppContext.GetSnapMode() = 2 Then
             'First check to see if there are dates to be selected
             lCheckDate = -1
             If IsNumeric(ScheduleControl.get_BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)) Then
                 dtCheckData = JallaTo.modSQL.SQL_Read_DataSet("SELECT * FROM ResourceSelections WHERE ResourcesID=" & CLng(ScheduleControl.get_BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)) & "", rsDept, False, False, False, False).Tables(0)
                 If dtCheckData.Rows.Count > 0 Then
                     dtCheckData.Rows(0).Item("vcDateStart") = AppSettings.AdjustForTimeZone(CDate(dtCheckData.Rows(0).Item("vcDateStart")), dtCheckData.Rows(0).Item("vcTimeStart"), True, True, False, True, False)
-                    lCheckDate = AppSettings.GetTimeNumber(CDate(dtCheckData.Rows(0).Item("vcDateStart")))
+                    lCheckDate = AppSettings.MinutesFromMidnight(CDate(dtCheckData.Rows(0).Item("vcDateStart")))
                 End If
                 dtCheckData = Nothing
             End If
@@ -109,9 +109,9 @@ Bottom1:
         _invalidMove = False
         If eventArgs.nBar > 0 And ScheduleControl.Bar >= 0 Then
 
-            Dim lSizeDif As Long = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.NumberToDate(eventArgs.lDateStart) & " " & AppSettings.NumberToTime(eventArgs.lTimeStart)), CDate(AppSettings.NumberToDate(eventArgs.lDateEnd) & " " & AppSettings.NumberToTime(eventArgs.lTimeEnd)))
+            Dim lSizeDif As Long = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.DateFromNumber(eventArgs.lDateStart) & " " & AppSettings.MinutesToTime(eventArgs.lTimeStart)), CDate(AppSettings.DateFromNumber(eventArgs.lDateEnd) & " " & AppSettings.MinutesToTime(eventArgs.lTimeEnd)))
             If _barLengthMinutes >= (lSizeDif - 5) And _barLengthMinutes <= (lSizeDif + 5) Then _invalidMove = True
-            Dim lNewLen As Long = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.NumberToDate(eventArgs.lDateStart) & " " & AppSettings.NumberToTime(ToRulerMinute(eventArgs.lTimeStart))), CDate(AppSettings.NumberToDate(eventArgs.lDateEnd) & " " & AppSettings.NumberToTime(ToRulerMinute(eventArgs.lTimeEnd))))
+            Dim lNewLen As Long = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.DateFromNumber(eventArgs.lDateStart) & " " & AppSettings.MinutesToTime(ToRulerMinute(eventArgs.lTimeStart))), CDate(AppSettings.DateFromNumber(eventArgs.lDateEnd) & " " & AppSettings.MinutesToTime(ToRulerMinute(eventArgs.lTimeEnd))))
             Dim lNewDif As Long = _barSpanMinutes - lNewLen
             If lNewDif < 0 Then lNewDif = -(lNewDif)
             If lNewDif > 10 And (_hasHoliday Or _fullDayBars) Then
@@ -189,7 +189,7 @@ Bottom1:
                 _invalidMove = True
             End If
             'check for a non zero day, that is moved to the next day at midnight
-            If AppSettings.Setting("vcScheduleRange") = "Non-Zero" And AppSettings.Setting("vcScheduleDisplay") = "Non-Zero" Then
+            If AppSettings.SettingValue("vcScheduleRange") = "Non-Zero" And AppSettings.SettingValue("vcScheduleDisplay") = "Non-Zero" Then
                 If Not _invalidMove Then
                     MsgBox("Can not move now per current schedule settings.", MsgBoxStyle.Information) 'moving problem if moving appointments in non zero
                     _invalidMove = True
@@ -198,13 +198,13 @@ Bottom1:
             If _invalidMove Then
                 lBarLength = 0
                 Dim d1 As Date
-                d1 = CDate(AppSettings.NumberToDate(_barDateStart) & " " & AppSettings.NumberToTime(_startTime))
+                d1 = CDate(AppSettings.DateFromNumber(_barDateStart) & " " & AppSettings.MinutesToTime(_startTime))
                 d1 = DateAdd(Microsoft.VisualBasic.DateInterval.Minute, _barSpanMinutes, d1)
-                _endDate = AppSettings.GetDateNumber(FormatDateTime(d1, DateFormat.ShortDate))
-                _endTime = AppSettings.GetTimeNumber(d1)
+                _endDate = AppSettings.ToDayNumber(FormatDateTime(d1, DateFormat.ShortDate))
+                _endTime = AppSettings.MinutesFromMidnight(d1)
             Else
                 'need to check here to see if the date/time for the bar is valid or not
-                lBarLength = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.NumberToDate(ScheduleControl.get_BarDateStart(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.NumberToTime(ToRulerMinute(ScheduleControl.get_BarTimeStart(ScheduleControl.ListIndex, ScheduleControl.Bar)))), CDate(AppSettings.NumberToDate(ScheduleControl.get_BarDateEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.NumberToTime(ToRulerMinute(ScheduleControl.get_BarTimeEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)))))
+                lBarLength = DateDiff(Microsoft.VisualBasic.DateInterval.Minute, CDate(AppSettings.DateFromNumber(ScheduleControl.get_BarDateStart(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.MinutesToTime(ToRulerMinute(ScheduleControl.get_BarTimeStart(ScheduleControl.ListIndex, ScheduleControl.Bar)))), CDate(AppSettings.DateFromNumber(ScheduleControl.get_BarDateEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)) & " " & AppSettings.MinutesToTime(ToRulerMinute(ScheduleControl.get_BarTimeEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)))))
                 lBarLength = lBarLength - _barSpanMinutes
                 _endDate = ScheduleControl.get_BarDateEnd(ScheduleControl.ListIndex, ScheduleControl.Bar)
                 _endTime = ToRulerMinute(ScheduleControl.get_BarTimeEnd(ScheduleControl.ListIndex, ScheduleControl.Bar))
@@ -224,11 +224,11 @@ Bottom1:
                 If row.GetUpperBound(0) >= 0 Then
                     row(0).Item("vcDateStart") = AppSettings.AdjustForTimeZone(CDate(row(0).Item("vcDateStart")), row(0).Item("vcTimeStart"), True, True, False, True, False)
                     row(0).Item("vcDateEnd") = AppSettings.AdjustForTimeZone(CDate(row(0).Item("vcDateEnd")), row(0).Item("vcTimeStart"), True, True, False, True, False)
-                    iDifBetDays = _barDateStart - AppSettings.GetDateNumber(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.ShortDate))
-                    _barDateStart = AppSettings.GetDateNumber(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.ShortDate)) + iDifBetDays
-                    _endDate = AppSettings.GetDateNumber(FormatDateTime(CDate(row(0).Item("vcDateEnd")), DateFormat.ShortDate)) + iDifBetDays
-                    _startTime = AppSettings.GetTimeNumber(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.LongTime))
-                    _endTime = AppSettings.GetTimeNumber(FormatDateTime(CDate(row(0).Item("vcDateEnd")), DateFormat.LongTime))
+                    iDifBetDays = _barDateStart - AppSettings.ToDayNumber(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.ShortDate))
+                    _barDateStart = AppSettings.ToDayNumber(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.ShortDate)) + iDifBetDays
+                    _endDate = AppSettings.ToDayNumber(FormatDateTime(CDate(row(0).Item("vcDateEnd")), DateFormat.ShortDate)) + iDifBetDays
+                    _startTime = AppSettings.MinutesFromMidnight(FormatDateTime(CDate(row(0).Item("vcDateStart")), DateFormat.LongTime))
+                    _endTime = AppSettings.MinutesFromMidnight(FormatDateTime(CDate(row(0).Item("vcDateEnd")), DateFormat.LongTime))
                 Else
                     MsgBox("Problem getting appointment information.")
                 End If
@@ -238,10 +238,10 @@ Bottom1:
             End If
             AppSettings.AddToList(Convert.ToInt32(ScheduleControl.get_BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)))
             If _isBarSelectionPending Then
-                If AppSettings.Setting(StringDecoder.DecodeString("", 58757)) = "Non-Zero" Then
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 58757)) = "Non-Zero" Then
                     _isBarSelectionPending = False
                     ScheduleControl.StopTimer()
-                    Dim z As DialogResult = System.Windows.Forms.MessageBox.Show(AppSettings.FormatText("You are moving an application that has an email timer on it. The timer will not be moved. Would you like to continue?", StringDecoder.DecodeString("", 59711), AppSettings.NumberToDate(_barDateStart) & " " & AppSettings.NumberToTime(_startTime), AppSettings.NumberToDate(_endDate) & " " & AppSettings.NumberToTime(_endTime), ""), "System Message", MessageBoxButtons.YesNoCancel)
+                    Dim z As DialogResult = System.Windows.Forms.MessageBox.Show(AppSettings.FormatText("You are moving an application that has an email timer on it. The timer will not be moved. Would you like to continue?", StringDecoder.DecodeString("", 59711), AppSettings.DateFromNumber(_barDateStart) & " " & AppSettings.MinutesToTime(_startTime), AppSettings.DateFromNumber(_endDate) & " " & AppSettings.MinutesToTime(_endTime), ""), "System Message", MessageBoxButtons.YesNoCancel)
                     If z = System.Windows.Forms.DialogResult.No Or z = System.Windows.Forms.DialogResult.Cancel Then
                         ScheduleControl.Undo()
                         AppSettings.IsEnabled = False
@@ -264,20 +264,20 @@ Bottom1:
                 f1.Close()
                 f1.Dispose()
                 f1 = Nothing
-                If Reporting.MainForm.AppContext.GetUserType() = 0 Then
+                If Reporting.MainForm.AppContext.GetSnapMode() = 0 Then
                     ScheduleControl.SnapToGrid = False
                 Else
                     ScheduleControl.SnapToGrid = True
                 End If
-                If Reporting.MainForm.AppContext.GetUserType() = 1 Then
+                If Reporting.MainForm.AppContext.GetSnapMode() = 1 Then
                     ScheduleControl.SnapToGrid = True
                 End If
             Else
                 ScheduleControl.Undo()
             End If
             AppSettings.IsEnabled = False
-            Reporting.MainForm.AppContext.DatePicker.Value = AppSettings.NumberToDate(ScheduleControl.DateAt(ScheduleControl.ListWidth + ScheduleControl.ListBarWidth))
-            Reporting.MainForm.AppContext.RefreshDate()
+            Reporting.MainForm.AppContext.DatePicker.Value = AppSettings.DateFromNumber(ScheduleControl.DateAt(ScheduleControl.ListWidth + ScheduleControl.ListBarWidth))
+            Reporting.MainForm.AppContext.UpdateDatePicker()
             If Len(AppSettings.SelectedIds) > 0 Then
                 RefreshSchedule(False)
             End If
@@ -287,12 +287,12 @@ Bottom1:
         End Try
     End Sub
     Private Sub OnBarUnSelect(ByVal eventSender As System.Object, ByVal eventArgs As AxCTSCHEDULELib._DctScheduleEvents_BarUnSelectEvent) Handles ScheduleControl.BarUnSelect
-        If Reporting.MainForm.AppContext.GetUserType() = 0 Then
+        If Reporting.MainForm.AppContext.GetSnapMode() = 0 Then
             ScheduleControl.SnapToGrid = False
         Else
             ScheduleControl.SnapToGrid = True
         End If
-        If Reporting.MainForm.AppContext.GetUserType() = 1 Then
+        If Reporting.MainForm.AppContext.GetSnapMode() = 1 Then
             ScheduleControl.SnapToGrid = True
         End If
     End Sub

@@ -78,7 +78,7 @@ Partial Public Class ScheduleForm4
             Dim isWholeWeek As Boolean
 
             startDate = filterStart
-            dayCount = DateDiff(DateInterval.Day, startDate, AppSettings.ValueToDate(e.nValue1))
+            dayCount = DateDiff(DateInterval.Day, startDate, AppSettings.DateFromNumber(e.nValue1))
             weekIndex = CInt(dayCount / 7)
             isWholeWeek = dayCount / 7 = weekIndex
             If isWholeWeek = True Then
@@ -89,18 +89,18 @@ Partial Public Class ScheduleForm4
                 End If
             End If
         Else
-            If Weekday(AppSettings.ValueToDate(e.nValue1), FirstDayOfWeek.Monday) = 1 Then
+            If Weekday(AppSettings.DateFromNumber(e.nValue1), FirstDayOfWeek.Monday) = 1 Then
                 Dim weekNumber As Integer = 0
                 If _isFiltered2 = False Then
-                    weekNumber = DatePart(DateInterval.WeekOfYear, AppSettings.ValueToDate(e.nValue1), FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
+                    weekNumber = DatePart(DateInterval.WeekOfYear, AppSettings.DateFromNumber(e.nValue1), FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
                     If weekNumber = 51 Or weekNumber = 52 Or weekNumber = 53 Or weekNumber = 54 Then
-                        If DatePart(DateInterval.WeekOfYear, AppSettings.ValueToDate(e.nValue1 + 7), FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays) = 2 Then weekNumber = 1
+                        If DatePart(DateInterval.WeekOfYear, AppSettings.DateFromNumber(e.nValue1 + 7), FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays) = 2 Then weekNumber = 1
                     End If
                 Else
-                    weekNumber = DatePart(DateInterval.WeekOfYear, AppSettings.ValueToDate(e.nValue1), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+                    weekNumber = DatePart(DateInterval.WeekOfYear, AppSettings.DateFromNumber(e.nValue1), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
                     If weekNumber > 53 Then weekNumber = weekNumber - 53
                     If weekNumber = 51 Or weekNumber = 52 Or weekNumber = 53 Or weekNumber = 54 Then
-                        If DatePart(DateInterval.WeekOfYear, AppSettings.ValueToDate(e.nValue1 + 7), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) = 2 Then weekNumber = 1
+                        If DatePart(DateInterval.WeekOfYear, AppSettings.DateFromNumber(e.nValue1 + 7), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) = 2 Then weekNumber = 1
                     End If
                 End If
                 If IsNumeric(ScheduleControl.RulerText) = True Then ScheduleControl.RulerText = ScheduleControl.RulerText & StringDecoder.DecodeString("", 58050) & CStr(weekNumber) & StringDecoder.DecodeString("", 59505)
@@ -108,11 +108,11 @@ Partial Public Class ScheduleForm4
         End If
     End Sub
 
-    Private Sub OnMenuClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles ResourceMenu.Closing
+    Private Sub OnMenuClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles BarAddedMenu.Closing
         RemoveNonNumericBars()
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles NewEntryButton.Click
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles BarInfoMenuItem.Click
         OpenScheduleEditor()
     End Sub
 
@@ -130,11 +130,11 @@ Partial Public Class ScheduleForm4
         Me.RefreshSchedule(False)
     End Sub
 
-    Private Sub OnNavigateForward(ByVal sender As Object, ByVal e As EventArgs) Handles ForwardButton.Click
+    Private Sub OnNavigateForward(ByVal sender As Object, ByVal e As EventArgs) Handles EditMenuItem2.Click
         ApplyScheduleChange(AppSettings.BatchSize, False, False)
     End Sub
 
-    Private Sub OnNavigateToday(ByVal sender As Object, ByVal e As EventArgs) Handles TodayButton.Click
+    Private Sub OnNavigateToday(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteMenuItem.Click
         ApplyScheduleChange(0, False, False)
     End Sub
 End Class

@@ -65,7 +65,7 @@ Partial Public Class ScheduleForm4
 
             If _barDateStart = 0 Then
                 'this is the first update in a string of updates
-                _barDateStart = AppSettings.DateToDayNumber(Reporting.MainForm.AppContext.ScheduleDatePicker.Value)
+                _barDateStart = AppSettings.ToDayNumber(Reporting.MainForm.AppContext.DatePicker.Value)
                 _endDate = _barDateStart
             End If
 
@@ -83,12 +83,12 @@ Partial Public Class ScheduleForm4
 
                 lFixAndDayInMin = lgAptLength
 
-            ElseIf AppSettings.Setting(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then
+            ElseIf AppSettings.SettingValue(StringDecoder.DecodeString("", 58452)) = StringDecoder.DecodeString("", 61084) Then
                 'the schedule view is set to day
 
                 Dim cls As New ScheduleEngine
 
-                lgAptLength = cls.GetWorkingMinutes(CDate(FormatDateTime(obAutoNum.StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & _
+                lgAptLength = cls.GetAvailableMinutes(CDate(FormatDateTime(obAutoNum.StartDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & _
                                                 FormatDateTime(obAutoNum.StartTimePicker.Value, DateFormat.LongTime)), _
                             CDate(FormatDateTime(obAutoNum.EndDatePicker.Value, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & _
                                                 FormatDateTime(obAutoNum.EndTimePicker.Value, DateFormat.LongTime)), _
@@ -98,7 +98,7 @@ Partial Public Class ScheduleForm4
                 If _endDate = _barDateStart And _endTime = _startTime And _startTime = 0 Then
                     Dim lngStartDateInMin As Integer
                     ' find out the start time in minutes from midnight
-                    lngStartDateInMin = AppSettings.TimeToMinutes(obAutoNum.StartTimePicker.Value)
+                    lngStartDateInMin = AppSettings.MinutesFromMidnight(obAutoNum.StartTimePicker.Value)
 
                     'see if the current start time differs from the start time
                     If Not _startTime = lngStartDateInMin Then
@@ -110,14 +110,14 @@ Partial Public Class ScheduleForm4
                 Dim dteNewAptStartDate As DateTime
 
                 dteNewAptStartDate = DateAdd(DateInterval.Minute, lgAptLength, _
-                      CDate(AppSettings.DayNumberToDate(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
+                      CDate(AppSettings.DateFromNumber(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
                       FormatDateTime(CDate(AppSettings.MinutesToTime(_startTime)), DateFormat.LongTime)))
 
 
                 obAutoNum.LoadEvent(_barDateStart, _
-                                    AppSettings.DateToDayNumber(CDate(FormatDateTime(dteNewAptStartDate, DateFormat.ShortDate))), _
+                                    AppSettings.ToDayNumber(CDate(FormatDateTime(dteNewAptStartDate, DateFormat.ShortDate))), _
                                     _startTime, _
-                                    AppSettings.TimeToMinutes(dteNewAptStartDate), _
+                                    AppSettings.MinutesFromMidnight(dteNewAptStartDate), _
                                     _barCargo, _
                                     str, _
                                     entryKind, _
@@ -126,9 +126,9 @@ Partial Public Class ScheduleForm4
                                     True)
 
 
-                lFixAndDayInMin = cls.GetWorkingMinutes(CDate(AppSettings.DayNumberToDate(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
+                lFixAndDayInMin = cls.GetAvailableMinutes(CDate(AppSettings.DateFromNumber(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
                                                             AppSettings.MinutesToTime(_startTime)), _
-                                 CDate(AppSettings.DayNumberToDate(_endDate) & StringDecoder.DecodeString("", 61491) & _
+                                 CDate(AppSettings.DateFromNumber(_endDate) & StringDecoder.DecodeString("", 61491) & _
                                                             AppSettings.MinutesToTime(_endTime)), _
                                  obAutoNum.DateFormat, False, Nothing, Nothing)
 
@@ -159,7 +159,7 @@ Partial Public Class ScheduleForm4
 
                 'ask the user if they would like to move all the appointments if 
                 'the start time has also changed
-                If AppSettings.TimeToMinutes(obAutoNum.StartTimePicker.Value) <> _startTime Then
+                If AppSettings.MinutesFromMidnight(obAutoNum.StartTimePicker.Value) <> _startTime Then
                     intReply = MessageBox.Show( _
                         AppSettings.FormatText(StringDecoder.DecodeString("", 58851), StringDecoder.DecodeString("", 60776), AppSettings.MinutesToTime(_startTime), _
                                                obAutoNum.StartTimePicker.Value.ToLongTimeString, ""), _
@@ -168,7 +168,7 @@ Partial Public Class ScheduleForm4
 
                     If intReply = Windows.Forms.DialogResult.Yes Then
                         'set the start time to the new start time as asked by the user
-                        _startTime = AppSettings.TimeToMinutes(obAutoNum.StartTimePicker.Value)
+                        _startTime = AppSettings.MinutesFromMidnight(obAutoNum.StartTimePicker.Value)
                     End If
                 End If
 
@@ -236,11 +236,11 @@ Partial Public Class ScheduleForm4
                     Dim dteAptEndDate As DateTime
 
                     dteAptEndDate = DateAdd(DateInterval.Minute, lgAptLength, _
-                          CDate(AppSettings.DayNumberToDate(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
+                          CDate(AppSettings.DateFromNumber(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
                           FormatDateTime(CDate(AppSettings.MinutesToTime(_startTime)), DateFormat.LongTime)))
 
-                    _endDate = AppSettings.DateToDayNumber(CDate(FormatDateTime(dteAptEndDate, DateFormat.ShortDate)))
-                    _endTime = AppSettings.TimeToMinutes(dteAptEndDate)
+                    _endDate = AppSettings.ToDayNumber(CDate(FormatDateTime(dteAptEndDate, DateFormat.ShortDate)))
+                    _endTime = AppSettings.MinutesFromMidnight(dteAptEndDate)
 
                     obAutoNum.LoadEvent(_barDateStart, _
                                         _endDate, _
@@ -260,11 +260,11 @@ Partial Public Class ScheduleForm4
 
                     'determine the end date time of the appointment
                     dteAptEndDate = DateAdd(DateInterval.Minute, lFixAndDayInMin, _
-                          CDate(AppSettings.DayNumberToDate(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
+                          CDate(AppSettings.DateFromNumber(_barDateStart) & StringDecoder.DecodeString("", 61491) & _
                           FormatDateTime(CDate(AppSettings.MinutesToTime(_startTime)), DateFormat.LongTime)))
 
-                    _endDate = AppSettings.DateToDayNumber(CDate(FormatDateTime(dteAptEndDate, DateFormat.ShortDate)))
-                    _endTime = AppSettings.TimeToMinutes(dteAptEndDate)
+                    _endDate = AppSettings.ToDayNumber(CDate(FormatDateTime(dteAptEndDate, DateFormat.ShortDate)))
+                    _endTime = AppSettings.MinutesFromMidnight(dteAptEndDate)
 
                     obAutoNum.LoadEvent(_barDateStart, _
                                         _endDate, _
@@ -303,7 +303,7 @@ Partial Public Class ScheduleForm4
 
 #End Region
 
-    Private Sub OnEditClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditEntryMenuItem.Click
+    Private Sub OnEditClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
 
         ShowEditor()
 
@@ -335,7 +335,7 @@ Partial Public Class ScheduleForm4
 
     End Sub
 
-    Private Sub OnCloseClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveEntryMenuItem.Click
+    Private Sub OnCloseClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles DayViewMenuItem.Click
 
 
         CloseEditor()
@@ -372,7 +372,7 @@ Partial Public Class ScheduleForm4
 
 #Region "Case Track"
 
-    Private Sub OnRowSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CaseTrackMenuItem.Click
+    Private Sub OnRowSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondMenuItem.Click
 
         'check the database to see if this work order is in the case track table
 
@@ -396,7 +396,7 @@ Partial Public Class ScheduleForm4
 
     End Sub
 
-    Private Sub ClearSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearCaseTrackMenuItem.Click
+    Private Sub ClearSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourthMenuItem.Click
 
         AppSettings.IsVerbose = False
         AppSettings.IsReadOnly = False
@@ -406,24 +406,24 @@ Partial Public Class ScheduleForm4
 
     End Sub
 
-    Private Sub OnListIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenEntryMenuItem.Click
+    Private Sub OnListIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighthMenuItem.Click
 
         If ScheduleControl.ListIndex > 0 Then
             If Not Mid(ScheduleControl.get_ItemCargo(ScheduleControl.ListIndex), 1, 1) = StringDecoder.DecodeString("", 60944) Then
-                OpenListItem(ScheduleControl.ListIndex)
+                ResortBars(ScheduleControl.ListIndex)
             End If
         End If
 
 
     End Sub
 
-    Private Sub OnRefreshClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshEntryMenuItem.Click
+    Private Sub OnRefreshClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditBarMenuItem.Click
 
-        ReloadCurrentItem()
+        MergeDuplicateRows()
 
     End Sub
 
-    Private Sub OnOpenDetailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddCommentMenuItem.Click
+    Private Sub OnOpenDetailClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PropertiesMenuItem.Click
 
 
         If ScheduleControl.ListIndex > 0 Then
@@ -456,27 +456,27 @@ Partial Public Class ScheduleForm4
 
 #Region "Checklist Tick Boxes"
 
-    Private Sub OnMarkFreeClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkFreeMenuItem.Click
+    Private Sub OnMarkFreeClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyMenuItem.Click
         SetCellState(0)
     End Sub
 
-    Private Sub AppState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkStateMenuItem.Click
+    Private Sub AppState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhMenuItem.Click
         SetCellState(1)
     End Sub
 
-    Private Sub OnMarkTentativeClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkTentativeMenuItem.Click
+    Private Sub OnMarkTentativeClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyBarMenuItem.Click
         SetCellState(2)
     End Sub
 
-    Private Sub OnMarkOutClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkOutMenuItem.Click
+    Private Sub OnMarkOutClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockBarMenuItem.Click
         SetCellState(3)
     End Sub
 
-    Private Sub OnMarkWorkingClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkWorkingMenuItem.Click
+    Private Sub OnMarkWorkingClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourteenthMenuItem.Click
         SetCellState(4)
     End Sub
 
-    Private Sub OnMarkHoldClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MarkHoldMenuItem.Click
+    Private Sub OnMarkHoldClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DuplicateMenuItem.Click
         SetCellState(5)
     End Sub
 

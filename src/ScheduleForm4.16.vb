@@ -121,17 +121,17 @@ Partial Public Class ScheduleForm4
         If e.nScrollBar = 1 Then
             Dim tdiff As Double = e.nValue
             If ScheduleControl.TimeType = 0 Then tdiff = tdiff / 24
-            Dim xmark As Integer = Reporting.MainForm.AppContext.PageDays
+            Dim xmark As Integer = Reporting.MainForm.AppContext.CurrentTabIndex
             If tdiff < 10 Or tdiff >= ((ScheduleControl.DateEnd - ScheduleControl.DateStart) - xmark - 10) Then
-                Reporting.MainForm.AppContext.DatePicker.Value = DateAdd(DateInterval.Day, tdiff, AppSettings.ToDate(ScheduleControl.DateStart))
-                Reporting.MainForm.AppContext.DisplaySchedule()
+                Reporting.MainForm.AppContext.DatePicker.Value = DateAdd(DateInterval.Day, tdiff, AppSettings.DateFromNumber(ScheduleControl.DateStart))
+                Reporting.MainForm.AppContext.LoadData()
             Else
-                Reporting.MainForm.AppContext.DatePicker.Value = DateAdd(DateInterval.Day, tdiff, AppSettings.ToDate(ScheduleControl.DateStart))
-                If AppSettings.ConfigValue(StringDecoder.DecodeString("", 59348) & AppSettings.DisplayPage) = "Detail" Then
-                    Reporting.MainForm.AppContext.DisplaySchedule()
+                Reporting.MainForm.AppContext.DatePicker.Value = DateAdd(DateInterval.Day, tdiff, AppSettings.DateFromNumber(ScheduleControl.DateStart))
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59348) & AppSettings.DisplayPage) = "Detail" Then
+                    Reporting.MainForm.AppContext.LoadData()
                 End If
             End If
-            Reporting.MainForm.AppContext.ScrollOn(False)
+            Reporting.MainForm.AppContext.UpdateScheduleState(False)
         End If
 
     End Sub
@@ -150,7 +150,7 @@ Partial Public Class ScheduleForm4
     End Sub
     Private Sub HandleEditBar(sender As Object, e As EventArgs) Handles InsertMenuItem.Click
         Dim XPF As New ScheduleEngine
-        XPF.ProductInfo(CInt(ScheduleControl.BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)), CInt(ScheduleControl.ItemCargo(ScheduleControl.ListIndex)), "", False)
+        XPF.MoveLinkedBookings(CInt(ScheduleControl.BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)), CInt(ScheduleControl.ItemCargo(ScheduleControl.ListIndex)), "", False)
         XPF = Nothing
         If Len(AppSettings.SelectedIds) > 0 Then
             RefreshSchedule(False)
@@ -174,7 +174,7 @@ Partial Public Class ScheduleForm4
                 For listRow = 2 To ScheduleControl.ListCount
                     For barIdx = 1 To ScheduleControl.BarCount(listRow)
                         If CInt(ScheduleControl.BarKeyID(listRow, barIdx)) = barKey Then
-                            SelectListItem(ScheduleControl.ItemCargo(listRow))
+                            SelectRowByCargo(ScheduleControl.ItemCargo(listRow))
                             Return
                         End If
                     Next

@@ -58,7 +58,7 @@ Partial Public Class ScheduleForm4
         ElseIf e.x > ScheduleControl.ListWidth Then
             _barToolTip.Active = False
             Dim note As String
-            note = GetSpecialDayNote(AppSettings.LogFilePath(_barDateStart))
+            note = GetSpecialDayNote(AppSettings.DateFromNumber(_barDateStart))
             If Len(note) > 0 Then
                 _barToolTip.Active = True
                 _barToolTip.AutoPopDelay = 15000
@@ -114,7 +114,7 @@ Partial Public Class ScheduleForm4
         End If
     End Sub
 
-    Private Sub OnRefreshClick2(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshMenuItem2.Click
+    Private Sub OnRefreshClick2(ByVal sender As Object, ByVal e As EventArgs) Handles AddEventFromTemplateMenuItem.Click
         ShowScheduleEntry(False)
         If Len(AppSettings.SelectedIds) > 0 Then Call RefreshSchedule(False)
     End Sub
@@ -130,9 +130,9 @@ Partial Public Class ScheduleForm4
         End Try
     End Sub
 
-    Private Sub OnSaveItemClick(ByVal sender As Object, ByVal e As EventArgs) Handles SaveItemMenuItem.Click
+    Private Sub OnSaveItemClick(ByVal sender As Object, ByVal e As EventArgs) Handles GoToDateMenuItem.Click
         Dim engine As New ScheduleEngine
-        engine.SaveItem(CInt(ScheduleControl.BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)), CInt(ScheduleControl.ItemCargo(ScheduleControl.ListIndex)))
+        engine.MoveBookingChain(CInt(ScheduleControl.BarKeyID(ScheduleControl.ListIndex, ScheduleControl.Bar)), CInt(ScheduleControl.ItemCargo(ScheduleControl.ListIndex)))
         engine = Nothing
         If Len(AppSettings.SelectedIds) > 0 Then Call RefreshSchedule(False)
     End Sub
@@ -142,7 +142,7 @@ Partial Public Class ScheduleForm4
         Call ShowContextMenu()
     End Sub
 
-    Private Sub OnImportClick(ByVal sender As Object, ByVal e As EventArgs) Handles ImportMenuItem.Click
+    Private Sub OnImportClick(ByVal sender As Object, ByVal e As EventArgs) Handles FilterMenuItem.Click
         Try
             Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
             Dim folder As String = settingsFile.ReadString(StringDecoder.DecodeString("", 58004), StringDecoder.DecodeString("", 59972), Path.GetDirectoryName(AppSettings.ConfigValues(1)))

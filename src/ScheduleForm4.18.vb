@@ -39,33 +39,33 @@ Partial Public Class ScheduleForm4
                         tip = "" & tipPrefix & StringDecoder.DecodeString("", 61491)
 
                         title = Replace(title, StringDecoder.DecodeString("", 58462), Convert.ToString(eventRow(StringDecoder.DecodeString("", 58281))))
-                        title = Replace(title, StringDecoder.DecodeString("", 57535), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61316))) & ""))
-                        title = Replace(title, StringDecoder.DecodeString("", 58924), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 63501)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 57376), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 60542))))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61491))
-                        title = Replace(title, StringDecoder.DecodeString("", 59660), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62508)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 60839), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58488)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 63278), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59205)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 57557), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62828)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 61907), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58466)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 60510), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59435)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 57979), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61322)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 61057), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57739)))))
-                        title = Replace(title, StringDecoder.DecodeString("", 58077), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57814)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 57535), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61316))) & ""))
+                        title = Replace(title, StringDecoder.DecodeString("", 58924), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 63501)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 60542))))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61491))
+                        title = Replace(title, StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62508)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58488)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59205)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62828)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58466)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59435)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61322)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57739)))))
+                        title = Replace(title, StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57814)))))
 
                         title = "" & title
                         tip = Replace(tip, StringDecoder.DecodeString("", 58462), Convert.ToString(eventRow(StringDecoder.DecodeString("", 58281))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 57535), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61316)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 58924), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 63501)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 57376), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 60542)))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61491)))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 59660), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62508)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 60839), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58488)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 63278), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59205)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 57557), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62828)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 61907), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58466)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 60510), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59435)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 57979), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61322)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 61057), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57739)))))
-                        tip = Replace(tip, StringDecoder.DecodeString("", 58077), AppSettings.CleanText("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57814)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 57535), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61316)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 58924), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 63501)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 57376), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 60542)))).Replace(StringDecoder.DecodeString("", 60622), StringDecoder.DecodeString("", 61491)))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 59660), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62508)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 60839), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58488)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 63278), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59205)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 57557), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 62828)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 61907), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 58466)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 60510), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 59435)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 57979), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 61322)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 61057), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57739)))))
+                        tip = Replace(tip, StringDecoder.DecodeString("", 58077), AppSettings.CleanValue("" & Convert.ToString(eventRow(StringDecoder.DecodeString("", 57814)))))
                         tip = "" & tip
                         tip = tip.Trim()
                         tip = tip.Trim(Chr(0))
@@ -144,19 +144,19 @@ Partial Public Class ScheduleForm4
         End With
     End Sub
 
-    Private Sub OnEditMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
+    Private Sub OnEditMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         OpenEditDialog()
     End Sub
 
-    Private Sub OnEditButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditToolStripButton.Click
+    Private Sub OnEditButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddGroupFromMenu.Click
         OpenEditDialog()
     End Sub
 
-    Private Sub OnDeleteMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
+    Private Sub OnDeleteMenuClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddResourceMenuItem.Click
         OpenOtherDialog()
     End Sub
 
-    Private Sub OnDeleteButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripButton.Click
+    Private Sub OnDeleteButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddResourceFromMenu.Click
         OpenOtherDialog()
     End Sub
 

@@ -50,7 +50,7 @@ Partial Public Class ScheduleForm4
         AppSettings.Caption = ""
     End Sub
 
-    Private Sub OpenEditor(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuickEditMenuItem.Click
+    Private Sub OpenEditor(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShowRelatedMenuItem.Click
         Try
             Dim optform As New SearchForm()
 

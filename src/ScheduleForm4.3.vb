@@ -40,7 +40,6 @@ Partial Public Class ScheduleForm4
     Friend WithEvents ShowRelatedMenuItem As System.Windows.Forms.ToolStripMenuItem
 #End Region
 
-    Public Property ViewMode As Short
 
     Public Property IsBusy As Boolean
 
@@ -65,7 +64,7 @@ Partial Public Class ScheduleForm4
     Private Sub ConfirmClose(
                         ByVal sender As System.Object,
                         ByVal e As System.Windows.Forms.FormClosingEventArgs
-                        )
+                        ) Handles MyBase.FormClosing
 
         e.Cancel = Not AppSettings.IsVerbose2
 
@@ -74,11 +73,11 @@ Partial Public Class ScheduleForm4
     Private Sub RefreshSchedule(
                         ByVal sender As System.Object,
                         ByVal e As System.EventArgs
-                        )
+                        ) Handles MyBase.Load
 
         ConfigureSchedule()
-        LoadGroups()
-        LoadScheduleRange(Reporting.MainForm.AppContext.StartDatePicker.Value, DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.DayCount, Reporting.MainForm.AppContext.StartDatePicker.Value), False, False, False)
+        Weekend()
+        SetupCalendarView(Reporting.MainForm.AppContext.DatePicker.Value, DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.CurrentTabIndex, Reporting.MainForm.AppContext.DatePicker.Value), False, False, False)
 
         Try
             Dim iInterval As Integer
@@ -103,12 +102,12 @@ Partial Public Class ScheduleForm4
 
             Dim iDateStart As Integer
             Dim iDateEnd As Integer
-            iDateStart = Convert.ToInt32(ConvertUserDateToLocal(Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, -7, Today), Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            iDateStart = Convert.ToInt32(ToDayNumber(Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, -7, Today), Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
             .DateStart = iDateStart
-            iDateEnd = Convert.ToInt32(ConvertUserDateToLocal(Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, 7, Today), Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
+            iDateEnd = Convert.ToInt32(ToDayNumber(Today) - DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, 7, Today), Today, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
             .DateEnd = iDateEnd
 
-            .DateStart = .DateStart + 8 - Weekday(ConvertUserDateTimeToLocal(.DateStart), FirstDayOfWeek.Monday)
+            .DateStart = .DateStart + 8 - Weekday(DateFromNumber(.DateStart), FirstDayOfWeek.Monday)
 
 
             'configure scheduler
@@ -151,9 +150,9 @@ Partial Public Class ScheduleForm4
 
 
             'Load any defaults
-            sTmp = "" & AppSettings.Setting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59114))
+            sTmp = "" & AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59114))
             If Len(sTmp) > 1 Then .MonthNames = sTmp
-            sTmp = "" & AppSettings.Setting(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59936))
+            sTmp = "" & AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 59936))
 
 
             If Len(sTmp) > 1 Then

@@ -16,7 +16,7 @@ Partial Public Class ScheduleForm4
             g = Nothing
             .TitleHeight = 40 / sc
             Try
-                Dim sWeekends As String = "" & AppSettings.AppInfo("Weekends")
+                Dim sWeekends As String = "" & AppSettings.SettingValue("Weekends")
                 Dim iWeekends As Short = 0
                 If Len(sWeekends) > 0 Then
                     If sWeekends.Contains("Sunday") Then iWeekends += 2
@@ -36,7 +36,7 @@ Partial Public Class ScheduleForm4
 
             Dim sTemp As String
             _endHour = 1
-            sTemp = AppSettings.AppInfo("IsVariableHeight" & AppSettings.CurrentUserId)
+            sTemp = AppSettings.SettingValue("IsVariableHeight" & AppSettings.DisplayPage)
             If IsNumeric(sTemp) Then _endHour = sTemp
             If _endHour = 0 Then _endHour = 1
             If _endHour = 0 Then
@@ -141,7 +141,7 @@ Partial Public Class ScheduleForm4
             .StyleMilestone(4) = True
 
             Dim d As Short = 15
-            If IsNumeric(AppSettings.AppInfo("GanttSpacing" & AppSettings.CurrentUserId)) Then d = AppSettings.AppInfo("GanttSpacing" & AppSettings.CurrentUserId)
+            If IsNumeric(AppSettings.SettingValue("GanttSpacing" & AppSettings.DisplayPage)) Then d = AppSettings.SettingValue("GanttSpacing" & AppSettings.DisplayPage)
             d = 15 - d
             .HeightOffset = .HeightOffset - d
             .StyleBarHeight(5) = .StyleBarHeight(5) - d
@@ -230,25 +230,25 @@ Partial Public Class ScheduleForm4
     Private Sub LoadSpecialDays()
         With ScheduleControl
             Try
-                If IsNumeric(AppSettings.AppInfo(StringDecoder.DecodeString("", 61860) & AppSettings.CurrentUserId)) Then
-                    _pendingColor = ColorTranslator.FromWin32(AppSettings.AppInfo(StringDecoder.DecodeString("", 61860) & AppSettings.CurrentUserId))
+                If IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 61860) & AppSettings.DisplayPage)) Then
+                    _pendingColor = ColorTranslator.FromWin32(AppSettings.SettingValue(StringDecoder.DecodeString("", 61860) & AppSettings.DisplayPage))
                 Else
                     _pendingColor = Color.LightYellow
                 End If
-                If IsNumeric(AppSettings.AppInfo(StringDecoder.DecodeString("", 62576) & AppSettings.CurrentUserId)) Then
-                    _bookedColor = ColorTranslator.FromWin32(AppSettings.AppInfo(StringDecoder.DecodeString("", 62576) & AppSettings.CurrentUserId))
+                If IsNumeric(AppSettings.SettingValue(StringDecoder.DecodeString("", 62576) & AppSettings.DisplayPage)) Then
+                    _bookedColor = ColorTranslator.FromWin32(AppSettings.SettingValue(StringDecoder.DecodeString("", 62576) & AppSettings.DisplayPage))
                 Else
                     _bookedColor = Color.LightBlue
                 End If
                 .WeekendColor = _pendingColor
                 Dim dSpecial As Date = Nothing
                 For Each dr As DataRow In JallaTo.modSQL.Global_DataTable_SpecialDays.Select()
-                    .AddColorBar(0, 0, AppSettings.DateToSerial(dr(StringDecoder.DecodeString("", 58441))), AppSettings.DateToSerial(dr(StringDecoder.DecodeString("", 58441))) + 1, ColorTranslator.ToWin32(_bookedColor), 0)
+                    .AddColorBar(0, 0, AppSettings.ToDayNumber(dr(StringDecoder.DecodeString("", 58441))), AppSettings.ToDayNumber(dr(StringDecoder.DecodeString("", 58441))) + 1, ColorTranslator.ToWin32(_bookedColor), 0)
                     If CBool(dr(StringDecoder.DecodeString("", 59203))) Then
                         For iYear As Short = 0 To 4
-                            dSpecial = New Date(AppSettings.SerialToDate(ScheduleControl.DateStart).Year, CDate(dr(StringDecoder.DecodeString("", 58441))).Month, CDate(dr(StringDecoder.DecodeString("", 58441))).Day)
+                            dSpecial = New Date(AppSettings.DateFromNumber(ScheduleControl.DateStart).Year, CDate(dr(StringDecoder.DecodeString("", 58441))).Month, CDate(dr(StringDecoder.DecodeString("", 58441))).Day)
                             dSpecial = DateAdd(DateInterval.Year, iYear, dSpecial)
-                            .AddColorBar(0, 0, AppSettings.DateToSerial(dSpecial), AppSettings.DateToSerial(dSpecial) + 1, ColorTranslator.ToWin32(_bookedColor), 0)
+                            .AddColorBar(0, 0, AppSettings.ToDayNumber(dSpecial), AppSettings.ToDayNumber(dSpecial) + 1, ColorTranslator.ToWin32(_bookedColor), 0)
                         Next
                     End If
                 Next

@@ -7,37 +7,37 @@ Partial Public Class ScheduleForm4
         End If
         AppSettings.GetDayWindow(_barOffset, _dayEndMinute, _scaleFactor)
 
-        If AppSettings.Setting(StringDecoder.DecodeString("", 59348) & AppSettings.CurrentUserId) = "Yes" And Not _hasBooked Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59348) & AppSettings.DisplayPage) = "Yes" And Not _hasBooked Then
             _hasPendingChanges = True
         Else
             _hasPendingChanges = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63264) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 63264) & AppSettings.DisplayPage) = "Yes" Then
             _hasHoliday = True
         Else
             _hasHoliday = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 62611) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 62611) & AppSettings.DisplayPage) = "Yes" Then
             _fullDayBars = True
         Else
             _fullDayBars = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 59559) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59559) & AppSettings.DisplayPage) = "Yes" Then
             _checkActiveEvents = True
         Else
             _checkActiveEvents = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 61494) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61494) & AppSettings.DisplayPage) = "Yes" Then
             _checkDuplicateEvents = True
         Else
             _checkDuplicateEvents = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 59495) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 59495) & AppSettings.DisplayPage) = "Yes" Then
             _allowEdit = True
         Else
             _allowEdit = False
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 57942)) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 57942)) = "Yes" Then
             _hasPending = True
         Else
             _hasPending = False
@@ -69,7 +69,7 @@ Partial Public Class ScheduleForm4
         End If
 
         ScheduleControl.VertReposition = Not _autoRefresh
-        If AppSettings.Setting("AvoidVerticalReposition") = "Yes" Then
+        If AppSettings.SettingValue("AvoidVerticalReposition") = "Yes" Then
             ScheduleControl.VertReposition = False
         End If
 
@@ -80,16 +80,16 @@ Partial Public Class ScheduleForm4
             ShowInvListing = True
         End If
 
-        If AppSettings.Setting("GroupByPropertyName") = "Yes" Then
+        If AppSettings.SettingValue("GroupByPropertyName") = "Yes" Then
             _isFiltered2 = True
         Else
             _isFiltered2 = False
         End If
 
         _filterText = ""
-        If AppSettings.Setting("AvailColor") <> "" Then
-            If AppSettings.Setting("HighlightAvailVacantDays") = "Yes" Then
-                _filterText = AppSettings.Setting("AvailColor")
+        If AppSettings.SettingValue("AvailColor") <> "" Then
+            If AppSettings.SettingValue("HighlightAvailVacantDays") = "Yes" Then
+                _filterText = AppSettings.SettingValue("AvailColor")
             End If
         End If
 
@@ -98,7 +98,7 @@ Partial Public Class ScheduleForm4
         Dim LoadedItems As Boolean = False
         _isBusy = True
         With ScheduleControl
-            .DisplayOnly = AppSettings.Locked
+            .DisplayOnly = AppSettings.IsLocked
 
             If .ListCount > 0 Then
                 SchedItmCargCur = .get_ItemCargo(CShort(.TopRow + 1))
@@ -132,7 +132,7 @@ Partial Public Class ScheduleForm4
         End With
 
         Dim DuplicatesFound As Boolean = False
-        If AppSettings.Setting(StringDecoder.DecodeString("", 60852) & AppSettings.CurrentUserId) = "Yes" Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 60852) & AppSettings.DisplayPage) = "Yes" Then
             Dim Rows As DataRow() = _scheduleData.Tables(0).Select(StringDecoder.DecodeString("", 60172), StringDecoder.DecodeString("", 58441))
             For Each OuterRow As DataRow In Rows
                 For Each InnerRow As DataRow In Rows
@@ -164,12 +164,12 @@ Partial Public Class ScheduleForm4
             ScheduleControl.Selected = CShort(_restoreRow - 1)
             _restoreRow = 0
         Else
-            Call ScrollToItem(SchedItmCargCur)
+            Call SelectRowByCargo(SchedItmCargCur)
         End If
         If Reporting.MainForm.AppContext.FilterButton.Pushed Then
             Call ApplyFilter(0)
         End If
-        Reporting.MainForm.AppContext.UpdateToolbar()
+        Reporting.MainForm.AppContext.UpdateMenuState()
         If ShowInvListing Then
             Reporting.MainForm.AppContext.ShowInventoryList(True)
         End If
@@ -262,21 +262,37 @@ Partial Public Class ScheduleForm4
 
                     If (Mid(ScheduleControl.get_ItemCargo(I), 1, 1) = "|") Then
 
-                        If (AppSettings.Setting("ShowStartActionBar" & AppSettings.CurrentUserId) = "Yes") Then
-                            .AddColorBar(0, 0, AppSettings.DateToValue(Now) - 100, AppSettings.DateToValue(Now) + 5000, CUInt(ColorTranslator.ToWin32(.get_ItemBackColor(I))), I)
+                        If (AppSettings.SettingValue("ShowStartActionBar" & AppSettings.DisplayPage) = "Yes") Then
+                            .AddColorBar(0, 0, AppSettings.ToDayNumber(Now) - 100, AppSettings.ToDayNumber(Now) + 5000, CUInt(ColorTranslator.ToWin32(.get_ItemBackColor(I))), I)
                         End If
                     Else
-                        If (AppSettings.Setting("ShowActionBarDaysSince" & AppSettings.CurrentUserId) = "Yes") Then
-                            .AddColorBar(0, 0, AppSettings.DateToValue(Now) - 100, AppSettings.DateToValue(Now) + 5000, CUInt(ColorTranslator.ToWin32(.get_ItemBackColor(I))), I)
+                        If (AppSettings.SettingValue("ShowActionBarDaysSince" & AppSettings.DisplayPage) = "Yes") Then
+                            .AddColorBar(0, 0, AppSettings.ToDayNumber(Now) - 100, AppSettings.ToDayNumber(Now) + 5000, CUInt(ColorTranslator.ToWin32(.get_ItemBackColor(I))), I)
                         End If
                     End If
 
                 End If
 
             Next
-            Call VacantHeader()
+            Call LoadSpecialDays()
         End With
 
+    End Sub
+
+    Private Sub ApplyFilter(ByVal firstRow As Integer)
+        'remove the resource rows that the resource filter leaves out
+        If JallaTo.modSQL.FilterResourceList.Count = 0 Then Exit Sub
+        Dim row As Integer = ScheduleControl.ListCount
+        Do While row > firstRow
+            If IsNumeric(ScheduleControl.get_ItemCargo(CShort(row))) AndAlso Not JallaTo.modSQL.FilterResourceList.Contains(ScheduleControl.get_ItemCargo(CShort(row))) Then
+                ScheduleControl.DeleteItem(CShort(row))
+            End If
+            row -= 1
+        Loop
+    End Sub
+
+    Private Sub PlaySchedulesSound()
+        System.Media.SystemSounds.Asterisk.Play()
     End Sub
 
 End Class

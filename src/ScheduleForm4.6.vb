@@ -17,14 +17,14 @@ Partial Public Class ScheduleForm4
 
         Dim oRow As DataRow
         Try
-            If Len(AppSettings.FilterText) > 2 Then
+            If Len(AppSettings.ExtraFilter) > 2 Then
 
-                If AppSettings.FilterText.Substring(0, 1) = "#" Then
-                ElseIf AppSettings.FilterText.Substring(0, 1) = "\" Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = "#" Then
+                ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "\" Then
 
-                    FILTER_SQL &= " AND ( rr.resource_title like '" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & " ) "
+                    FILTER_SQL &= " AND ( rr.resource_title like '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & " ) "
                 Else
-                    FILTER_SQL &= " AND ( " & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & " ) "
+                    FILTER_SQL &= " AND ( " & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & " ) "
 
                 End If
             End If
@@ -45,7 +45,7 @@ Partial Public Class ScheduleForm4
         End Try
 
         If Not showblank Then
-            Fill_Titlebar(Reporting.MainForm.AppContext.dialog_Currentfromdate.Value, DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.DayCount, Reporting.MainForm.AppContext.dialog_Currentfromdate.Value), False, False, False)
+            SetupCalendarView(Reporting.MainForm.AppContext.DatePicker.Value, DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.CurrentTabIndex, Reporting.MainForm.AppContext.DatePicker.Value), False, False, False)
         End If
     End Sub
 
@@ -57,7 +57,7 @@ Partial Public Class ScheduleForm4
         With ScheduleControl
             Dim groupIndex As Integer = _groupIds.Add(Convert.ToString(oRow("session_id")))
 
-            Dim intIX As Short = If(deep > 0, .InsertItem(str & AppSettings.DefaultLanguage(Convert.ToString(("" & Convert.ToString(oRow("resource_title"))))), deep), .AddItem(str & AppSettings.DefaultLanguage(Convert.ToString(("" & Convert.ToString(oRow("resource_title")))))))
+            Dim intIX As Short = If(deep > 0, .InsertItem(str & AppSettings.CleanValue(Convert.ToString(("" & Convert.ToString(oRow("resource_title"))))), deep), .AddItem(str & AppSettings.CleanValue(Convert.ToString(("" & Convert.ToString(oRow("resource_title")))))))
             .ItemHeader(intIX) = True
             .ItemReadOnly(intIX) = True
             .ItemCargo(intIX) = "R" & Convert.ToString("" & Convert.ToString(oRow("session_id")))
@@ -137,7 +137,7 @@ ThisCat:
                 LoadProgress.Enabled = True
                 LoadProgress.Visible = True
 
-                Reporting.MainForm.AppContext.Define_Appointment_Status.Text = "Filling resource schedule"
+                Reporting.MainForm.AppContext.StatusLabel2.Text = "Filling resource schedule"
 
                 LoadEventData("Resource Refresh")
 
@@ -179,7 +179,7 @@ ThisCat:
 
                     ' create an item in the list formatted correctly
 
-                    Fill_Resource_Time_Item(CLng(r("session_id")), IX)
+                    DateFill(CLng(r("session_id")), IX)
 
 
                 Next
@@ -190,7 +190,7 @@ ThisCat:
             End With
             LoadProgress.Enabled = False
             LoadProgress.Visible = False
-            Reporting.MainForm.AppContext.Define_Appointment_Status.Text = ""
+            Reporting.MainForm.AppContext.StatusLabel2.Text = ""
 
         Catch ex As Exception
             MsgBox("create Resource Time Lines error: " & Err.Description)
@@ -206,7 +206,7 @@ ThisCat:
         If AppSettings.SelectedIds = StringDecoder.DecodeString("", 61220) Then Exit Sub
 
         If AppSettings.SelectedIds.Contains(StringDecoder.DecodeString("", 62633)) Then
-            _resourceData = SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) & AppSettings.RecordLimit & StringDecoder.DecodeString("", 59823), Nothing, False, False, False, False)
+            _resourceData = SQL_Read_DataSet(StringDecoder.DecodeString("", 63206) & AppSettings.RetryCount & StringDecoder.DecodeString("", 59823), Nothing, False, False, False, False)
         End If
 
         If _resourceData Is Nothing Then
@@ -227,20 +227,20 @@ ThisCat:
 
         Dim Filter_text_send As String = ""
 
-        If Len(AppSettings.FilterText) > 2 Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
 
-            If AppSettings.FilterText.Substring(0, 1) = "#" Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "#" Then
                 Filter_text_send = ""
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "\" Then
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "\" Then
 
-                Filter_text_send = " AND ( rr.resource_title like '" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), False) & " ) "
+                Filter_text_send = " AND ( rr.resource_title like '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & " ) "
             Else
-                Filter_text_send = " AND ( " & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & " ) "
+                Filter_text_send = " AND ( " & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & " ) "
 
             End If
         End If
 
-        Dim sSQL As String = StringDecoder.DecodeString("", 63206) & AppSettings.RecordLimit & StringDecoder.DecodeString("", 59981) & AppSettings.BuildFilterClause(Nothing, Nothing, filterOut, False) & StringDecoder.DecodeString("", 62197) & whereStr & Filter_text_send & StringDecoder.DecodeString("", 63556)
+        Dim sSQL As String = StringDecoder.DecodeString("", 63206) & AppSettings.RetryCount & StringDecoder.DecodeString("", 59981) & AppSettings.JoinColumnValues(Nothing, Nothing, filterOut, False) & StringDecoder.DecodeString("", 62197) & whereStr & Filter_text_send & StringDecoder.DecodeString("", 63556)
 
         _resourceData = SQL_Read_DataSet(sSQL, Nothing, False, False, False, False)
     End Sub

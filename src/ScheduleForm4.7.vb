@@ -118,7 +118,7 @@ Partial Public Class ScheduleForm4
                     EvWindows.ItemForeColor(itemindex) = Convert.ToString(LV("TextColor"))
                     If CShort(LV("ImageIndex")) + 1 > 1 Then EvWindows.CellPicture(itemindex, 1) = CShort(LV("ImageIndex")) + 1
 
-                    RefreshItem(0, itemindex)
+                    DateFill(0, itemindex)
 
                 End If
             Next

@@ -46,8 +46,8 @@ Partial Public Class ScheduleForm4
                         Staff = "where "
                     End If
                     Staff = Staff & " and game_date>='" &
-                        DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.BatchDays, Reporting.MainForm.AppContext.BatchEndDate.Value).ToString("") & "' and game_date<= '" &
-                        Reporting.MainForm.AppContext.BatchEndDate.Value.ToString("") & "'"
+                        DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.CurrentTabIndex, Reporting.MainForm.AppContext.DatePicker.Value).ToString("") & "' and game_date<= '" &
+                        Reporting.MainForm.AppContext.DatePicker.Value.ToString("") & "'"
                 Else
                     If Len(Filter_Resource_SQL) > 3 Then
                         Staff = "and " & Filter_Resource_SQL & " and "
@@ -59,14 +59,14 @@ Partial Public Class ScheduleForm4
             Else
 
                 If _hasPendingChanges Then
-                    Dim Days As Integer = Reporting.MainForm.AppContext.BatchDays
+                    Dim Days As Integer = Reporting.MainForm.AppContext.CurrentTabIndex
                     If Days < 0 Then Days = 0
                     Staff = "" & NewFilter & "" &
-                        DateAdd(DateInterval.Day, Days, Reporting.MainForm.AppContext.BatchEndDate.Value).ToString("") & "" &
-                        Reporting.MainForm.AppContext.BatchEndDate.Value.ToString("") & "'"
+                        DateAdd(DateInterval.Day, Days, Reporting.MainForm.AppContext.DatePicker.Value).ToString("") & "" &
+                        Reporting.MainForm.AppContext.DatePicker.Value.ToString("") & "'"
                     Staff = "" & NewFilter & "" &
-                        DateAdd(DateInterval.Day, Days, Reporting.MainForm.AppContext.BatchEndDate.Value).ToString("") & "" &
-                        Reporting.MainForm.AppContext.BatchEndDate.Value.ToString("") & "'"
+                        DateAdd(DateInterval.Day, Days, Reporting.MainForm.AppContext.DatePicker.Value).ToString("") & "" &
+                        Reporting.MainForm.AppContext.DatePicker.Value.ToString("") & "'"
                 Else
                     Staff = "" & NewFilter & ""
                     Staff = "" & NewFilter & ""
@@ -76,7 +76,7 @@ Partial Public Class ScheduleForm4
 
             If Using_SQL_Server Then Staff = Staff.Replace("game_date", "start_time")
 
-            Staff = Staff & "" & CStr(AppSettings.CurrentUserId) & "" & CStr(AppSettings.CurrentUserId) & ""
+            Staff = Staff & "" & CStr(AppSettings.DisplayPage) & "" & CStr(AppSettings.DisplayPage) & ""
             If _hasPending Then Staff &= ""
 
             NewApptSQL = ""
@@ -85,13 +85,13 @@ Partial Public Class ScheduleForm4
 
             NewApptSQL = NewApptSQL & Filter_Event_SQL
 
-            If Len(AppSettings.FilterText) > 2 And Len(NewApptSQL) > 1 Then
-                If AppSettings.FilterText.Substring(0, 1) = "" Then
+            If Len(AppSettings.ExtraFilter) > 2 And Len(NewApptSQL) > 1 Then
+                If AppSettings.ExtraFilter.Substring(0, 1) = "" Then
                     NewApptSQL = NewApptSQL & " and " &
-                        AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & ""
+                        AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ""
                 Else
                     NewApptSQL = NewApptSQL & " and " &
-                    AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & ""
+                    AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ""
 
                 End If
             End If

@@ -28,15 +28,15 @@ Partial Public Class ScheduleForm4
         Dim EventEnd As Date
 
         'Build sql for desired event load
-        strSQL = "select * from tblSchedule where chvEventDateStart <= '" & AppSettings.NormalizeDate(ScheduleControl.DateEnd).ToString("yyyy-MM-dd") & "' and '" & _
-                AppSettings.NormalizeDate(ScheduleControl.DateStart).ToString("yyyy-MM-dd") & "' <= chvEventDateEnd"
+        strSQL = "select * from tblSchedule where chvEventDateStart <= '" & AppSettings.DateFromNumber(ScheduleControl.DateEnd).ToString("yyyy-MM-dd") & "' and '" & _
+                AppSettings.DateFromNumber(ScheduleControl.DateStart).ToString("yyyy-MM-dd") & "' <= chvEventDateEnd"
         If JallaTo.modSQL.Using_SQL_Server Then
             strSQL = strSQL.Replace("' <= chvEventDateEnd", "' <= Convert(DateTime,chvEventDateEnd,105)")
         End If
 
 
-        strSQL = strSQL & " and fkiSourceID = " & CStr(AppSettings.CurrentUserId) & _
-                      " and imaGroupID = " & CStr(AppSettings.CurrentUserId) & _
+        strSQL = strSQL & " and fkiSourceID = " & CStr(AppSettings.DisplayPage) & _
+                      " and imaGroupID = " & CStr(AppSettings.DisplayPage) & _
                       " and imaRecurring = 0"
 
         If _hasPending = True Then
@@ -132,7 +132,7 @@ Partial Public Class ScheduleForm4
 
                             If (_hasHoliday Or _fullDayBars) = True Then 'By Day/By Month load
                                 'Dont assign times in eventbar for by day loads only dates
-                                intTimeIncrement = AppSettings.ToMinuteOfDay(EventEnd)
+                                intTimeIncrement = AppSettings.MinutesFromMidnight(EventEnd)
                                 If intTimeIncrement > 0 Then
                                     intTimeIncrement = 1
                                 Else
@@ -144,14 +144,14 @@ Partial Public Class ScheduleForm4
                                 If AppSettings.ToDayNumber(EventStart) = AppSettings.ToDayNumber(EventEnd) Then
                                     blnSameDay = True
                                 End If
-                                If AppSettings.ToDayNumber(EventStart) = AppSettings.ToDayNumber(EventEnd) - 1 And AppSettings.ToMinuteOfDay(EventEnd) = 0 Then
+                                If AppSettings.ToDayNumber(EventStart) = AppSettings.ToDayNumber(EventEnd) - 1 And AppSettings.MinutesFromMidnight(EventEnd) = 0 Then
                                     blnSameDay = True
                                 End If
                             Else 'Day/Week load
                                 Dim intNewTimeEnd As Integer
                                 Dim intNewTimeStart As Integer
-                                intNewTimeStart = AppSettings.ToMinuteOfDay(EventStart)
-                                intNewTimeEnd = AppSettings.ToMinuteOfDay(EventEnd)
+                                intNewTimeStart = AppSettings.MinutesFromMidnight(EventStart)
+                                intNewTimeEnd = AppSettings.MinutesFromMidnight(EventEnd)
 
 
 
@@ -160,8 +160,8 @@ Partial Public Class ScheduleForm4
                                 'Convert the time of each event bar from the client size
                                 'to the standard display size.
                                 If _scaleFactor <> 1 And _disableScaling = False Then
-                                    intNewTimeStart = CInt(AppSettings.ToMinuteOfDay(EventStart) * _scaleFactor)
-                                    intNewTimeEnd = CInt(AppSettings.ToMinuteOfDay(EventEnd) * _scaleFactor)
+                                    intNewTimeStart = CInt(AppSettings.MinutesFromMidnight(EventStart) * _scaleFactor)
+                                    intNewTimeEnd = CInt(AppSettings.MinutesFromMidnight(EventEnd) * _scaleFactor)
                                     intNewTimeStart = CInt(intNewTimeStart - (_barOffset * _scaleFactor))
                                     intNewTimeEnd = CInt(intNewTimeEnd - (_barOffset * _scaleFactor))
 
@@ -182,7 +182,7 @@ Partial Public Class ScheduleForm4
                                 intLineCount = ctlThisSchedule.AddKeyTimeBar(i, intNewTimeStart, intNewTimeEnd, AppSettings.ToDayNumber(EventStart), AppSettings.ToDayNumber(EventEnd), Convert.ToString(y.Item("fkiDepartmentID")))
                             End If
 
-                            ctlThisSchedule.set_BarCargo(i, intLineCount, CStr(AppSettings.ToMinuteOfDay(EventStart)))
+                            ctlThisSchedule.set_BarCargo(i, intLineCount, CStr(AppSettings.MinutesFromMidnight(EventStart)))
 
                             strText = k.RenderTemplate("", 0, strSqlStart, y)
                             strText = Replace(strText, "19000101", "")
@@ -242,8 +242,8 @@ Partial Public Class ScheduleForm4
 
                             ctlThisSchedule.set_BarText(i, intLineCount, strText)
 
-                            If Len(AppSettings.Label2) > 5 Then
-                                If AppSettings.Label2.Substring(5, 1) = "$" Then
+                            If Len(AppSettings.Comment) > 5 Then
+                                If AppSettings.Comment.Substring(5, 1) = "$" Then
                                     'The sixth character is the remote flag where a branch application is reading this schedule
 
                                     ctlThisSchedule.set_BarReadOnly(i, intLineCount, True)

@@ -77,7 +77,6 @@ Partial Class ScheduleForm4
         Me.ScheduleControl.Location = New System.Drawing.Point(0, 0)
         Me.ScheduleControl.Margin = New System.Windows.Forms.Padding(4)
         Me.ScheduleControl.Name = "ctsMain"
-        Me.ScheduleControl.OcxState = CType(resources.GetObject("ctsMain.OcxState"), System.Windows.Forms.AxHost.State)
         Me.ScheduleControl.Size = New System.Drawing.Size(836, 524)
         Me.ScheduleControl.TabIndex = 0
         '
@@ -405,7 +404,6 @@ Partial Class ScheduleForm4
         Me.Controls.Add(Me.LoadProgress)
         Me.Controls.Add(Me.ScheduleControl)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Margin = New System.Windows.Forms.Padding(4)
         Me.Name = "frmMain"
         Me.Text = "JallaTo"

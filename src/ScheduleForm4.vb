@@ -11,7 +11,6 @@ Partial Public Class ScheduleForm4
     ''' Assigning a new instance to a WithEvents field moves its Handles-clause handlers from the
     ''' old instance to the new one.
     ''' </summary>
-    Friend WithEvents ctSchedule1 As AxCTSCHEDULELib.AxctSchedule
     Friend WithEvents BarRightClick As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents mnuEditEvent As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SdfToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -104,10 +103,6 @@ Partial Public Class ScheduleForm4
     Private _isBusy As Boolean
     Private _hasPendingChanges As Boolean
 
-    ''' <summary>
-    ''' This auto-property has its own hidden backing field and does not read or write _isBusy.
-    ''' </summary>
-    Public Property IsBusy As Boolean
 
     ''' <summary>
     ''' The debugger steps over this method by default.

@@ -60,12 +60,12 @@ Public Class ScheduleSession
                 Return True
             End If
 
-            AppSettings.CurrentUserId = -1
+            AppSettings.DisplayPage = -1
             Return False
 
         Catch ex As Exception
             MsgBox(StringDecoder.DecodeString("", 61268) & Err.Description)
-            AppSettings.CurrentUserId = -1
+            AppSettings.DisplayPage = -1
             Return False
         Finally
 
@@ -83,12 +83,12 @@ Public Class ScheduleSession
 
         If strEmployeeNumber IsNot Nothing And strPassword IsNot Nothing Then
 
-            If AppSettings.Setting(StringDecoder.DecodeString("", 58935)) = StringDecoder.DecodeString("", 61084) Then
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 58935)) = StringDecoder.DecodeString("", 61084) Then
 
                 If Len(strEmployeeNumber) > 0 Or Len(strPassword) > 0 Then
                     Try
                         objAuth = New DirectoryAuthenticator
-                        If objAuth.BindDirectory(AppSettings.Setting(StringDecoder.DecodeString("", 62614)), strEmployeeNumber, strPassword) Then
+                        If objAuth.BindDirectory(AppSettings.SettingValue(StringDecoder.DecodeString("", 62614)), strEmployeeNumber, strPassword) Then
                             blnDirectoryLogon = True
                         Else
                             MsgBox(StringDecoder.DecodeString("", 60219))
@@ -122,8 +122,8 @@ Public Class ScheduleSession
 
             If blnDirectoryLogon Then MsgBox(StringDecoder.DecodeString("", 58302), MsgBoxStyle.Exclamation)
 
-            If AppSettings.Setting(StringDecoder.DecodeString("", 61855)) = StringDecoder.DecodeString("", 61084) Then
-                AppSettings.CurrentUserId = -1
+            If AppSettings.SettingValue(StringDecoder.DecodeString("", 61855)) = StringDecoder.DecodeString("", 61084) Then
+                AppSettings.DisplayPage = -1
                 Return False
             End If
 
@@ -131,7 +131,7 @@ Public Class ScheduleSession
 
         Catch ex As Exception
             MsgBox(StringDecoder.DecodeString("", 62051) & Err.Description)
-            AppSettings.CurrentUserId = -1
+            AppSettings.DisplayPage = -1
             Return False
         Finally
 
@@ -152,11 +152,11 @@ Public Class ScheduleSession
         Dim userName As String
 
         If Not allowAdmin Then
-            AppSettings.CurrentUserId = -1
-            AppSettings.CurrentUserId = Convert.ToInt32(userRow(StringDecoder.DecodeString("", 58281)))
-            AppSettings.Title = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 58617)))
-            AppSettings.Tag = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 61316)))
-            AppSettings.Tag = AppSettings.LoginNameValue(AppSettings.Tag)
+            AppSettings.DisplayPage = -1
+            AppSettings.DisplayPage = Convert.ToInt32(userRow(StringDecoder.DecodeString("", 58281)))
+            AppSettings.Recipient = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 58617)))
+            AppSettings.Subject = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 61316)))
+            AppSettings.Subject = AppSettings.AddSingleQuotes(AppSettings.Subject)
             AppSettings.Notes = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 63501)))
         End If
 
@@ -178,10 +178,10 @@ Public Class ScheduleSession
             If Len(fields(7)) > 0 Then
                 If IsNumeric(fields(7)) Then
                     If Not allowAdmin Then
-                        savedUserId = AppSettings.CurrentUserId
+                        savedUserId = AppSettings.DisplayPage
                         If Not LoadById(CInt(fields(7)), True) Then
                             MsgBox(StringDecoder.DecodeString("", 63215) & fields(7) & StringDecoder.DecodeString("", 62043), MsgBoxStyle.Critical)
-                            AppSettings.CurrentUserId = savedUserId
+                            AppSettings.DisplayPage = savedUserId
                         Else
                             Exit Sub
                         End If
@@ -191,23 +191,23 @@ Public Class ScheduleSession
                 End If
             End If
 
-            AppSettings.Label2 = "" & fields(0)
-            AppSettings.Parts = fields
+            AppSettings.Comment = "" & fields(0)
+            AppSettings.Items = fields
         Catch ex As Exception
-            AppSettings.Label2 = ""
-            AppSettings.Parts = StringDecoder.DecodeString("", 62126).Split("|"c)
+            AppSettings.Comment = ""
+            AppSettings.Items = StringDecoder.DecodeString("", 62126).Split("|"c)
         End Try
 
-        AppSettings.FilterText = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 62403)))
-        AppSettings.FilterText = AppSettings.FilterText.Replace(StringDecoder.DecodeString("", 58281), StringDecoder.DecodeString("", 59082))
-        AppSettings.FilterText = AppSettings.FilterText.Replace(StringDecoder.DecodeString("", 63566), "")
+        AppSettings.ExtraFilter = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 62403)))
+        AppSettings.ExtraFilter = AppSettings.ExtraFilter.Replace(StringDecoder.DecodeString("", 58281), StringDecoder.DecodeString("", 59082))
+        AppSettings.ExtraFilter = AppSettings.ExtraFilter.Replace(StringDecoder.DecodeString("", 63566), "")
 
-        If Len(AppSettings.FilterText) > 2 Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
 
-            If AppSettings.FilterText.Substring(0, 1) <> StringDecoder.DecodeString("", 59082) Then
+            If AppSettings.ExtraFilter.Substring(0, 1) <> StringDecoder.DecodeString("", 59082) Then
 
                 For Each groupRow As DataRow In JallaTo.modSQL.Global_DataTable_Groups.Select("")
-                    If AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(groupRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)) Then
+                    If AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(groupRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)) Then
                         found = True
                         Exit For
                     End If
@@ -215,20 +215,20 @@ Public Class ScheduleSession
 
                 If Not found Then
                     rSet = Nothing
-                    Dim memberSet As DataSet = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 60792) & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505), rSet, False, False, False, False)
+                    Dim memberSet As DataSet = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 60792) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505), rSet, False, False, False, False)
                     For Each memberRow As DataRow In memberSet.Tables(0).Select()
-                        If Not AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57565))) & StringDecoder.DecodeString("", 60849)) Then AppSettings.FilterText = AppSettings.FilterText & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57565))) & StringDecoder.DecodeString("", 60849)
+                        If Not AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57565))) & StringDecoder.DecodeString("", 60849)) Then AppSettings.ExtraFilter = AppSettings.ExtraFilter & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57565))) & StringDecoder.DecodeString("", 60849)
                     Next
                 Else
                     extraMembers = ""
                     groupSet = Nothing
-                    For Each groupRow As DataRow In JallaTo.modSQL.Global_DataTable_Groups.Select(StringDecoder.DecodeString("", 62813) & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505))
+                    For Each groupRow As DataRow In JallaTo.modSQL.Global_DataTable_Groups.Select(StringDecoder.DecodeString("", 62813) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505))
                         hasMember = False
                         rSet = Nothing
                         groupSet = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 62206) & CStr(groupRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 59505), rSet, False, False, False, False)
 
                         For Each memberRow As DataRow In groupSet.Tables(0).Select()
-                            If AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then
+                            If AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then
                                 hasMember = True
                                 Exit For
                             End If
@@ -236,18 +236,18 @@ Public Class ScheduleSession
 
                         If Not hasMember Then
                             For Each memberRow As DataRow In groupSet.Tables(0).Select()
-                                If Not AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then extraMembers = extraMembers & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465)))
+                                If Not AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then extraMembers = extraMembers & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465)))
                             Next
                         End If
                     Next
                     groupSet = Nothing
-                    AppSettings.FilterText += extraMembers
+                    AppSettings.ExtraFilter += extraMembers
                 End If
 
             Else
 
                 For Each groupRow As DataRow In JallaTo.modSQL.Global_DataTable_Groups.Select("")
-                    If AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(groupRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)) Then
+                    If AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(groupRow(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849)) Then
                         found = True
                         Exit For
                     End If
@@ -256,38 +256,38 @@ Public Class ScheduleSession
                 If Not found Then
                 Else
                     rSet = Nothing
-                    Dim memberSet As DataSet = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 62206) & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & StringDecoder.DecodeString("", 59505), rSet, False, False, False, False)
+                    Dim memberSet As DataSet = JallaTo.modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 62206) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505), rSet, False, False, False, False)
                     For Each memberRow As DataRow In memberSet.Tables(0).Select()
-                        If Not AppSettings.FilterText.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then AppSettings.FilterText = AppSettings.FilterText & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)
+                        If Not AppSettings.ExtraFilter.Contains(StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)) Then AppSettings.ExtraFilter = AppSettings.ExtraFilter & StringDecoder.DecodeString("", 60849) & CStr(memberRow(StringDecoder.DecodeString("", 57465))) & StringDecoder.DecodeString("", 60849)
                     Next
                 End If
 
             End If
 
-            AppSettings.FilterText = AppSettings.FilterText.Replace(StringDecoder.DecodeString("", 58359), StringDecoder.DecodeString("", 60849))
+            AppSettings.ExtraFilter = AppSettings.ExtraFilter.Replace(StringDecoder.DecodeString("", 58359), StringDecoder.DecodeString("", 60849))
 
         End If
 
         AppSettings.Period = "" & Convert.ToString(userRow(StringDecoder.DecodeString("", 63046)))
         AppSettings.IsOffline = CBool(userRow(StringDecoder.DecodeString("", 57770)))
         AppSettings.IsLocked = CBool(userRow(StringDecoder.DecodeString("", 57590)))
-        AppSettings.Locked = AppSettings.IsLocked
+        AppSettings.IsLocked = AppSettings.IsLocked
         AppSettings.AllowEdit = CBool(userRow(StringDecoder.DecodeString("", 61432)))
         AppSettings.AllowDelete = CBool(userRow(StringDecoder.DecodeString("", 63509)))
         AppSettings.AllowExport = CBool(userRow(StringDecoder.DecodeString("", 61883)))
 
-        If AppSettings.Setting(StringDecoder.DecodeString("", 61921)) = StringDecoder.DecodeString("", 61084) Then
+        If AppSettings.SettingValue(StringDecoder.DecodeString("", 61921)) = StringDecoder.DecodeString("", 61084) Then
             MessageBox.Show(StringDecoder.DecodeString("", 60635), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             AppSettings.IsOffline = False
             AppSettings.IsLocked = True
-            AppSettings.Locked = True
+            AppSettings.IsLocked = True
             AppSettings.AllowEdit = False
             AppSettings.AllowDelete = False
             AppSettings.AllowExport = False
         End If
 
         Try
-            If AppSettings.CurrentUserId > 0 Then
+            If AppSettings.DisplayPage > 0 Then
                 userName = ""
                 Try
                     reader = New SessionInfoReader
@@ -301,7 +301,7 @@ Public Class ScheduleSession
                 If userName = "" Then userName = My.User.Name.ToString()
 
                 Dim strConnection As String = ""
-                JallaTo.modSQL.SQL_Write_DataSet(strConnection, StringDecoder.DecodeString("", 59604) & AppSettings.LoginNameValue(My.Computer.Name.ToString() & StringDecoder.DecodeString("", 60875) & userName & StringDecoder.DecodeString("", 60875) & GetVersionString()) & StringDecoder.DecodeString("", 62315) & AppSettings.LoginNameValue(AppSettings.Tag & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
+                JallaTo.modSQL.SQL_Write_DataSet(strConnection, StringDecoder.DecodeString("", 59604) & AppSettings.AddSingleQuotes(My.Computer.Name.ToString() & StringDecoder.DecodeString("", 60875) & userName & StringDecoder.DecodeString("", 60875) & GetVersionString()) & StringDecoder.DecodeString("", 62315) & AppSettings.AddSingleQuotes(AppSettings.Subject & StringDecoder.DecodeString("", 57628) & AppSettings.HostName) & StringDecoder.DecodeString("", 62315) & Now.ToString(StringDecoder.DecodeString("", 58511)) & StringDecoder.DecodeString("", 59676), Nothing, Nothing, False)
             End If
         Catch ex As Exception
         End Try

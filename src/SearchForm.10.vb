@@ -121,7 +121,7 @@ Partial Public Class SearchForm
         ElseIf CategoryBox.SelectedIndex = 8 Then
             filter += CStr(DetailBox.SelectedIndex + 1)
         Else
-            filter += Replace(AppSettings.EscapeText(PathTextBox2.Text), "kaDy", "JBPr")
+            filter += Replace(AppSettings.AddSingleQuotes(PathTextBox2.Text), "kaDy", "JBPr")
         End If
 
         If DetailBox.Text = "Lunch1" Then
@@ -258,7 +258,7 @@ Partial Public Class SearchForm
             filter += CStr(GroupCombo.SelectedIndex + 1)
 
         Else
-            filter += Replace(AppSettings.EscapeText(KeywordTextBox.Text), "kaDy", "JBPr")
+            filter += Replace(AppSettings.AddSingleQuotes(KeywordTextBox.Text), "kaDy", "JBPr")
         End If
 
         If GroupCombo.Text = "Lunch1" Then
@@ -283,7 +283,7 @@ Partial Public Class SearchForm
             MsgBox("This option is disabled for Hosted Clients.", MsgBoxStyle.Critical)
         Else
             Try
-                If AppSettings.HasCloudAccess(False) Then
+                If AppSettings.IsConnectionValid(False) Then
 
                     Dim clientFilter As String = "clientid in ("
 
@@ -294,7 +294,7 @@ Partial Public Class SearchForm
                         End If
                     Next
                     Dim progress As New ProgressForm
-                    progress.Caption = AppSettings.OutputDirectory & "ClientDB"
+                    progress.Caption = AppSettings.AppDataDirectory & "ClientDB"
                     If progress.ExportReport(True, False, 99999, 0, "" & clientFilter & ")", "ClientTable") Then
                         modSQL.Close_Connections()
                         modSQL.sTempCloudString = AppSettings.ConnectionString

@@ -14,7 +14,7 @@ Partial Public Class SearchForm
         Else
             Try
 
-                If AppSettings.CanConnect(False) Then
+                If AppSettings.IsConnectionValid(False) Then
                     Dim sResPriority As String = StringDecoder.DecodeString("", 61277)
                     For Each drwRow As DataGridViewRow In Me.DetailsGrid.Rows
                         If IsNumeric(drwRow.Cells(0).Value) Then
@@ -22,7 +22,7 @@ Partial Public Class SearchForm
                         End If
                     Next
                     Dim frm As New ProgressForm
-                    frm.Caption = AppSettings.OutputDirectory & StringDecoder.DecodeString("", 60784)
+                    frm.Caption = AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60784)
                     If frm.ExportReport(True, False, 99999, 0, StringDecoder.DecodeString("", 62813) & sResPriority & StringDecoder.DecodeString("", 59505), StringDecoder.DecodeString("", 63651)) Then
                         Close_Connections()
                         sTempCloudString = AppSettings.ConnectionString
@@ -57,7 +57,7 @@ Partial Public Class SearchForm
             Dim iStart As Int64
             iStart = Environment.TickCount
             Try
-                If AppSettings.CanConnect(False) Then
+                If AppSettings.IsConnectionValid(False) Then
                     Dim sResPriority As String = StringDecoder.DecodeString("", 61277)
                     For Each drwRow As DataGridViewRow In Me.ResultsGrid4.Rows
                         If IsNumeric(drwRow.Cells(0).Value) Then
@@ -65,7 +65,7 @@ Partial Public Class SearchForm
                         End If
                     Next
                     Dim frm As New ProgressForm
-                    frm.Caption = AppSettings.OutputDirectory & StringDecoder.DecodeString("", 60784)
+                    frm.Caption = AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 60784)
                     If frm.ExportReport(True, True, 99999, 0, StringDecoder.DecodeString("", 62813) & sResPriority & StringDecoder.DecodeString("", 59505), "") Then
                         Close_Connections()
                         sTempCloudString = AppSettings.ConnectionString
@@ -137,7 +137,7 @@ Partial Public Class SearchForm
         these.IconPictureBox2.Enabled = False
         these.FitToPageRadio.Enabled = False
         these.PreviewPictureBox2.Enabled = False
-        these.ConfigureExport(Reporting.MainForm.AppContext.CurrentDatePicker.Value, -99, Nothing)
+        these.ConfigureExport(Reporting.MainForm.AppContext.DatePicker.Value, -99, Nothing)
         these.EndDatePicker.Value = Me.StartDatePicker.Value
         these.StartDatePicker.Value = Me.EndDatePicker.Value
         these.EndDatePicker.Enabled = False

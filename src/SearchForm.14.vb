@@ -124,7 +124,7 @@ Displayit:
                 If (dataRowArray.GetUpperBound(0) >= 0) Then
                     Reporting.MainForm.AppContext.DatePicker.Value = CDate(FormatDateTime(CDate(CStr(dataRowArray(0).Item(StringDecoder.DecodeString("", 58441)))), DateFormat.ShortDate))
                     Reporting.MainForm.AppContext.RefreshView()
-                    Reporting.MainForm.AppContext.SelectEntry(Convert.ToInt32(Me.ResultsGrid4.CurrentRow.Cells(0).Value))
+                    Reporting.MainForm.AppContext.ApplyListSelection(Convert.ToInt32(Me.ResultsGrid4.CurrentRow.Cells(0).Value))
                     Me.Close()
                 Else
                     MsgBox(AppSettings.FormatText(StringDecoder.DecodeString("", 59542), StringDecoder.DecodeString("", 59100), "", "", ""), MsgBoxStyle.Exclamation)

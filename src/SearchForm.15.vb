@@ -132,17 +132,17 @@ Partial Public Class SearchForm
             If arr.GetUpperBound(0) >= 0 Then
                 For Each dr In arr
                     sList = ""
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 62508)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 62508)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 58488)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 58488)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 59205)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 59205)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 62828)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 62828)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 58466)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 58466)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 59435)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 59435)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 61322)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 61322)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 57739)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 57739)))) & StringDecoder.DecodeString("", 57628)
-                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 57814)))) > 0 Then sList = sList & AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 57814)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 62508)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 62508)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 58488)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 58488)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 59205)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 59205)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 62828)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 62828)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 58466)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 58466)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 59435)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 59435)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 61322)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 61322)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 57739)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 57739)))) & StringDecoder.DecodeString("", 57628)
+                    If Len(CStr(dr.Item(StringDecoder.DecodeString("", 57814)))) > 0 Then sList = sList & AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 57814)))) & StringDecoder.DecodeString("", 57628)
                     If Len(sList) >= 2 Then sList = sList.Substring(0, Len(sList) - 2)
-                    Me.DetailsGrid.Rows.Add(dr.Item(StringDecoder.DecodeString("", 58281)), AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 61316)))), dr.Item(StringDecoder.DecodeString("", 63501)), sList, AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 60832)))), dr.Item(StringDecoder.DecodeString("", 59709)), dr.Item(StringDecoder.DecodeString("", 59174)), dr.Item(StringDecoder.DecodeString("", 61444)), AppSettings.FormatUp(CStr(dr.Item(StringDecoder.DecodeString("", 60611)))))
+                    Me.DetailsGrid.Rows.Add(dr.Item(StringDecoder.DecodeString("", 58281)), AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 61316)))), dr.Item(StringDecoder.DecodeString("", 63501)), sList, AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 60832)))), dr.Item(StringDecoder.DecodeString("", 59709)), dr.Item(StringDecoder.DecodeString("", 59174)), dr.Item(StringDecoder.DecodeString("", 61444)), AppSettings.CleanValue(CStr(dr.Item(StringDecoder.DecodeString("", 60611)))))
                     If Me.DetailsGrid.Rows.Count >= CInt(Me.CategoryCombo.Text) Then Exit For
                 Next
                 If Me.DetailsGrid.Rows.Count >= CInt(Me.CategoryCombo.Text) Then

@@ -20,7 +20,7 @@ Partial Public Class SearchForm
             sql &= StringDecoder.DecodeString("", 59624) & QueryTextBox.Text.Replace(StringDecoder.DecodeString("", 60391), StringDecoder.DecodeString("", 59942)) & StringDecoder.DecodeString("", 62043)
         End If
         If Not AppSettings.IsOffline Then
-            sql &= StringDecoder.DecodeString("", 59981) & CStr(AppSettings.CurrentUserId) & StringDecoder.DecodeString("", 63395) & CStr(AppSettings.CurrentUserId) & StringDecoder.DecodeString("", 59505)
+            sql &= StringDecoder.DecodeString("", 59981) & CStr(AppSettings.DisplayPage) & StringDecoder.DecodeString("", 63395) & CStr(AppSettings.DisplayPage) & StringDecoder.DecodeString("", 59505)
         End If
 
         'Get Records
@@ -241,7 +241,7 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub OnRefreshTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles att.Click
+    Private Sub OnRefreshTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImportButton.Click
         Me.AppHelpers()
     End Sub
 

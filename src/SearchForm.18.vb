@@ -29,13 +29,13 @@ Partial Public Class SearchForm
         If CommentTextBox.Text <> "" Then
             sSQL = sSQL & " Where (UserName LIKE '%" & CommentTextBox.Text.Replace("'", "''") & "%')"
         End If
-        If Len(AppSettings.FilterText) > 2 Then
-            If AppSettings.FilterText.Substring(0, 1) = "I" Then
+        If Len(AppSettings.ExtraFilter) > 2 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "I" Then
                 'read all
-            ElseIf AppSettings.FilterText.Substring(0, 1) = "T" Then
-                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText.Substring(1), True) & "'"
+            ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "T" Then
+                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), True) & "'"
             Else
-                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.BuildFilterClause(Nothing, Nothing, AppSettings.FilterText, False) & "'"
+                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "'"
             End If
         End If
         _groupDataSet = Nothing
@@ -116,7 +116,7 @@ Partial Public Class SearchForm
         End If
         Try
 
-            If AppSettings.HasPermission(False) Then
+            If AppSettings.IsConnectionValid(False) Then
                 Dim sCustomers As String = ""
 
                 For Each row As DataGridViewRow In Me.ItemsGrid.Rows
@@ -129,7 +129,7 @@ Partial Public Class SearchForm
 
 
                 Dim objResource As New ProgressForm
-                objResource.Caption = AppSettings.OutputDirectory & ""
+                objResource.Caption = AppSettings.AppDataDirectory & ""
                 If objResource.ExportReport(True, False, 99999, 0, "SELECT Count(CustomerID) FROM tblCustomer WHERE CustomerID IN (" & sCustomers & ")", "") Then
                     'First, close exiting connection
                     JallaTo.modSQL.Close_Connections()
@@ -215,7 +215,7 @@ Partial Public Class SearchForm
             Dim dlgResult As Boolean = frmResource.LoadResourceById(Convert.ToInt32(ItemsGrid.CurrentRow.Cells.Item(0).Value))
 
             With frmResource
-                .SetEditable(False)
+                .SaveSchedule()
             End With
             frmResource.Close()
             frmResource.Dispose()
@@ -249,7 +249,7 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub OnRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles apm.Click
+    Private Sub OnRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
         Me.LoadResults()
     End Sub
 End Class

@@ -111,7 +111,7 @@ Partial Public Class SearchForm
 
 #Region "Export the currently viewed appointment "
 
-    Private Sub OptionsClick(ByVal sender As Object, ByVal e As EventArgs) Handles jv.Click
+    Private Sub OptionsClick(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteButton2.Click
 
         If Using_SQL_Server = False Then
             Dim msg As New TipDialog
@@ -128,10 +128,10 @@ Partial Public Class SearchForm
         SaveDialog.FileName = AppSettings.ConfigValues(0) & ".CSV"
         SaveDialog.InitialDirectory = Path.GetDirectoryName(AppSettings.ConfigValues(1))
 
-        If Using_SQL_Server = True Then SaveDialog.InitialDirectory = AppSettings.ConfigPath2
+        If Using_SQL_Server = True Then SaveDialog.InitialDirectory = AppSettings.AppDataDirectory
 
-        If AppSettings.ac("DefaultXLSXLoc") = "LastUsed" Then
-            If AppSettings.ac("LastUsed_XLSX") <> "" Then SaveDialog.InitialDirectory = AppSettings.ac("LastUsed_XLSX")
+        If AppSettings.SettingValue("DefaultXLSXLoc") = "LastUsed" Then
+            If AppSettings.SettingValue("LastUsed_XLSX") <> "" Then SaveDialog.InitialDirectory = AppSettings.SettingValue("LastUsed_XLSX")
         End If
 
         SaveDialog.Title = "Select path to save CSV"
@@ -206,7 +206,7 @@ Partial Public Class SearchForm
 #Region "Export locations "
 
 #Region "Export Locations"
-    Private Sub ResetAndReload(ByVal sender As Object, ByVal e As EventArgs) Handles qg.Click
+    Private Sub ResetAndReload(ByVal sender As Object, ByVal e As EventArgs) Handles SecondStepButton.Click
         _closeAfterSave = False
         OpenReportFile()
     End Sub
@@ -216,12 +216,12 @@ Partial Public Class SearchForm
         OpenDialog.InitialDirectory = Path.GetDirectoryName(AppSettings.ConfigValues(1))
 
         If Using_SQL_Server = True Then
-            OpenDialog.InitialDirectory = AppSettings.ConfigPath2
+            OpenDialog.InitialDirectory = AppSettings.AppDataDirectory
         End If
 
 
-        If AppSettings.ac("DefaultXLSXLoc") = "LastUsed" Then
-            If AppSettings.ac("LastUsed_XLSX") <> "" Then OpenDialog.InitialDirectory = AppSettings.ac("LastUsed_XLSX")
+        If AppSettings.SettingValue("DefaultXLSXLoc") = "LastUsed" Then
+            If AppSettings.SettingValue("LastUsed_XLSX") <> "" Then OpenDialog.InitialDirectory = AppSettings.SettingValue("LastUsed_XLSX")
         End If
 
         OpenDialog.Title = AppSettings.FormatText("ttl_SelectExportFile", "Select path to the export file", "", "", "")

@@ -5,7 +5,6 @@ Imports System.IO
 Partial Class SearchForm
     Inherits System.Windows.Forms.Form
 
-    Public Property IsBusy As Boolean
 
     ' MOD 6.0.2
     Public Function SearchFile(ByVal sFile As String, Optional ByVal sDef As String = "") As Boolean
@@ -54,10 +53,16 @@ Partial Class SearchForm
             Return False
         Else
             ' insert data
-            DoInsert(AppSettings.CurrentSql)
+            ApplySavedSearch(AppSettings.CurrentSql)
             RefreshResults("")
         End If
         Return True
 
     End Function
+
+    '**** use a loaded search as the current one
+    Private Sub ApplySavedSearch(ByVal sSQL As String)
+        AppSettings.CurrentSql = sSQL
+        _isDirty = True
+    End Sub
 End Class

@@ -102,7 +102,7 @@ Partial Public Class SearchForm
                 For i As Integer = 0 To 12
                     ItemContextMenu.Items(i).Text = ResultsGrid4.Columns(i).HeaderText
                 Next
-                Dim ComboChecked As ArrayList = AppSettings.ParseIntegerList(AppSettings.Setting("Column_Widths" & CStr(AppSettings.CurrentUserId)) & "", True)
+                Dim ComboChecked As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("Column_Widths" & CStr(AppSettings.DisplayPage)) & "", True)
                 If CInt(ComboChecked(0)) = -1 Then MenuItemOne.Checked = False Else MenuItemOne.Checked = True
                 If CInt(ComboChecked(1)) = -1 Then MenuItemTwo.Checked = False Else MenuItemTwo.Checked = True
                 If CInt(ComboChecked(2)) = -1 Then MenuItemThree.Checked = False Else MenuItemThree.Checked = True
@@ -160,13 +160,29 @@ Partial Public Class SearchForm
     End Sub
 
 
+    '**** store a column width (-1 hides it) and re-apply the layout
+    Private Sub UpdateColumnSetting(ByVal index As Integer, ByVal width As Integer)
+        Dim st As String = ""
+        Dim ComboChecked As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("Column_Widths" & CStr(AppSettings.DisplayPage)) & "", False)
+        For i As Integer = 0 To 12
+            If Not IsNumeric(ComboChecked(i)) Then ComboChecked(i) = 100
+            If i = index Then
+                st &= CStr(width) & "|"
+            Else
+                st &= CStr(ComboChecked(i)) & "|"
+            End If
+        Next
+        AppSettings.SettingValue("Column_Widths" & CStr(AppSettings.DisplayPage)) = st
+        LoadColumnLayout()
+    End Sub
+
     Private Sub LoadColumnLayout()
         _isRefreshing = True
         Try
             ResultsGrid4.Visible = False
             Dim pr As Boolean = False
 
-            Dim ComboChecked As ArrayList = AppSettings.ParseIntegerList(AppSettings.Setting("Column_Widths" & CStr(AppSettings.CurrentUserId)) & "", True)
+            Dim ComboChecked As ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("Column_Widths" & CStr(AppSettings.DisplayPage)) & "", True)
             For i As Integer = 0 To 12
                 If IsNumeric(ComboChecked(i)) Then
                     If CInt(ComboChecked(i)) = -1 Then
@@ -187,7 +203,7 @@ Partial Public Class SearchForm
                 For i As Integer = 0 To 12
                     st &= CStr(ResultsGrid4.Columns(i).Width) & "|"
                 Next
-                AppSettings.Setting("Column_Widths" & CStr(AppSettings.CurrentUserId)) = st
+                AppSettings.SettingValue("Column_Widths" & CStr(AppSettings.DisplayPage)) = st
             End If
             ResultsGrid4.Visible = True
         Catch ex As Exception

@@ -42,39 +42,39 @@ Partial Public Class SearchForm
         FilterComboBox.SelectedIndex = 0
     End Sub
 
-    Private Sub ExecuteFirstAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqe.Click
+    Private Sub ExecuteFirstAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
         EditItem()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteSecondAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqf.Click
+    Private Sub ExecuteSecondAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenuItem.Click
         SelectCurrentRowId()
     End Sub
 
-    Private Sub ExecuteThirdAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqh.Click
+    Private Sub ExecuteThirdAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         RescheduleAppointments()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteFourthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqi.Click
+    Private Sub ExecuteFourthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpMenuItem.Click
         ShiftAllAppointments()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteFifthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aql.Click
+    Private Sub ExecuteFifthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RenameMenuItem.Click
         ProcessRecords()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteSixthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqm.Click
+    Private Sub ExecuteSixthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditMenuItem.Click
         OpenSearchAndReport()
     End Sub
 
-    Private Sub ExecuteSeventhAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqn.Click
+    Private Sub ExecuteSeventhAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMenuItem.Click
         SyncResultsToCloud()
     End Sub
 
-    Private Sub PreviewGroupGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqj.Click
+    Private Sub PreviewGroupGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -95,26 +95,26 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub ExecuteEighthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ly.Click
+    Private Sub ExecuteEighthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyMenuItem.Click
         OpenPageDetails()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteNinthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqk.Click
+    Private Sub ExecuteNinthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
         SelectRecord()
     End Sub
 
-    Private Sub ExecuteTenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqq.Click
+    Private Sub ExecuteTenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterMenuItem.Click
         OpenEntryDialog()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteEleventhAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqr.Click
+    Private Sub ExecuteEleventhAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseMenuItem.Click
         EditEntry()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewMemberGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqs.Click
+    Private Sub PreviewMemberGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -135,7 +135,7 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub SaveGroupSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqt.Click
+    Private Sub SaveGroupSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintMenuItem.Click
         Dim blnFound As Boolean = False
         If MainTabs.SelectedIndex = 1 Then
             ResetFilters2()
@@ -157,12 +157,12 @@ Partial Public Class SearchForm
         RefreshTabState(True)
     End Sub
 
-    Private Sub ExecuteTwelfthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqw.Click
-        HandleEntry()
+    Private Sub ExecuteTwelfthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutMenuItem.Click
+        DeleteEntries()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewMemberGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqx.Click
+    Private Sub PreviewMemberGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyAllMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -183,11 +183,11 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub ExecuteThirteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqy.Click
+    Private Sub ExecuteThirteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllMenuItem.Click
         SyncSelectedToCloud()
     End Sub
 
-    Private Sub ApplyFilterFromRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aqu.Click
+    Private Sub ApplyFilterFromRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoMenuItem.Click
         Dim strValue As String
         If MainTabs.SelectedIndex = 1 Then
             strValue = CStr(DetailsGrid.CurrentRow.Cells(0).Value)
@@ -198,17 +198,17 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub ExecuteFourteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arb.Click
+    Private Sub ExecuteFourteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstMenuItem.Click
         OpenEntry()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteFifteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arc.Click
+    Private Sub ExecuteFifteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondMenuItem.Click
         EditEntry2()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewSessionGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ard.Click
+    Private Sub PreviewSessionGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -229,12 +229,12 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub ExecuteSixteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arf.Click
+    Private Sub ExecuteSixteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifthMenuItem.Click
         SaveGroups()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewSessionGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arg.Click
+    Private Sub PreviewSessionGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixthMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -255,16 +255,16 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub ExecuteSeventeenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arh.Click
+    Private Sub ExecuteSeventeenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventhMenuItem.Click
         ExportSelectedRows()
     End Sub
 
-    Private Sub ExecuteEighteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aro.Click
-        SaveGroups()
+    Private Sub ExecuteEighteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourteenthMenuItem.Click
+        DeleteAll()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewListGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arp.Click
+    Private Sub PreviewListGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FifteenthMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -286,21 +286,21 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub ExecuteNineteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arq.Click
+    Private Sub ExecuteNineteenthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SixteenthMenuItem.Click
         UploadSelected()
     End Sub
 
-    Private Sub ExecuteTwentiethAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ark.Click
+    Private Sub ExecuteTwentiethAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TenthMenuItem.Click
         OpenItemDialog()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub ExecuteTwentyFirstAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arl.Click
+    Private Sub ExecuteTwentyFirstAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhMenuItem.Click
         EditSelectedItem()
         StatusLabel4.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 59027), StringDecoder.DecodeString("", 61225), "", "", "")
     End Sub
 
-    Private Sub PreviewListGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arm.Click
+    Private Sub PreviewListGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwelfthMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -321,7 +321,7 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub PreviewReportGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arw.Click
+    Private Sub PreviewReportGridAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentyFirstMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -342,7 +342,7 @@ Partial Public Class SearchForm
         End Try
     End Sub
 
-    Private Sub PreviewReportGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aru.Click
+    Private Sub PreviewReportGridPrint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NineteenthMenuItem.Click
         Try
             PageSetup.PageSettings = New System.Drawing.Printing.PageSettings()
             Dim dlgResult As System.Windows.Forms.DialogResult
@@ -384,23 +384,35 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub ReloadFirstPage(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ary.Click
+    '**** right click on a result row: show the menu of the current tab
+    Private Sub ShowTabMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
+        RefreshTimer.Enabled = False
+        Select Case MainTabs.SelectedIndex
+            Case 0 : TrayContextMenu.Show(MousePosition)
+            Case 1 : ListContextMenu.Show(MousePosition)
+            Case 3 : ContextMenuTwo.Show(MousePosition)
+            Case 4 : EditorContextMenu.Show(MousePosition)
+            Case 5 : ContextMenu.Show(MousePosition)
+        End Select
+    End Sub
+
+    Private Sub ReloadFirstPage(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentyThirdMenuItem.Click
         ShowEditor(0)
     End Sub
 
-    Private Sub ExecuteTwentySecondAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles arz.Click
+    Private Sub ExecuteTwentySecondAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentyFourthMenuItem.Click
         ShowNewEntry()
     End Sub
 
-    Private Sub ExecuteTwentyThirdAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles asa.Click
+    Private Sub ExecuteTwentyThirdAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentyFifthMenuItem.Click
         OpenNewEntry()
     End Sub
 
-    Private Sub ExecuteTwentyFourthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles asb.Click
+    Private Sub ExecuteTwentyFourthAction(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentySixthMenuItem.Click
         AddNewItem()
     End Sub
 
-    Private Sub ReloadPendingPage(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles asc.Click
+    Private Sub ReloadPendingPage(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwentySeventhMenuItem.Click
         ShowEditor(_entryId)
     End Sub
 

@@ -91,14 +91,14 @@ Partial Public Class SearchForm
 
 #Region "Reset" 'Click
 
-    Private Sub OnResetFiltersClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetFiltersButton.Click
+    Private Sub OnResetFiltersClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         ResetFilters()
     End Sub
 
 #End Region
 
 #Region "Continuous" 'Checked
-    Private Sub ArmRefreshTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles AutoRefreshButton.Click
+    Private Sub ArmRefreshTimer(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActionButton2.Click
         _isFilterApplied = True
         RefreshTimer.Enabled = True
     End Sub
@@ -114,14 +114,14 @@ Partial Public Class SearchForm
         Try
             'Setup the Export to Log File
             Dim Str_SearchLog As System.IO.StreamWriter
-            Str_SearchLog = System.IO.File.CreateText(AppSettings.ConfigPath2 & "Search.log")
+            Str_SearchLog = System.IO.File.CreateText(AppSettings.AppDataDirectory & "Search.log")
             For Each Row As DataGridViewRow In ResultsGrid3.Rows
                 Str_Export_Search = "Date = " & CDate(Row.Cells(0).Value).ToString("G") & "; Event = " & CStr(Row.Cells(1).Value) & "; Resource = " & CStr(Row.Cells(2).Value) & "; Location = " & CStr(Row.Cells(3).Value) & "; Room = " & CStr(Row.Cells(4).Value) & ";"
                 Str_SearchLog.Write(Str_Export_Search)
             Next
             Str_SearchLog.Close()
             Str_SearchLog.Dispose()
-            MsgBox("Search results exported to " & AppSettings.ConfigPath2 & "Search.log", MsgBoxStyle.Information)
+            MsgBox("Search results exported to " & AppSettings.AppDataDirectory & "Search.log", MsgBoxStyle.Information)
         Catch Ex As Exception
             MsgBox("Error exporting search results to log file: " & Err.Description)
         End Try
@@ -157,7 +157,7 @@ Partial Public Class SearchForm
 
     Private Sub SaveColumnWidth(ByVal index As Integer, ByVal width As Integer)
         Dim Str_Widths As String = ""
-        Dim Cols_Arr As System.Collections.ArrayList = AppSettings.ParseIntegerList(AppSettings.Setting("Month_Columns_" & CStr(AppSettings.CurrentUserId)) & "", False)
+        Dim Cols_Arr As System.Collections.ArrayList = AppSettings.ParseIntegerList(AppSettings.SettingValue("Month_Columns_" & CStr(AppSettings.DisplayPage)) & "", False)
         For i As Integer = 0 To 12
             If Not IsNumeric(Cols_Arr(i)) Then Cols_Arr(i) = 100
             If i = index Then
@@ -166,7 +166,7 @@ Partial Public Class SearchForm
                 Str_Widths &= CStr(Cols_Arr(i)) & "|"
             End If
         Next
-        AppSettings.Setting("Month_Columns_" & CStr(AppSettings.CurrentUserId)) = Str_Widths
+        AppSettings.SettingValue("Month_Columns_" & CStr(AppSettings.DisplayPage)) = Str_Widths
         ApplyColumnWidths()
     End Sub
 
@@ -181,7 +181,7 @@ Partial Public Class SearchForm
         Try
             DetailsGrid.Visible = False
             Dim Index As Integer
-            Wide_Arr = AppSettings.ParseIntegerList(AppSettings.Setting("Month_Columns_" & CStr(AppSettings.CurrentUserId)) & "", True)
+            Wide_Arr = AppSettings.ParseIntegerList(AppSettings.SettingValue("Month_Columns_" & CStr(AppSettings.DisplayPage)) & "", True)
             For Index = 0 To DetailsGrid.ColumnCount - 1
                 If IsNumeric(Wide_Arr(Index)) Then
                     If CInt(Wide_Arr(Index)) = -1 Then
@@ -200,7 +200,7 @@ Partial Public Class SearchForm
                 For Index = 0 To DetailsGrid.ColumnCount - 1
                     Str_ColWdth &= CStr(DetailsGrid.Columns(Index).Width) & "|"
                 Next
-                AppSettings.Setting("Month_Columns_" & CStr(AppSettings.CurrentUserId)) = Str_ColWdth
+                AppSettings.SettingValue("Month_Columns_" & CStr(AppSettings.DisplayPage)) = Str_ColWdth
             End If
             DetailsGrid.Visible = True
         Catch Ex As Exception
@@ -214,7 +214,7 @@ Partial Public Class SearchForm
 
 #Region "Restore" 'Click
 
-    Private Sub OnRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RestoreButton.Click
+    Private Sub OnRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintMenuItem2.Click
         ApplyBulkEdits()
     End Sub
 
@@ -222,7 +222,7 @@ Partial Public Class SearchForm
 
 #Region "Switching Tabs On Change"
 
-    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StandardViewButton.Click
+    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpMenuItem3.Click
         'When switching tabs, if on the Standard View Tab (affects Month View Tab), then choose All Resources as Current and populate
         If MainTabs.SelectedIndex = 1 Then
             ResetFilters2()
@@ -266,7 +266,7 @@ Partial Public Class SearchForm
             Ary_Dataset = JallaTo.modSQL.SQL_Read_DataSet(Str_Search_SQL, Nothing, False, False, False, False).Tables(0).Select("", "StartDate") 'Run the SQL query. Store the Results in a dataset
             If Ary_Dataset.GetUpperBound(0) >= 0 Then
                 For Each Rw_Search In Ary_Dataset 'Retrieve each result in the Dataset. SQL Query returns all fields within the events datatable for that entry.
-                    ItemGrid.Rows.Add(Rw_Search("ResourceTitle"), CType(Rw_Search("StartDate"), Date).ToShortDateString, CType(Rw_Search("EventEndDate"), Date).ToShortDateString, AppSettings.DefaultLanguage(CStr(Rw_Search("CustomValues"))))
+                    ItemGrid.Rows.Add(Rw_Search("ResourceTitle"), CType(Rw_Search("StartDate"), Date).ToShortDateString, CType(Rw_Search("EventEndDate"), Date).ToShortDateString, AppSettings.CleanValue(CStr(Rw_Search("CustomValues"))))
                 Next
             End If
             If ItemGrid.Rows.Count > 0 Then
@@ -292,7 +292,7 @@ Partial Public Class SearchForm
         ItemGrid.Rows.Clear() 'clear the search results table
     End Sub
 
-    Private Sub OnResetSearchClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetSearchButton.Click
+    Private Sub OnResetSearchClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton2.Click
         ResetSearchFields()
     End Sub
 

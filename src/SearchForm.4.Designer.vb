@@ -394,7 +394,6 @@ Partial Class SearchForm
         'ActionButton2
         '
         Me.ActionButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ActionButton2.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 58153)), System.Drawing.Image)
         Me.ActionButton2.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ActionButton2.Location = New System.Drawing.Point(638, 424)
         Me.ActionButton2.Name = StringDecoder.DecodeString("", 62876)
@@ -664,7 +663,6 @@ Partial Class SearchForm
         'ButtonExport
         '
         Me.ButtonExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ButtonExport.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 63692)), System.Drawing.Image)
         Me.ButtonExport.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ButtonExport.Location = New System.Drawing.Point(638, 424)
         Me.ButtonExport.Name = StringDecoder.DecodeString("", 63667)
@@ -899,7 +897,6 @@ Partial Class SearchForm
         '
         Me.ButtonPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ButtonPrint.Enabled = False
-        Me.ButtonPrint.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 60998)), System.Drawing.Image)
         Me.ButtonPrint.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ButtonPrint.Location = New System.Drawing.Point(638, 424)
         Me.ButtonPrint.Name = StringDecoder.DecodeString("", 60331)
@@ -1023,7 +1020,6 @@ Partial Class SearchForm
         'ButtonRefresh
         '
         Me.ButtonRefresh.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ButtonRefresh.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 62695)), System.Drawing.Image)
         Me.ButtonRefresh.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ButtonRefresh.Location = New System.Drawing.Point(638, 424)
         Me.ButtonRefresh.Name = StringDecoder.DecodeString("", 59518)
@@ -1122,7 +1118,6 @@ Partial Class SearchForm
         'ApplyButton
         '
         Me.ApplyButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ApplyButton.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 59073)), System.Drawing.Image)
         Me.ApplyButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ApplyButton.Location = New System.Drawing.Point(638, 424)
         Me.ApplyButton.Name = StringDecoder.DecodeString("", 59849)
@@ -1221,7 +1216,6 @@ Partial Class SearchForm
         'ButtonCopy
         '
         Me.ButtonCopy.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ButtonCopy.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 57459)), System.Drawing.Image)
         Me.ButtonCopy.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.ButtonCopy.Location = New System.Drawing.Point(638, 424)
         Me.ButtonCopy.Name = StringDecoder.DecodeString("", 59333)
@@ -1320,7 +1314,6 @@ Partial Class SearchForm
         'SaveButton
         '
         Me.SaveButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.SaveButton.Image = CType(resources.GetObject(StringDecoder.DecodeString("", 58771)), System.Drawing.Image)
         Me.SaveButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.SaveButton.Location = New System.Drawing.Point(638, 424)
         Me.SaveButton.Name = StringDecoder.DecodeString("", 61259)
@@ -2156,7 +2149,6 @@ Partial Class SearchForm
         Me.Controls.Add(Me.CategoryCombo)
         Me.Controls.Add(Me.MainTabs)
         Me.Controls.Add(Me.HintLabel)
-        Me.Icon = CType(resources.GetObject(StringDecoder.DecodeString("", 60641)), System.Drawing.Icon)
         Me.KeyPreview = True
         Me.MinimumSize = New System.Drawing.Size(764, 592)
         Me.Name = StringDecoder.DecodeString("", 62295)

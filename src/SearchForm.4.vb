@@ -5,27 +5,10 @@ Partial Public Class SearchForm
 
     Friend WithEvents ExpSearchButton As System.Windows.Forms.Button
 
-    Public Property IsBusy As Boolean
-        Get
-            Return _isBusy
-        End Get
-        Set(ByVal value As Boolean)
-            _isBusy = value
-        End Set
-    End Property
-
-    Public Property SelectedCount As Integer
-        Get
-            Return _selectedId
-        End Get
-        Set(ByVal value As Integer)
-            _selectedId = value
-        End Set
-    End Property
 
     Dim _printGrid As DataGridView
 
-    Private Sub HandleBeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles GridPrintDocument.BeginPrint
+    Private Sub HandleBeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintJob.BeginPrint
 
         _printFormat = New StringFormat
         _printFormat.Alignment = StringAlignment.Near
@@ -43,7 +26,7 @@ Partial Public Class SearchForm
 
     End Sub
 
-    Private Sub HandlePrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles GridPrintDocument.PrintPage
+    Private Sub HandlePrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintJob.PrintPage
 
         Static columnOffsets As New ArrayList
         Static columnWidths As New ArrayList
@@ -165,11 +148,11 @@ Partial Public Class SearchForm
         _lastUserSearch = searchText
     End Sub
 
-    Private Sub CollectOnClose(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub CollectOnClose(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         GC.Collect()
     End Sub
 
-    Private Sub HandleEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandleEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyValue = Keys.Return Then
             Select Case MainTabs.SelectedIndex
                 Case 0 : RefreshResults("")
@@ -181,12 +164,12 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ResultsGrid4.ClearSelection()
 
-        If Not AppSettings.IsShuttingDown() Then
+        If Not AppSettings.IsVerbose2 Then
 
-            Dim settings As New IniFile(AppSettings.ConfigPath2 + ".ini")
+            Dim settings As New IniFile(AppSettings.AppDataDirectory + ".ini")
             Dim windowMode As String = settings.ReadString("display", "window", "normal")
 
             Select Case windowMode
@@ -231,7 +214,7 @@ Partial Public Class SearchForm
                 _pendingTabIndex = -1
             End If
 
-            If AppSettings.Locked Then
+            If AppSettings.IsLocked Then
                 ActionButton2.Enabled = False
                 ButtonExport.Enabled = False
                 ButtonPrint.Enabled = False

@@ -172,7 +172,7 @@ Partial Public Class SearchForm
         End If
     End Sub
 
-    Private Sub SaveWindowStateOnClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub SaveWindowStateOnClose(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim settingsFile As New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 62059))
         With settingsFile
             .WriteString(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58358), Convert.ToString(WindowState))

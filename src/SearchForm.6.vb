@@ -60,22 +60,13 @@ Partial Public Class SearchForm
             End If
         ElseIf MainTabs.SelectedIndex = 6 Then
             If _selectedId < 0 And reload = True Then
-                LoadSeventhTab()
+                ResetFilters()
             End If
         End If
 
     End Sub
 
 
-    Public Property IsBusy() As Boolean
-        Get
-            Return Me._isBusy
-        End Get
-        Set(ByVal value As Boolean)
-            Me._isBusy = value
-
-        End Set
-    End Property
 
     Private Sub LoadValues(Optional ByVal minId As Integer = 0)
         Me.FilterComboBox2.Items.Clear()
@@ -111,7 +102,7 @@ Partial Public Class SearchForm
             End If
 
 
-            Dim myNameSQL As String = StringDecoder.DecodeString("select *, case when remember<>'' then remember else concat(first_name,' ',last_name,' - ',username) end as name from tblemployee where deleted=0 ", 59315) & AppSettings.BuildNameFilter(FilterComboBox2.Text) & StringDecoder.DecodeString(" order by ccn, name", 62058)
+            Dim myNameSQL As String = StringDecoder.DecodeString("select *, case when remember<>'' then remember else concat(first_name,' ',last_name,' - ',username) end as name from tblemployee where deleted=0 ", 59315) & AppSettings.AddSingleQuotes(FilterComboBox2.Text) & StringDecoder.DecodeString(" order by ccn, name", 62058)
 
 
             If FilterComboBox2.Text = StringDecoder.DecodeString("--As Shared Schedule--", 61940) & AppSettings.FormatText(StringDecoder.DecodeString("Skill Based", 59093), StringDecoder.DecodeString("Scheduling Needs", 61170), "", "", "") & "" _
@@ -131,14 +122,14 @@ Partial Public Class SearchForm
 
             Dim dr As DataRow
             For Each dr In dtFindName
-                Me.FilterComboBox2.Items.Add(AppSettings.DisplayName(dr.Item(StringDecoder.DecodeString("name", 61316))))
+                Me.FilterComboBox2.Items.Add(AppSettings.CleanValue(dr.Item(StringDecoder.DecodeString("name", 61316))))
                 Me._eventRows.Add(Convert.ToString(dr.Item(StringDecoder.DecodeString("un_id", 58281))))
             Next
-            myNameSQL = StringDecoder.DecodeString("select *, case when remember<>'' then remember else concat(first_name,' ',last_name,' - ',username) end as name from tblemployee where deleted=1 ", 59631) & AppSettings.BuildNameFilter(FilterComboBox2.Text) & StringDecoder.DecodeString(" order by un_id desc", 62043)
+            myNameSQL = StringDecoder.DecodeString("select *, case when remember<>'' then remember else concat(first_name,' ',last_name,' - ',username) end as name from tblemployee where deleted=1 ", 59631) & AppSettings.AddSingleQuotes(FilterComboBox2.Text) & StringDecoder.DecodeString(" order by un_id desc", 62043)
             If minId > 0 Then myNameSQL = StringDecoder.DecodeString(" and un_id>", 63385) & minId & ""
 
             For Each dr In SQL_Read_DataSet(StringDecoder.DecodeString("select *, case when remember<>'' then remember else concat(first_name,' ',last_name,' - ',username) end as name from tblemployee where activated=1 ", 63206) & AppSettings.RetryCount & StringDecoder.DecodeString(" and deleted=0 ", 58304) & myNameSQL & myrole, Nothing, False, False, False, False).Tables(0).Select("", StringDecoder.DecodeString("", 62085))
-                Me.FilterComboBox2.Items.Add(AppSettings.DisplayName(dr.Item(StringDecoder.DecodeString("name", 61316))))
+                Me.FilterComboBox2.Items.Add(AppSettings.CleanValue(dr.Item(StringDecoder.DecodeString("name", 61316))))
                 Me._eventRows.Add(Convert.ToString(dr.Item(StringDecoder.DecodeString("un_id", 58281))))
             Next
             If Me._eventRows.Count >= AppSettings.RetryCount + 2 Then

@@ -91,7 +91,7 @@ Partial Public Class SearchForm
         End If
 
         If Not AppSettings.IsOffline Then
-            str += "AND [RESOURCE_ID] IN (" & CStr(AppSettings.CurrentUserId) & "" & CStr(AppSettings.CurrentUserId) & ") "
+            str += "AND [RESOURCE_ID] IN (" & CStr(AppSettings.DisplayPage) & "" & CStr(AppSettings.DisplayPage) & ") "
         End If
 
         Dim Top_Count As String = TopCountText()
@@ -206,16 +206,16 @@ Partial Public Class SearchForm
         End If
         ResultsGrid4.Rows.Clear()
         _dataSet = Nothing
-        If Len(AppSettings.FilterText) > 2 And Len(str) > 1 Then
-            If AppSettings.FilterText.Substring(0, 1) = "|" Then
-                str = str & " LEFT JOIN [RESOURCES] ON [RESOURCES].[_RESOURCE_No_] = [ALL_APPOINTMENTS_VIEW].[RESOURCE_ID] AND [RESOURCES].[Account_Filter] LIKE '%" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText, False) & "%'"
+        If Len(AppSettings.ExtraFilter) > 2 And Len(str) > 1 Then
+            If AppSettings.ExtraFilter.Substring(0, 1) = "|" Then
+                str = str & " LEFT JOIN [RESOURCES] ON [RESOURCES].[_RESOURCE_No_] = [ALL_APPOINTMENTS_VIEW].[RESOURCE_ID] AND [RESOURCES].[Account_Filter] LIKE '%" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "%'"
             Else
-                str = str & " AND [RESOURCES].[Account_Filter] LIKE '%" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.FilterText, False) & "%'"
+                str = str & " AND [RESOURCES].[Account_Filter] LIKE '%" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "%'"
             End If
         End If
         If Len(Search_Filter) > 2 Then
             OptionsGroup2.Enabled = False
-            AppSettings.OptionValue("", "") = "Invalid Option"
+            AppSettings.IniValue("", "") = "Invalid Option"
             str = Search_Filter
         Else
             OptionsGroup2.Enabled = True
@@ -269,9 +269,9 @@ Partial Public Class SearchForm
                     If CStr(dr("ALLOCATED")) = "Yes" Then Ap_Tm = "Red" Else Ap_Tm = "Black"
                     dr("START_DT_TM") = AppSettings.AdjustForTimeZone(CDate(dr("START_DT_TM")), CStr(dr("TZ_OFFSET")), True, True, False, True, False)
                     dr("END_DT_TM") = AppSettings.AdjustForTimeZone(CDate(dr("END_DT_TM")), CStr(dr("TZ_OFFSET")), True, True, False, True, False)
-                    If Len(AppSettings.Label2) > 24 Then If AppSettings.Label2.Substring(24, 1) = "c" Then dr("UNIQUE_ID") = ""
-                    ResultsGrid4.Rows.Add(dr("_RESOURCE_No_"), AppSettings.DefaultLanguage(CStr(dr("WHO_ID"))), dr("ACTIVITY_ID"), CDate(dr("START_DT_TM")),
-                                        CDate(dr("END_DT_TM")), AppSettings.DefaultLanguage(CStr(dr("UNIQUE_ID"))), AppSettings.NormalizeSegments(AppSettings.DefaultLanguage(CStr(dr("NOTES_ID"))), False), dr("WHO_STATUS"),
+                    If Len(AppSettings.Comment) > 24 Then If AppSettings.Comment.Substring(24, 1) = "c" Then dr("UNIQUE_ID") = ""
+                    ResultsGrid4.Rows.Add(dr("_RESOURCE_No_"), AppSettings.CleanValue(CStr(dr("WHO_ID"))), dr("ACTIVITY_ID"), CDate(dr("START_DT_TM")),
+                                        CDate(dr("END_DT_TM")), AppSettings.CleanValue(CStr(dr("UNIQUE_ID"))), AppSettings.NormalizeSegments(AppSettings.CleanValue(CStr(dr("NOTES_ID"))), False), dr("WHO_STATUS"),
                                                dr("CUST_TEXT_01"), dr("CUST_TEXT_02"), dr("CUST_TEXT_03"), dr("CUST_TEXT_04"), dr("CUST_TEXT_05"), Ap_Tm, dr("TZ_OFFSET"))
                     If ResultsGrid4.Rows.Count >= CInt(CategoryCombo.Text) Then Exit For
                 Next

@@ -111,7 +111,7 @@ Partial Public Class SearchForm
 
         Me.EnableCheckBox.Checked = False
 
-        Me.CategoryCombo.Text = AppSettings.LookupValue(StringDecoder.DecodeString("", 58822), StringDecoder.DecodeString("", 60587))
+        Me.CategoryCombo.Text = AppSettings.IniValue(StringDecoder.DecodeString("", 58822), StringDecoder.DecodeString("", 60587))
 
         If Me.CategoryCombo.Text = "" Then Me.CategoryCombo.Text = StringDecoder.DecodeString("", 63175)
 

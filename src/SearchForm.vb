@@ -63,7 +63,6 @@ Partial Public Class SearchForm
     ''' replacement.
     ''' </summary>
     Friend WithEvents _pageSetupDialog As System.Windows.Forms.PageSetupDialog
-    Friend WithEvents _saveButton As System.Windows.Forms.Button
     Friend WithEvents _loadButton As System.Windows.Forms.Button
     Friend WithEvents _openFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents _saveFileDialog As System.Windows.Forms.SaveFileDialog
@@ -179,7 +178,6 @@ Partial Public Class SearchForm
     Friend WithEvents _expenseAllPrintItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _expensesSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _expensesExtraItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _statusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents _eventAddItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _eventsAddSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _resourceAddItem As System.Windows.Forms.ToolStripMenuItem
@@ -218,7 +216,6 @@ Partial Public Class SearchForm
     Friend WithEvents _actionButton14 As System.Windows.Forms.Button
     Friend WithEvents _resourceSkillNamesBox As System.Windows.Forms.TextBox
     Friend WithEvents _refineResultsItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _logTab As System.Windows.Forms.TabPage
     Friend WithEvents _logClearButton As System.Windows.Forms.Button
     Friend WithEvents _logOptionsButton As System.Windows.Forms.Button
     Friend WithEvents _logSearchButton As System.Windows.Forms.Button
@@ -267,7 +264,6 @@ Partial Public Class SearchForm
     Friend WithEvents _eventsTab As System.Windows.Forms.TabPage
     Friend WithEvents _resourcesTab As System.Windows.Forms.TabPage
     Friend WithEvents _groupsTab As System.Windows.Forms.TabPage
-    Friend WithEvents _closeButton As System.Windows.Forms.Button
     Friend WithEvents _eventsSearchGroup As System.Windows.Forms.GroupBox
     Friend WithEvents _eventSearchLabel2 As System.Windows.Forms.Label
     Friend WithEvents _eventSearchLabel1 As System.Windows.Forms.Label
@@ -279,14 +275,11 @@ Partial Public Class SearchForm
     Friend WithEvents _andOrCombo As System.Windows.Forms.ComboBox
     Friend WithEvents _logicBBox As System.Windows.Forms.TextBox
     Friend WithEvents _logicABox As System.Windows.Forms.TextBox
-    Friend WithEvents _startDatePicker As System.Windows.Forms.DateTimePicker
-    Friend WithEvents _endDatePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents _resourceListCombo As System.Windows.Forms.ComboBox
     Friend WithEvents _insideOnlyCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _eventsSearchButton As System.Windows.Forms.Button
     Friend WithEvents _resourceSearchGroup As System.Windows.Forms.GroupBox
     Friend WithEvents _resourceSearchButton As System.Windows.Forms.Button
-    Friend WithEvents _searchTab As System.Windows.Forms.TabPage
     Friend WithEvents _groupSearchGroup As System.Windows.Forms.GroupBox
     Friend WithEvents _groupSearchButton As System.Windows.Forms.Button
     Friend WithEvents _groupNameBox As System.Windows.Forms.TextBox
@@ -296,7 +289,6 @@ Partial Public Class SearchForm
     Friend WithEvents _groupsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _expensesGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _expenseSearchGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents _expSearchButton As System.Windows.Forms.Button
     Friend WithEvents _expenseDescriptionBox As System.Windows.Forms.TextBox
     Friend WithEvents _expenseDescriptionLabel As System.Windows.Forms.Label
 

@@ -126,7 +126,6 @@ Partial Class SettingsDialog
         Me.Controls.Add(Me.FirstCheckBox)
         Me.Controls.Add(Me.ButtonLayoutPanel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
-        Me.Icon = CType(resources.GetObject(StringDecoder.DecodeString("", 60641)), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = StringDecoder.DecodeString("", 58689)

@@ -15,7 +15,7 @@ Public Class SettingsDialog
         If SecondCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = CStr(AppSettings.BoolToShort(SecondCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = CStr(AppSettings.BoolToShort(SecondCheckBox.Checked))
     End Sub
 
     Private Sub FirstCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FirstCheckBox.CheckedChanged
@@ -24,21 +24,21 @@ Public Class SettingsDialog
             ThirdCheckBox.Checked = False
             FourthCheckBox.Checked = False
         End If
-        AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) = CStr(AppSettings.BoolToShort(FirstCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) = CStr(AppSettings.BoolToShort(FirstCheckBox.Checked))
     End Sub
 
     Private Sub ThirdCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThirdCheckBox.CheckedChanged
         If ThirdCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = CStr(AppSettings.BoolToShort(ThirdCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = CStr(AppSettings.BoolToShort(ThirdCheckBox.Checked))
     End Sub
 
     Private Sub FourthCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthCheckBox.CheckedChanged
         If FourthCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = CStr(AppSettings.BoolToShort(FourthCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = CStr(AppSettings.BoolToShort(FourthCheckBox.Checked))
     End Sub
 
     ''' <summary>
@@ -54,16 +54,16 @@ Public Class SettingsDialog
         FourthCheckBox.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 57712), StringDecoder.DecodeString("", 61092), "", "", "")
         MessageLabel.Text = AppSettings.FormatText(StringDecoder.DecodeString("", 61132), StringDecoder.DecodeString("", 61911), "", "", "")
 
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = StringDecoder.DecodeString("", 61084) And SecondCheckBox.Enabled Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = StringDecoder.DecodeString("", 61084) And SecondCheckBox.Enabled Then
             SecondCheckBox.Checked = True
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = StringDecoder.DecodeString("", 61084) And ThirdCheckBox.Enabled Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = StringDecoder.DecodeString("", 61084) And ThirdCheckBox.Enabled Then
             ThirdCheckBox.Checked = True
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = StringDecoder.DecodeString("", 61084) And FourthCheckBox.Enabled Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = StringDecoder.DecodeString("", 61084) And FourthCheckBox.Enabled Then
             FourthCheckBox.Checked = True
         End If
-        If AppSettings.Setting(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) <> StringDecoder.DecodeString("", 60944) Then
+        If AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) <> StringDecoder.DecodeString("", 60944) Then
             FirstCheckBox.Checked = True
         End If
     End Sub

@@ -168,7 +168,6 @@ Partial Class SkillAssignmentForm
         Me.Controls.Add(Me.Splitter)
         Me.Controls.Add(Me.AddButton)
         Me.Controls.Add(Me.CloseButton)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "SkillAssignmentForm"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "[SELECT RESOURCES]"

@@ -38,13 +38,13 @@ Public Class SkillAssignmentForm
             strSQL = "SELECT skill_id, skill_name FROM skill_tb WHERE skill_id IN (SELECT skill_id FROM resource_skills_tb WHERE resource_id IN (" & AppSettings.JoinColumnValues(Nothing, Nothing, ResourceFilter, False) & ")) ORDER BY skill_name;"
             ds = SQL_Read_DataSet(strSQL, Nothing, False, False, False, False)
             For Each rowT As DataRow In ds.Tables(0).Select()
-                SkillsGrid.RowCount += 1 : SkillsGrid(0, SkillsGrid.RowCount - 1).Value = CStr(rowT.Item("skill_id")) : SkillsGrid(1, SkillsGrid.RowCount - 1).Value = AppSettings.ClearText(CStr(rowT.Item("skill_name")))
+                SkillsGrid.RowCount += 1 : SkillsGrid(0, SkillsGrid.RowCount - 1).Value = CStr(rowT.Item("skill_id")) : SkillsGrid(1, SkillsGrid.RowCount - 1).Value = AppSettings.CleanValue(CStr(rowT.Item("skill_name")))
             Next
 
             strSQL = "SELECT DISTINCT resource_tb.resource_id, resource_tb.resource_name FROM resource_tb INNER JOIN resource_skills_tb ON resource_tb.resource_id = resource_skills_tb.resource_id WHERE resource_skills_tb.skill_id IN (" & AppSettings.JoinColumnValues(Nothing, Nothing, SkillFilter, False) & ") ORDER BY resource_tb.resource_name;"
             ds = SQL_Read_DataSet(strSQL, Nothing, False, False, False, False)
             For Each rowT As DataRow In ds.Tables(0).Select()
-                ResourcesGrid.RowCount += 1 : ResourcesGrid(0, ResourcesGrid.RowCount - 1).Value = CStr(rowT.Item("resource_id")) : ResourcesGrid(1, ResourcesGrid.RowCount - 1).Value = AppSettings.ClearText(CStr(rowT.Item("resource_name")))
+                ResourcesGrid.RowCount += 1 : ResourcesGrid(0, ResourcesGrid.RowCount - 1).Value = CStr(rowT.Item("resource_id")) : ResourcesGrid(1, ResourcesGrid.RowCount - 1).Value = AppSettings.CleanValue(CStr(rowT.Item("resource_name")))
             Next
 
 

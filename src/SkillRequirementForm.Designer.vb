@@ -42,7 +42,7 @@ Partial Class SkillRequirementForm
         '
         'ImageIcons
         '
-        Me.ImageIcons.ImageStream = CType(resources.GetObject("ImageIcons.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageIcons.Images.AddStrip(New System.Drawing.Bitmap(16 * 17, 16))
         Me.ImageIcons.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageIcons.Images.SetKeyName(0, "")
         Me.ImageIcons.Images.SetKeyName(1, "")
@@ -172,7 +172,6 @@ Partial Class SkillRequirementForm
         Me.Controls.Add(Me.TabControlMain)
         Me.Controls.Add(Me.CloseButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(376, 456)

@@ -203,7 +203,7 @@ Public Class SkillRequirementForm
 
                         'Update names for this skill
                         strQuery = "Update [SKILLS] SET "
-                        strQuery = strQuery & "Name = '" & AppSettings.SQL_String(strName) & "' WHERE [SID] = " & CStr(intCurrentClick)
+                        strQuery = strQuery & "Name = '" & AppSettings.AddSingleQuotes(strName) & "' WHERE [SID] = " & CStr(intCurrentClick)
                         blnSuccess = modSQL.SQL_Write_DataSet("", strQuery, Nothing, Nothing, False)
 
                         If blnSuccess = True Then
@@ -241,7 +241,7 @@ Public Class SkillRequirementForm
 
                         'Update names for this skill group
                         strQuery = "Update [departments] SET "
-                        strQuery = strQuery & "Name = '" & AppSettings.SQL_String(strName) & "' WHERE [DID] = " & CStr(intCurrentClick)
+                        strQuery = strQuery & "Name = '" & AppSettings.AddSingleQuotes(strName) & "' WHERE [DID] = " & CStr(intCurrentClick)
                         blnSuccess = modSQL.SQL_Write_DataSet("", strQuery, Nothing, Nothing, False)
 
                         If blnSuccess = True Then
@@ -332,7 +332,7 @@ Public Class SkillRequirementForm
 
                         strQuery = "INSERT INTO"
                         strQuery = strQuery & " [departments] ("
-                        strQuery = strQuery & "[DID], [COID], [Name]) Values (" & CStr(intAnswer) & ",1,'" & AppSettings.SQL_String(strReturn) & "'"
+                        strQuery = strQuery & "[DID], [COID], [Name]) Values (" & CStr(intAnswer) & ",1,'" & AppSettings.AddSingleQuotes(strReturn) & "'"
                         strQuery = strQuery & ")"
 
                         blnSuccess = modSQL.SQL_Write_DataSet("", strQuery, Nothing, Nothing, False)
@@ -368,7 +368,7 @@ Public Class SkillRequirementForm
 
                         strQuery = "INSERT INTO"
                         strQuery = strQuery & " [SKILLS] ([SID], "
-                        strQuery = strQuery & "[DID], [COID], [Name]) Values (" & CStr(intAnswer) & "," & e.Node.Parent.Name & ",1,'" & AppSettings.SQL_String(strName) & "'"
+                        strQuery = strQuery & "[DID], [COID], [Name]) Values (" & CStr(intAnswer) & "," & e.Node.Parent.Name & ",1,'" & AppSettings.AddSingleQuotes(strName) & "'"
                         strQuery = strQuery & ")"
 
                         blnSuccess = modSQL.SQL_Write_DataSet("", strQuery, Nothing, Nothing, False)

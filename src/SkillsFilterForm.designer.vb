@@ -66,7 +66,6 @@ Partial Class SkillsFilterForm
         Me.Controls.Add(Me.SkillsTree)
         Me.Controls.Add(Me.CloseButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "Frm_Filter_Resource_Group"

@@ -113,7 +113,6 @@ Partial Class SnoozeReminderForm
         Me.Controls.Add(Me.PromptLabel)
         Me.Controls.Add(Me.IntervalComboBox)
         Me.Controls.Add(Me.SnoozeButton)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.Name = "frmEventReminder"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

@@ -42,7 +42,7 @@ Public Class SnoozeReminderForm
         PromptLabel.Text = AppSettings.FormatText("STR_REMIND_ME_THIS_IN", "Remind me to do this in", "", "", "")
 
 
-        If AppSettings.Setting("ReadOnly") = "True" Then
+        If AppSettings.SettingValue("ReadOnly") = "True" Then
             PromptLabel.Enabled = False
             IntervalComboBox.Enabled = False
             DismissButton.Enabled = False
@@ -66,10 +66,10 @@ Public Class SnoozeReminderForm
             s = ""
             If Not Using_SQL_Server Then
                 Tasks = SQL_Read_DataSet("Select * from Schedule AS Sched where (Sched.lngStartDateTime <= " & Now.ToString("yyyyMMddHHmmss") & _
-                                        ") and (Sched.Users like '%;" & CStr(AppSettings.CurrentUserId) & ";%' or UserID = " & CStr(AppSettings.CurrentUserId) & ")", Nothing, True, False, False, False)
+                                        ") and (Sched.Users like '%;" & CStr(AppSettings.DisplayPage) & ";%' or UserID = " & CStr(AppSettings.DisplayPage) & ")", Nothing, True, False, False, False)
             Else
                 Tasks = SQL_Read_DataSet("Select * from Schedule where (lngStartDateTime <= " & Now.ToString("yyyyMMddHHmmss") & _
-                                        ") and (Users like '%;" & CStr(AppSettings.CurrentUserId) & ";%' or UserID = " & CStr(AppSettings.CurrentUserId) & ")", Nothing, True, False, False, False)
+                                        ") and (Users like '%;" & CStr(AppSettings.DisplayPage) & ";%' or UserID = " & CStr(AppSettings.DisplayPage) & ")", Nothing, True, False, False, False)
             End If
 
             If Tasks.Tables.Count > 0 Then
@@ -78,10 +78,10 @@ Public Class SnoozeReminderForm
                     updates = New ArrayList
                     For Each db In Tasks.Tables(0).Select("Event_Reminder = -1")
                         desc = AppSettings.Notes & ";"
-                        If AppSettings.Setting("IncludeSubject") = "True" Then
+                        If AppSettings.SettingValue("IncludeSubject") = "True" Then
                             desc = desc & CStr(db.Item("Subject")) & ";"
                         End If
-                        If AppSettings.Setting("UseLC") = "True" Then
+                        If AppSettings.SettingValue("UseLC") = "True" Then
                             relatedSet = SQL_Read_DataSet("Select * from Schedule where (" & AppSettings.JoinColumnValues(Nothing, Nothing, CStr(db.Item("Group")), False) & ")", Nothing, True, False, False, False)
                             For Each related In relatedSet.Tables(0).Select("Subject <> ''")
                                 desc = desc & CStr(related.Item("Subject")) & ";"
@@ -115,14 +115,14 @@ Public Class SnoozeReminderForm
                     Dim dr() As DataRow = Tasks.Tables(0).Select("Event_Reminder = -1", "dtmStartDate ASC")
 
                     If dr.GetUpperBound(0) >= 0 Then
-                        If Not AppSettings.Setting("ReadOnly") = "True" Then
+                        If Not AppSettings.SettingValue("ReadOnly") = "True" Then
                             DismissButton.Enabled = True
                             SnoozeButton.Enabled = True
                         End If
                         Dim row As DataRow
                         For Each row In dr
-                            Me.RemindersGrid.Rows.Add(row.Item("ID"), AppSettings.DefaultLanguage(CStr(row.Item("LastModified"))), row.Item("Event_Reminder"), row.Item("Event_Reminder_X_Period"), _
-                                                        row.Item("Event_Reminder_Action"), AppSettings.DefaultLanguage(CStr(row.Item("dtmStartDate"))), AppSettings.NormalizeSegments(AppSettings.DefaultLanguage(CStr(row.Item("dtmEndDate"))), False), row.Item("Subject"), _
+                            Me.RemindersGrid.Rows.Add(row.Item("ID"), AppSettings.CleanValue(CStr(row.Item("LastModified"))), row.Item("Event_Reminder"), row.Item("Event_Reminder_X_Period"), _
+                                                        row.Item("Event_Reminder_Action"), AppSettings.CleanValue(CStr(row.Item("dtmStartDate"))), AppSettings.NormalizeSegments(AppSettings.CleanValue(CStr(row.Item("dtmEndDate"))), False), row.Item("Subject"), _
                                                         row.Item("Description"), row.Item("Approved"), row.Item("Selected_Calandar_Color"), row.Item("Event_Reminder_Text"), row.Item("LCRecurEventID"), row.Item("Color"))
                         Next row
 
@@ -275,7 +275,7 @@ Public Class SnoozeReminderForm
                 WriteString = ""
 
                 Call SQL_Write_DataSet(WriteString, "insert into EventLog (EventID, Action, LogEntry) values (" & CStr(Me.RemindersGrid.CurrentRow.Cells(0).Value) & _
-                                       ", 'Dismissed', '" & AppSettings.LoginNameValue(AppSettings.Tag & "@" & AppSettings.HostName) & " using JallaTo at " & Now.ToString("yyyy/MM/dd HH:mm:ss") & "')", Nothing, Nothing, False)
+                                       ", 'Dismissed', '" & AppSettings.AddSingleQuotes(AppSettings.Subject & "@" & AppSettings.HostName) & " using JallaTo at " & Now.ToString("yyyy/MM/dd HH:mm:ss") & "')", Nothing, Nothing, False)
             Catch ex As Exception
 
             End Try
@@ -336,7 +336,7 @@ Public Class SnoozeReminderForm
             Try
                 Call SQL_Write_DataSet(tmp, "insert into EventLog (EventID, Action, SnoozeUntil, LogEntry) values (" & CStr(Me.RemindersGrid.CurrentRow.Cells(0).Value) & _
                                         ", 'Snoozed', '" & LTime.ToString("yyyy/MM/dd HH:mm:ss") & "', '" & _
-                                        AppSettings.LoginNameValue(AppSettings.Tag & "@" & AppSettings.HostName) & " using JallaTo at " & Now.ToString("yyyy/MM/dd HH:mm:ss") & "')", Nothing, Nothing, False)
+                                        AppSettings.AddSingleQuotes(AppSettings.Subject & "@" & AppSettings.HostName) & " using JallaTo at " & Now.ToString("yyyy/MM/dd HH:mm:ss") & "')", Nothing, Nothing, False)
 
             Catch ex As Exception
 

@@ -143,7 +143,7 @@ Me.DaysGrid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Wi
         '
         'ButtonIcons
         '
-        Me.ButtonIcons.ImageStream = CType(resources.GetObject("ButtonIcons.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ButtonIcons.Images.AddStrip(New System.Drawing.Bitmap(16 * 17, 16))
         Me.ButtonIcons.TransparentColor = System.Drawing.Color.Transparent
         Me.ButtonIcons.Images.SetKeyName(0, "")
         Me.ButtonIcons.Images.SetKeyName(1, "")
@@ -171,7 +171,6 @@ Me.DaysGrid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Wi
         Me.ClientSize = New System.Drawing.Size(408, 478)
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.MainTabs)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MinimumSize = New System.Drawing.Size(416, 512)
         Me.Name = "bg"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent

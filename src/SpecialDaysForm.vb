@@ -63,7 +63,7 @@ Public Class SpecialDaysForm
     Private Sub SpecialDaysForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         refreshData()
 
-        If AppSettings.Locked = True Then
+        If AppSettings.IsLocked = True Then
             DaysTab.Enabled = False
         End If
     End Sub

@@ -73,7 +73,6 @@ Partial Class SplashForm
         Me.LogoBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.LogoBox.BackColor = System.Drawing.Color.Transparent
-        Me.LogoBox.Image = CType(resources.GetObject(My.Resources.gmo), System.Drawing.Image)
         Me.LogoBox.Location = New System.Drawing.Point(61, 30)
         Me.LogoBox.Name = My.Resources.gox
         Me.LogoBox.Size = New System.Drawing.Size(694, 76)
@@ -94,7 +93,6 @@ Partial Class SplashForm
         Me.Controls.Add(Me.VersionLabel)
         Me.Controls.Add(Me.StatusLabel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
-        Me.Icon = CType(resources.GetObject(My.Resources.gxm), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = My.Resources.hai

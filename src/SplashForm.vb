@@ -73,7 +73,7 @@ Public Class SplashForm
         If JallaTo.modSQL.Using_SQL_Server = False Then
             If Reporting.MainForm.AppContext.MainTabs.TabCount > 0 Then
                 If Len(AppSettings.ConfigValues(1)) > 3 Then
-                    If AppSettings.IsAutoStart() > 0 Then
+                    If AppSettings.GetSelectedTab() > 0 Then
                         StatusLabel.Visible = False
                         VersionLabel.Visible = True
                         HelpLink.Visible = True
@@ -92,6 +92,6 @@ Public Class SplashForm
     End Sub
 
     Private Sub HelpLink_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HelpLink.LinkClicked
-        Reporting.MainForm.AppContext.Show_Access_Control_Panel()
+        Reporting.MainForm.AppContext.ShowOptionsDialog()
     End Sub
 End Class

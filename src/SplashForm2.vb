@@ -7,7 +7,7 @@ Public Class SplashForm2
             Me.Close()
             Application.Exit()
         End If
-        Dim startDir As String = AppSettings.getIniValue("dir", "networkdata")
+        Dim startDir As String = AppSettings.IniValue("dir", "networkdata")
         If Directory.Exists(startDir) And Len(startDir) > 1 Then
             AppSettings.Company = startDir
         End If

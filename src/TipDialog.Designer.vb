@@ -84,7 +84,6 @@ Partial Class TipDialog
         '
         'IconBox
         '
-        Me.IconBox.Image = CType(resources.GetObject("PictureBox2.Image"), System.Drawing.Image)
         Me.IconBox.Location = New System.Drawing.Point(8, 7)
         Me.IconBox.Name = "PictureBox2"
         Me.IconBox.Size = New System.Drawing.Size(32, 32)
@@ -103,7 +102,6 @@ Partial Class TipDialog
         Me.Controls.Add(Me.MessageLabel)
         Me.Controls.Add(Me.OkButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "TipDialog"

@@ -13,7 +13,7 @@ Public Class TipDialog
         stThis = sToolTip
         If Len(sMessage) = 0 Then
             iVal = iHide
-            Dim qd As New IniFile(AppSettings.ConfigPath2 & "/Workstation/Options.moptions")
+            Dim qd As New IniFile(AppSettings.AppDataDirectory & "/Workstation/Options.moptions")
             sSql = qd.ReadString("Hide", "Message", "")
             If Len(sSql) < 30 Then sSql = sSql & "-----------------------------"
             qd = Nothing
@@ -27,7 +27,7 @@ Public Class TipDialog
     Private Sub TipDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If HideCheckBox.Checked Then
             sSql = String.Concat(sSql.Substring(0, iVal), "0", sSql.Substring(iVal + 1))
-            Dim qd As New IniFile(AppSettings.ConfigPath2 & "/Workstation/Options.moptions")
+            Dim qd As New IniFile(AppSettings.AppDataDirectory & "/Workstation/Options.moptions")
             qd.WriteString("Hide", "Message", sSql)
             qd = Nothing
         End If

@@ -279,7 +279,6 @@ Partial Class TransactionEditForm
         Me.Controls.Add(Me.MainTabControl)
         Me.Controls.Add(Me.CloseButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "TransactionEditForm"

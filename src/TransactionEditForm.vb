@@ -66,7 +66,7 @@ Public Class TransactionEditForm
         Dim Result As DialogResult
 
         If SaveButton.Enabled = True Then
-            If AppSettings.SystemRead("Details", "ConfirmSave") = "1" Then
+            If AppSettings.IniValue("Details", "ConfirmSave") = "1" Then
                 Result = Windows.Forms.DialogResult.Yes
             Else
                 Result = MessageBox.Show(AppSettings.FormatText("msg_save_changes", "", "", "", ""), "msg_save", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -233,12 +233,12 @@ Public Class TransactionEditForm
             Else
                 SQL = "INSERT INTO tblFinances (EntryID, CtrlID, MaintStamp, Xydatum, "
                 SQL &= "Amount,Description,Type,Centre,Private,PaidByParty,Receipted) "
-                SQL = SQL & "VALUES (" & CStr(NewEntryID) & ", " & CStr(AppSettings.CurrentUserId) & ", " & CStr(AppSettings.CurrentUserId) & ", " & CStr(m_ParentId) & ", '" & _
+                SQL = SQL & "VALUES (" & CStr(NewEntryID) & ", " & CStr(AppSettings.DisplayPage) & ", " & CStr(AppSettings.DisplayPage) & ", " & CStr(m_ParentId) & ", '" & _
                       Me.DatePicker.Value.ToString("yyyy-MM-dd") & "','" & _
                       CStr(dblAmount) & "','" & _
-                      AppSettings.EscapeSql(DescriptionBox.Text) & "','" & _
-                      AppSettings.EscapeSql(TypeBox.Text) & "','" & _
-                      AppSettings.EscapeSql(CentreBox.Text) & "', " & _
+                      AppSettings.AddSingleQuotes(DescriptionBox.Text) & "','" & _
+                      AppSettings.AddSingleQuotes(TypeBox.Text) & "','" & _
+                      AppSettings.AddSingleQuotes(CentreBox.Text) & "', " & _
                       CStr(CInt(AppSettings.BoolToShort(PrivateCheckBox.Checked))) & ", " & _
                       CStr(CInt(AppSettings.BoolToShort(PaidCheckBox.Checked))) & ", " & _
                       CStr(CInt(AppSettings.BoolToShort(ReceiptedCheckBox.Checked)))
@@ -257,13 +257,13 @@ Public Class TransactionEditForm
             SQL = SQL & "CtrlID = " & CStr(Me.m_ParentId) & ", "
             SQL = SQL & "Xydatum ='" & Me.DatePicker.Value.ToString("yyyy-MM-dd") & "', "
             SQL = SQL & "Amount = " & CStr(dblAmount) & ", "
-            SQL = SQL & "Description ='" & AppSettings.EscapeSql(Me.DescriptionBox.Text) & "', "
-            SQL = SQL & "Type = '" & AppSettings.EscapeSql(Me.TypeBox.Text) & "', "
-            SQL = SQL & "Centre = '" & AppSettings.EscapeSql(Me.CentreBox.Text) & "', "
+            SQL = SQL & "Description ='" & AppSettings.AddSingleQuotes(Me.DescriptionBox.Text) & "', "
+            SQL = SQL & "Type = '" & AppSettings.AddSingleQuotes(Me.TypeBox.Text) & "', "
+            SQL = SQL & "Centre = '" & AppSettings.AddSingleQuotes(Me.CentreBox.Text) & "', "
             SQL = SQL & "Private = " & CStr(CInt(AppSettings.BoolToShort(Me.PrivateCheckBox.Checked))) & ", "
             SQL = SQL & "PaidByParty = " & CStr(CInt(AppSettings.BoolToShort(Me.PaidCheckBox.Checked))) & ", "
             SQL = SQL & "Receipted = " & CStr(CInt(AppSettings.BoolToShort(Me.ReceiptedCheckBox.Checked))) & ", "
-            SQL = SQL & "MaintStamp =  " & CStr(AppSettings.CurrentUserId) & ""
+            SQL = SQL & "MaintStamp =  " & CStr(AppSettings.DisplayPage) & ""
             SQL = SQL & " WHERE EntryID = " & CStr(Me.m_EntryId)
 
             If SQL_Write_DataSet("", SQL, Nothing, Nothing, False) Then

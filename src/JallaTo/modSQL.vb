@@ -223,7 +223,7 @@ Module modSQL
                     End If
                 End If
 
-                If Len(sSQL) > 11 Then
+                If Len(sSQL) > 11 And Len(sTempCloud) > 0 Then
                     If UCase(sSQL).Substring(0, 11) = "SELECT * FR" Then
                         Dim iLoc As Integer
                         Dim sTable As String
@@ -482,7 +482,7 @@ Module modSQL
                         While aSQLArray.Count > 0
                             If bLogSQL Then
                                 If WriteStatementText(aSQLArray(0)).Contains("networkactiveversion") = False And Not bReadMergeFile Then
-                                    cmdSystem.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.LoginNameValue(WriteStatementText(aSQLArray(0))) & "', '" & AppSettings.LoginNameValue(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
+                                    cmdSystem.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.AddSingleQuotes(WriteStatementText(aSQLArray(0))) & "', '" & AppSettings.AddSingleQuotes(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
                                     cmdSystem.ExecuteNonQuery()
                                 End If
                             End If
@@ -513,7 +513,7 @@ Module modSQL
                             While aQueuedSQLArray.Count > 0
                                 If bLogSQL Then
                                     If Not WriteStatementText(aQueuedSQLArray(0)).Contains("networkactiveversion") Then
-                                        cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.LoginNameValue(WriteStatementText(aQueuedSQLArray(0))) & "', '" & AppSettings.LoginNameValue(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
+                                        cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.AddSingleQuotes(WriteStatementText(aQueuedSQLArray(0))) & "', '" & AppSettings.AddSingleQuotes(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
                                         cmdLocal.ExecuteNonQuery()
                                     End If
                                 End If
@@ -648,7 +648,7 @@ Module modSQL
                                     connSystemFile.Open()
                                 End If
                                 cmdLocal.Connection = connSystemFile
-                                cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.LoginNameValue(sSQL) & "', '" & AppSettings.LoginNameValue(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
+                                cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.AddSingleQuotes(sSQL) & "', '" & AppSettings.AddSingleQuotes(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
                                 cmdLocal.ExecuteNonQuery()
                             End If
                         End If
@@ -700,7 +700,7 @@ Module modSQL
                                 connLocal.Open()
                             End If
                             cmdLocal.Connection = connLocal
-                            cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.LoginNameValue(sSQL) & "', '" & AppSettings.LoginNameValue(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
+                            cmdLocal.CommandText = "INSERT INTO sqllogging (sql, serverid, writedatetime) VALUES ('" & AppSettings.AddSingleQuotes(sSQL) & "', '" & AppSettings.AddSingleQuotes(AppSettings.Recipient & "-" & AppSettings.Subject) & "', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')"
                             cmdLocal.ExecuteNonQuery()
                         End If
                     End If
@@ -794,7 +794,7 @@ Module modSQL
                     If iForcedWriteID > 0 Then
                         cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iForcedWriteID) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     Else
-                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
+                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNextID + iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     End If
                     cmdSystem.ExecuteScalar()
                 End If
@@ -1081,7 +1081,7 @@ Module modSQL
                     If iForcedWriteID > 0 Then
                         cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iForcedWriteID) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     Else
-                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
+                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNextID + iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     End If
                     cmdSystem.ExecuteScalar()
                 End If
@@ -1179,7 +1179,7 @@ Module modSQL
 
             myclient = New System.Net.WebClient
 
-            If Not AppSettings.Setting("Proxy") = "System" Then
+            If Not AppSettings.SettingValue("Proxy") = "System" Then
                 myclient.Proxy.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
             End If
             myclient.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
@@ -1264,10 +1264,10 @@ Module modSQL
                             Dim cmdItem As MySqlCommand = TryCast(aSQLArray(0), MySqlCommand)
                             If cmdItem IsNot Nothing Then
                                 cmdItem.Connection = connMySQL
-                                cmdItem.CommandText = cmdItem.CommandText.Replace("]", "`")
+                                cmdItem.CommandText = cmdItem.CommandText.Replace("[", "`").Replace("]", "`")
                                 Call cmdItem.ExecuteNonQuery()
                             Else
-                                cmdSystem.CommandText = CStr(aSQLArray(0)).Replace("]", "`")
+                                cmdSystem.CommandText = CStr(aSQLArray(0)).Replace("[", "`").Replace("]", "`")
                                 Call cmdSystem.ExecuteNonQuery()
                             End If
                             aSQLArray.RemoveAt(0)
@@ -1374,7 +1374,7 @@ Module modSQL
 
                 Dim bReturnData() As Byte
                 Dim myclient As New System.Net.WebClient
-                If Not AppSettings.Setting("Proxy") = "System" Then
+                If Not AppSettings.SettingValue("Proxy") = "System" Then
                     myclient.Proxy.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
                 End If
                 myclient.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
@@ -1447,7 +1447,7 @@ Module modSQL
                         End If
                     End If
 
-                    cDatas = New MySqlDataAdapter(sSQL, connMySQL)
+                    cDatas = New MySqlDataAdapter(sSQL.Replace("[", "`").Replace("]", "`"), connMySQL)
                     Try
                         Dim sTableName As String = ""
                         Dim iStart As Integer
@@ -1544,7 +1544,7 @@ Module modSQL
                     If iForcedWriteID > 0 Then
                         cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iForcedWriteID) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     Else
-                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
+                        cmdSystem.CommandText = "UPDATE networkadmin SET networkactiveversion = " & CStr(iNextID + iNewRows) & " WHERE numberrow = " & CStr(iNumberRow + 1)
                     End If
                     cmdSystem.ExecuteScalar()
                 End If

@@ -1,0 +1,66 @@
+Imports System.IO
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    '*************************************************************************************************
+    'Members the views reach through Reporting.MainForm.AppContext.
+    '*************************************************************************************************
+
+    ''' <summary>Snap mode of the schedule: the snap option saved by the options dialog (0 off, 1 on).</summary>
+    Public Function GetSnapMode() As Integer
+        Return CInt(Val(AppSettings.SettingValue(StringDecoder.DecodeString("", 61822))))
+    End Function
+
+    ''' <summary>First row order number of the schedule rows.</summary>
+    Public Property RowOrderBase As Integer
+
+    ''' <summary>Shows or hides the list beside the schedule, as the toolbar button does.</summary>
+    Public Sub ShowInventoryList(ByVal isVisible As Boolean)
+        ExtraToolButton.Pushed = Not isVisible
+        ToggleListView()
+    End Sub
+
+    '*************************************************************************************************
+    'Helpers of the menus and the toolbar.
+    '*************************************************************************************************
+
+    ''' <summary>Undoes the last change of this session.</summary>
+    Private Sub RunAuxTool()
+        Dim editor As New ScheduleForm2
+        editor.UndoLastChange()
+        editor.Dispose()
+        If Len(AppSettings.SelectedIds) > 0 Then Me.RefreshView()
+    End Sub
+
+    ''' <summary>Shows the given number of days from the picked date.</summary>
+    Private Sub InitializeTimes(ByVal dayCount As Short)
+        Me.CurrentTabIndex = dayCount
+        Me.LoadData()
+    End Sub
+
+    ''' <summary>Shows the reminders that are due.</summary>
+    Private Sub ShowReminders(ByVal isAutomatic As Boolean, ByVal showEmpty As Boolean, ByVal isQuiet As Boolean)
+        Dim reminders As New SnoozeReminderForm
+        If reminders.RefreshReminders() Or showEmpty Then
+            reminders.ShowDialog()
+        End If
+        reminders.Dispose()
+    End Sub
+
+    ''' <summary>A local database file must be writable before a job changes it.</summary>
+    Private Sub CheckReadOnly()
+        If File.Exists(AppSettings.ConfigValues(1)) Then
+            Dim attributes As FileAttributes = File.GetAttributes(AppSettings.ConfigValues(1))
+            If (attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                File.SetAttributes(AppSettings.ConfigValues(1), attributes And Not FileAttributes.ReadOnly)
+            End If
+        End If
+    End Sub
+
+    ''' <summary>The status bar names the user who is logged in.</summary>
+    Private Sub UpdateStatusBar()
+        StatusLabelTwo.Text = AppSettings.LoginNameValue
+    End Sub
+
+End Class
