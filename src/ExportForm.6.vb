@@ -68,7 +68,7 @@ Partial Public Class ExportForm
 #End Region
 
     Private Sub print_timelines()
-        _buffers.PrintList()
+        _buffers.PrintEvents()
     End Sub
 
     Private Sub print_calendar_month()

@@ -63,4 +63,46 @@ Partial Public Class MainForm
         StatusLabelTwo.Text = AppSettings.LoginNameValue
     End Sub
 
+    '*************************************************************************************************
+    'Timers.
+    '*************************************************************************************************
+
+    ''' <summary>The clock of the status bar.</summary>
+    Private Sub OnPollTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles PollTimer.Tick
+        ClockLabel.Text = Now.ToShortTimeString()
+    End Sub
+
+    ''' <summary>Runs the startup check once, a few ticks after the data source is loaded.</summary>
+    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
+        _startupTicks = _startupTicks - 1
+        If _startupTicks > 0 Then Exit Sub
+        RefreshTimer.Enabled = False
+        RunStartupCheck()
+    End Sub
+
+    '*************************************************************************************************
+    'Menu items whose windows nothing else opens.
+    '*************************************************************************************************
+
+    Private Sub OnSpecialDaysClick(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemNineteen.Click
+        Dim specialDays As New SpecialDaysForm
+        specialDays.ShowDialog()
+        specialDays.Dispose()
+        If Len(AppSettings.SelectedIds) > 0 Then Me.RefreshView()
+    End Sub
+
+    Private Sub OnSkillsClick(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemSeven.Click
+        Dim skills As New SkillRequirementForm
+        skills.ShowDialog()
+        skills.Dispose()
+    End Sub
+
+    Private Sub OnMailingsClick(ByVal sender As Object, ByVal e As EventArgs) Handles PasteMenuItem.Click
+        ShowProgressDialog()
+    End Sub
+
+    Private Sub OnCheckUpdateClick(ByVal sender As Object, ByVal e As EventArgs) Handles SaveMenuItem2.Click
+        RunUpdateCheck(False)
+    End Sub
+
 End Class

@@ -42,6 +42,17 @@ Partial Public Class MainForm4 : Inherits System.Windows.Forms.Form
         ApplyLocalizedText()
     End Sub
 
+    Private Sub ApplyLocalizedText()
+        Me.Text = AppSettings.FormatText("cap_resource", Me.Text, "", "", "")
+        SaveButton.Text = AppSettings.FormatText("cmd_save", SaveButton.Text, "", "", "")
+        DeleteButton.Text = AppSettings.FormatText("cmd_delete", DeleteButton.Text, "", "", "")
+        GeneralTab.Text = AppSettings.FormatText("cap_details", GeneralTab.Text, "", "", "")
+        ScheduleTab.Text = AppSettings.FormatText("cap_groups", ScheduleTab.Text, "", "", "")
+        MembersTab.Text = AppSettings.FormatText("cap_skills", MembersTab.Text, "", "", "")
+        ReportsTab.Text = AppSettings.FormatText("cap_documents", ReportsTab.Text, "", "", "")
+        NotesTab.Text = AppSettings.FormatText("cap_hours", NotesTab.Text, "", "", "")
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         ' Components are released only on an explicit Dispose; on the finalizer path, with

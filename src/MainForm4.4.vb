@@ -241,6 +241,97 @@ Partial Public Class MainForm4
 
 
     ''' <summary>
+    ''' Show one record: 0 starts a new record, any other id loads that record.
+    ''' </summary>
+    Public Sub ShowRecord(ByVal recordId As Integer)
+        If recordId <= 0 Then
+            Me.CreateGroup(True)
+            Exit Sub
+        End If
+        Me.ClearFields()
+        IdTextBox.Text = recordId.ToString
+        _isLoading = True
+        Try
+            Dim rows() As DataRow = modSQL.SQL_Read_DataSet(StringDecoder.DecodeString("", 63132) & CStr(recordId), Nothing, False, False, False, False).Tables(0).Select()
+            If rows.GetUpperBound(0) >= 0 Then
+                _currentRow = rows(0)
+                NameTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61316)))
+                EmailTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 58156)))
+                NameTextBox.ForeColor = ColorTranslator.FromWin32(CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59709))))))
+                NameTextBox.BackColor = ColorTranslator.FromWin32(CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 62441))))))
+                ForeColorSwatch.BackColor = NameTextBox.ForeColor
+                BackColorSwatch.BackColor = NameTextBox.BackColor
+                ColorSwatch.BackColor = ColorTranslator.FromWin32(CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59174))))))
+                AccentColorSwatch.BackColor = ColorTranslator.FromWin32(CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59127))))))
+                _currentName = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61444)))
+                AmountTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 63539)))
+                LanguageComboBox.SelectedIndex = CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60974)))))
+                ProfileCombo.SelectedIndex = CInt(Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59036)))))
+                SearchTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 63501)))
+                ModeComboBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 62472)))
+                DoubleAllowCheckBox.Checked = (Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61774)))) <> 0)
+                AutoOpenCheckBox.Checked = (Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59697)))) <> 0)
+                ResizeCheckBox.Checked = (Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 58078)))) <> 0)
+                SecondComboBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 62508)))
+                FirstComboBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 58488)))
+                FilterComboBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59205)))
+                ComboBox4.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 62828)))
+                ComboBox5.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 58466)))
+                ComboBox6.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 59435)))
+                ComboBox7.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61322)))
+                ComboBox8.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 57739)))
+                ComboBox9.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 57814)))
+                NameTextBox2.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60542)))
+                ScheduleListCombo.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60611)))
+                _errorText = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 58192)))
+                InputTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60276)))
+                _categoryList = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60150)))
+                EnableCheckBox.Checked = (Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60790)))) <> 0)
+                SecondOptionCheckBox.Checked = (Val(Convert.ToString(_currentRow(StringDecoder.DecodeString("", 60122)))) <> 0)
+                ApplyCheckBox.Checked = (Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61344))) = StringDecoder.DecodeString("", 61084))
+                ActiveCheckBox.Checked = (Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61344))) = StringDecoder.DecodeString("", 60246))
+                _imageLocation = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 61606)))
+                If Len(_imageLocation) > 0 Then ImagePreview.ImageLocation = _imageLocation
+                FileListTextBox.Text = Convert.ToString(_currentRow(StringDecoder.DecodeString("", 63266)))
+            End If
+        Catch ex As Exception
+            MsgBox(StringDecoder.DecodeString("", 62925) & Err.Description)
+        End Try
+        _isLoading = False
+        _hasChanges = False
+        Me.LoadGroups()
+        Me.UpdateControlStates()
+        SaveButton.Enabled = False
+    End Sub
+
+    Private Sub ClearFields()
+        _currentRow = Nothing
+        _currentName = ""
+        _categoryList = ""
+        _imageLocation = ""
+        _errorText = ""
+        _cachedTable = Nothing
+        _cachedDataSet = Nothing
+        _groupChanged = False
+        _groupSelected = False
+        IdTextBox.Text = ""
+        NameTextBox.Text = ""
+        NameTextBox.ForeColor = SystemColors.WindowText
+        NameTextBox.BackColor = SystemColors.Window
+        ForeColorSwatch.BackColor = NameTextBox.ForeColor
+        BackColorSwatch.BackColor = NameTextBox.BackColor
+        ColorSwatch.BackColor = SystemColors.Window
+        AccentColorSwatch.BackColor = SystemColors.Window
+        For Each box As Control In New Control() {EmailTextBox, AmountTextBox, SearchTextBox, ModeComboBox, InputTextBox, NameTextBox2, FileListTextBox, ScheduleListCombo, FirstComboBox, SecondComboBox, FilterComboBox, ComboBox4, ComboBox5, ComboBox6, ComboBox7, ComboBox8, ComboBox9}
+            box.Text = ""
+        Next
+        For Each check As CheckBox In New CheckBox() {EnableCheckBox, SecondOptionCheckBox, ApplyCheckBox, ActiveCheckBox, DoubleAllowCheckBox, AutoOpenCheckBox, ResizeCheckBox}
+            check.Checked = False
+        Next
+        ImagePreview.Image = Nothing
+    End Sub
+
+    ''' <summary>
     ''' Add a new record. Display a message window if other changes have not been saved. 
     ''' </summary>
     Public Sub CreateGroup(Optional ByVal skipPrompt As Boolean = False)

@@ -154,7 +154,7 @@ Partial Public Class MainForm4
                 ElseIf Convert.ToInt32(DocsGrid.CurrentRow.Cells(0).Value) > 0 Then
                     Try
                         Dim editor As New EntryEditorForm()
-                        editor.Mode = -2
+                        editor.ParentId = -2
                         editor.EntryId = CInt(DocsGrid.CurrentRow.Cells(0).Value)
                         editor.FileNumber = CInt(IdTextBox.Text)
                         editor.ShowDialog()

@@ -14,6 +14,22 @@ Partial Public Class MainForm4
 
 #Region " Sub Routines and Functions "
 
+    Private Sub FillComboBox(ByVal target As System.Windows.Forms.ComboBox, ByVal columnName As String)
+        Try
+            Cursor = Cursors.WaitCursor
+            target.Items.Clear()
+            Dim query As String = "SELECT " & columnName & " FROM resources WHERE " & columnName & " <> '' GROUP BY " & columnName & " ORDER BY " & columnName & " ASC"
+            Dim data As DataSet = Nothing
+            For Each row As DataRow In JallaTo.modSQL.SQL_Read_DataSet(query, data, False, False, False, False).Tables(0).Select
+                target.Items.Add(row(columnName))
+            Next
+        Catch ex As System.Exception
+            target.Items.Add(StringDecoder.DecodeString("", 61388))
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
     Private Sub OnTertiaryFilterChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.DropDown
         Call FillComboBox(ComboBox7, StringDecoder.DecodeString("", 61322))
     End Sub

@@ -264,7 +264,7 @@ Partial Public Class MainForm4
     Private Sub OnEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenuItem.Click
         Dim editor As New EntryEditorForm()
         With editor
-            .Mode = -2
+            .ParentId = -2
             .EntryId = -7
             .FileNumber = CInt(IdTextBox.Text)
         End With
@@ -272,6 +272,16 @@ Partial Public Class MainForm4
         If editor.IsSaved Then _cachedDataSet = Nothing
         editor.Dispose()
         LoadGridData()
+    End Sub
+
+    ' Add a working-hours slot to this resource
+    Private Sub ShowPagesDialog()
+        Dim slotDialog As New ScheduleDialog
+        slotDialog.Interval = CInt(IdTextBox.Text)
+        slotDialog.ShowDialog()
+        slotDialog.Dispose()
+        _cachedTable = Nothing
+        RefreshGrid()
     End Sub
 
     Private Sub OnCollapseCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ActiveCheckBox.CheckedChanged

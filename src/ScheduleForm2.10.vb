@@ -72,7 +72,7 @@ Partial Public Class ScheduleForm2
             '*****************************************************************************************
             If AppSettings.SettingValue("") = "" Then
                 FilterTextBox.Text = CStr(DateDiff(DateInterval.Minute, appointment_start_datetime, appointment_end_datetime, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
-                Update_Estimated_Total_Duration_for_Billing()
+                UpdateDurationDisplay()
             End If
 
             TryApplyDates = True

@@ -182,7 +182,7 @@ Partial Public Class ScheduleForm2
                     If ConfirmOverlap() = False Then Exit Sub
                 End If
 
-                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084) Then NormalizeSelection(_sourceText)
+                If AppSettings.SettingValue(StringDecoder.DecodeString("", 59323)) = StringDecoder.DecodeString("", 61084) Then AddMissingGroups(_sourceText)
             End If
 
             Dim strVerifyCat As String = ""
@@ -204,7 +204,7 @@ Partial Public Class ScheduleForm2
                         Try
                             MainTabs.SelectedIndex = 1
                             GroupTree.CollapseAll()
-                            Select_Day(Nothing, i, False)
+                            FillTreeView(Nothing, i, False)
                         Catch myException As Exception
                             MsgBox(StringDecoder.DecodeString("", 63574) & Err.Description)
                         End Try
@@ -352,7 +352,7 @@ Partial Public Class ScheduleForm2
 
                 BusyMsg = ""
                 LostMsg = ""
-                VerifyDoubleBooking(_sourceText, LostMsg, BusyMsg, True, 0)
+                CollectConflicts(LostMsg, BusyMsg, _sourceText)
                 If Len(LostMsg) > 0 Then
                     MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 57508), StringDecoder.DecodeString("", 59226), "", "", "") & LostMsg, StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
@@ -560,25 +560,25 @@ Partial Public Class ScheduleForm2
                     If UseAnyway = True Then
                         If AppSettings.SettingValue(StringDecoder.DecodeString("", 59708)) = StringDecoder.DecodeString("", 61084) Then
                             If AppSettings.SettingValue(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
-                                If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59416), StringDecoder.DecodeString("", 60677), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then UpdateLinkedEntries(False, "")
+                                If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59416), StringDecoder.DecodeString("", 60677), "", "", ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then AssignToGroups(False, "")
                             Else
-                                UpdateLinkedEntries(False, "")
+                                AssignToGroups(False, "")
                             End If
                         End If
                     Else
                         If AppSettings.SettingValue(StringDecoder.DecodeString("", 61551)) = StringDecoder.DecodeString("", 61084) Then
                             If InStr(DescriptionTextBox2.Text, StringDecoder.DecodeString("", 63446) & IdTextBox.Text & StringDecoder.DecodeString("", 59505)) > 0 Then
                                 If AppSettings.SettingValue(StringDecoder.DecodeString("", 61316)) = StringDecoder.DecodeString("", 61084) Then
-                                    If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59104), StringDecoder.DecodeString("", 59911), IdTextBox.Text, TypeComboBox.Text, ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then UpdateLinkedEntries(False, ApptNoteOLD)
+                                    If MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", 59104), StringDecoder.DecodeString("", 59911), IdTextBox.Text, TypeComboBox.Text, ""), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then AssignToGroups(False, ApptNoteOLD)
                                 Else
-                                    UpdateLinkedEntries(False, ApptNoteOLD)
+                                    AssignToGroups(False, ApptNoteOLD)
                                 End If
                             End If
                         End If
                     End If
                 End If
 
-                RefreshView()
+                Reporting.MainForm.AppContext.RefreshView()
             Catch myException As Exception
                 MsgBox(StringDecoder.DecodeString("", 59949) & Err.Description)
             End Try

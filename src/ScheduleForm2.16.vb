@@ -25,7 +25,7 @@ Partial Public Class ScheduleForm2
 
     Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodeTextBox.LostFocus
         If MainTabs.SelectedIndex = 5 Then
-            TimedSave()
+            ShowHistoryTree()
         End If
     End Sub
 

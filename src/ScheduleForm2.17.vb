@@ -3,7 +3,7 @@ Partial Public Class ScheduleForm2
 
     Friend WithEvents RefreshMenuItem As System.Windows.Forms.ToolStripMenuItem
 
-    Private Sub LoadGroups(ByVal a As Boolean)
+    Private Sub LoadGroups(Optional ByVal a As Boolean = False)
         If _selectedGroupId > 0 Then Exit Sub
         Dim lm As Cursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
@@ -47,10 +47,10 @@ Partial Public Class ScheduleForm2
     Private Sub CollapseTree(Optional ByVal a As Boolean = False)
         If a Then
             GroupTree.CollapseAll()
-            If _selectedGroupId > 0 Then LoadGroupNode(Nothing, _selectedGroupId, False)
+            If _selectedGroupId > 0 Then FillTreeView(Nothing, _selectedGroupId, False)
         Else
             For Each ln As TreeNode In GroupTree.Nodes
-                If ln.IsExpanded Then LoadGroupNode(ln, 0, False)
+                If ln.IsExpanded Then FillTreeView(ln, 0, False)
             Next
         End If
     End Sub
@@ -96,7 +96,7 @@ Partial Public Class ScheduleForm2
         _isDirty2 = True
         If Me.Visible Then
             If AppSettings.SettingValue("") = "0" Then
-                RunSearch()
+                CollapseTree(False)
             End If
         End If
     End Sub

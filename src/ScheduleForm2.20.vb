@@ -61,7 +61,7 @@ Partial Public Class ScheduleForm2
 
                 AppSettings.DefaultLanguage = ""
 
-                Me.RefreshCache()
+                Reporting.MainForm.AppContext.RefreshView()
             End If
         Catch ex As Exception
             MsgBox("Error looking up filters: " & Err.Description)
@@ -113,7 +113,7 @@ Partial Public Class ScheduleForm2
 
             AppSettings.DefaultLanguage = ""
 
-            Me.RefreshCache() 'refresh cache
+            Reporting.MainForm.AppContext.RefreshView() 'refresh cache
             If IsNumeric(ValueBox.Text) = True Then
                 If CInt(ValueBox.Text) <> 0 Then
                     RebuildTree()

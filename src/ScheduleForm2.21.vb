@@ -276,7 +276,7 @@ Partial Public Class ScheduleForm2
 
         If Me.MainTabs.SelectedIndex = 2 Then
 
-            Me.ReloadResults()
+            Me.toolsMenu()
 
             Exit Sub
 
@@ -292,7 +292,7 @@ Partial Public Class ScheduleForm2
 
         If Me.MainTabs.SelectedIndex = 5 Then
 
-            Me.ResetTreeState()
+            Me.ShowHistoryTree()
             RebuildTree()
 
         End If

@@ -16,7 +16,7 @@ Partial Public Class ScheduleForm2
             '*** Validate the Data for the form
             '*************************************
             Dim strTitel As String = "", strError As String = ""
-            FormDataValidate(StringDecoder.DecodeString("", &HEF5D), strTitel, strError, True, -1)
+            ValidateSelection(strTitel, strError)
             If Len(strTitel) > 0 Then
                 MessageBox.Show(StringDecoder.DecodeString("", &HF514) & strTitel, StringDecoder.DecodeString("", &HE2E5), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -153,10 +153,10 @@ Partial Public Class ScheduleForm2
                         If AppSettings.SettingValue(StringDecoder.DecodeString("", &HEF84)) = StringDecoder.DecodeString("", &HEE9C) Then
                             dlgResult = MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("", &HF52C), StringDecoder.DecodeString("", &HF553), "", "", ""), StringDecoder.DecodeString("", &HE2E5), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                             If dlgResult = Windows.Forms.DialogResult.Yes Then
-                                OFRMCHANGEHISTORY(True, _sourceText)
+                                AssignToGroups(True, _sourceText)
                             End If
                         Else
-                            OFRMCHANGEHISTORY(True, _sourceText)
+                            AssignToGroups(True, _sourceText)
                         End If
                     End If
                 End If

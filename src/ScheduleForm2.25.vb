@@ -259,7 +259,7 @@ Partial Public Class ScheduleForm2
                 End If
 
                 If success Then
-                    Call ReloadAssignments(False)
+                    Call CollapseTree(False)
                 End If
             End If
         Catch ex As Exception

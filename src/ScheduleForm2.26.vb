@@ -424,7 +424,7 @@ Partial Public Class ScheduleForm2
                                         For Each rcont In GroupTree.Nodes
                                             If rcont.IsExpanded Then
                                                 GroupTree.CollapseAll()
-                                                TreeExpand(rcont, 0, False)
+                                                FillTreeView(rcont, 0, False)
                                                 Exit For
                                             End If
                                         Next

@@ -122,7 +122,7 @@ Partial Public Class ScheduleForm2
 
         For Each node As TreeNode In Me.GroupTree.Nodes
             If node.IsExpanded Then
-                LoadChildNodes(node, 0, False)
+                FillTreeView(node, 0, False)
             End If
         Next
         Me._allowCollapse = False

@@ -36,7 +36,7 @@ Partial Public Class ScheduleForm2
             Exit Sub
         End If
         Dim xForm As New EntryEditorForm
-        xForm.Mode = -1
+        xForm.ParentId = -1
         xForm.EntryId = CInt(DetailGrid.CurrentRow.Cells(0).Value)
         xForm.FileNumber = CInt(IdTextBox.Text)
         xForm.ChooseSource()
@@ -51,7 +51,7 @@ Partial Public Class ScheduleForm2
 
     Private Sub OnEditClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshMenuItem2.Click
         Dim xForm As New EntryEditorForm
-        xForm.Mode = -1
+        xForm.ParentId = -1
         xForm.EntryId = -5
         xForm.FileNumber = CInt(IdTextBox.Text)
         xForm.ChooseSource()
@@ -96,7 +96,7 @@ Partial Public Class ScheduleForm2
                     End While
                 End If
             End If
-            LoadChildNodes(e.Node, 0, True)
+            FillTreeView(e.Node, 0, True)
         End If
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class ScheduleForm2
 
             'Selected - mark it
             If _currentKey.Contains("," & Convert.ToString(Row("")) & ",") Then
-                CheckNodeRecursive(treeNode, 0, False)
+                FillTreeView(treeNode, 0, False)
             End If
         Next Row
     End Sub

@@ -222,7 +222,7 @@ Partial Public Class ScheduleForm2
 
     Private Sub EditOptionsAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditMenuItem.Click
         Dim ColorBox As New EntryEditorForm
-        ColorBox.Mode = -1
+        ColorBox.ParentId = -1
         ColorBox.EntryId = -7
         ColorBox.FileNumber = CInt(IdTextBox.Text)
         ColorBox.ShowDialog()
@@ -231,7 +231,7 @@ Partial Public Class ScheduleForm2
             _cachedData = Nothing
         End If
         ColorBox.Dispose()
-        Me.RefreshResults()
+        Me.RefreshGrid()
     End Sub
 
     Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton2.Click

@@ -165,7 +165,7 @@ Partial Public Class ScheduleForm2
         ln.Dispose()
         If lo > 0 Then
             CodeTextBox.Text = CStr(lo)
-            Call ApplyCode()
+            Call ShowHistoryTree()
         End If
     End Sub
     Private Sub SetOption(ByVal a As Integer)
@@ -206,6 +206,6 @@ Partial Public Class ScheduleForm2
             If Not MessageBox.Show(AppSettings.FormatText(StringDecoder.DecodeString("" & Chr(34) & "", 57495), StringDecoder.DecodeString("" & Chr(34) & "", 60598), "", "", ""), StringDecoder.DecodeString("" & Chr(34) & "", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then Exit Sub
         End If
         CodeTextBox.Text = StringDecoder.DecodeString("" & Chr(34) & "", 60944)
-        Call ApplyCode()
+        Call ShowHistoryTree()
     End Sub
 End Class

@@ -157,7 +157,7 @@ Partial Public Class ScheduleForm2
             editor.Dispose()
 
             AppSettings.DefaultLanguage = ""
-            Me.ReloadData()
+            Reporting.MainForm.AppContext.RefreshView()
 
             If IsNumeric(ValueBox.Text) AndAlso CInt(ValueBox.Text) <> 0 Then
                 RebuildTree()

@@ -3,6 +3,7 @@ Partial Class ScheduleForm2
 
     Friend WithEvents ContextViewItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ContextCloseItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RulesItem As System.Windows.Forms.ToolStripMenuItem
 
     'NOTE: The following procedure is required by the Windows Form Designer
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -237,6 +238,7 @@ Partial Class ScheduleForm2
         Me.SeparatorOne = New System.Windows.Forms.ToolStripSeparator
         Me.ImportItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ExportItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.RulesItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SeparatorTwo = New System.Windows.Forms.ToolStripSeparator
         Me.DeleteItem = New System.Windows.Forms.ToolStripMenuItem
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me._componentContainer)
@@ -1794,8 +1796,8 @@ Partial Class ScheduleForm2
         '
         'GridContextMenu
         '
-        Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExpandItem, Me.CollapseItem, Me.MoveItem, Me.SeparatorOne, Me.ImportItem, Me.ExportItem, Me.SeparatorTwo, Me.DeleteItem})
-        Me.GridContextMenu.Size = New System.Drawing.Size(201, 180)
+        Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExpandItem, Me.CollapseItem, Me.MoveItem, Me.SeparatorOne, Me.ImportItem, Me.ExportItem, Me.RulesItem, Me.SeparatorTwo, Me.DeleteItem})
+        Me.GridContextMenu.Size = New System.Drawing.Size(201, 202)
         Me.GridContextMenu.Name = "GridContextMenu"
         '
         'ExpandItem
@@ -1826,6 +1828,11 @@ Partial Class ScheduleForm2
         '
         Me.ExportItem.Size = New System.Drawing.Size(200, 22)
         Me.ExportItem.Name = "ExportItem"
+        '
+        'RulesItem
+        '
+        Me.RulesItem.Size = New System.Drawing.Size(200, 22)
+        Me.RulesItem.Name = "RulesItem"
         '
         'SeparatorTwo
         '

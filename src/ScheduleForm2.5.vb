@@ -249,7 +249,7 @@ Partial Class ScheduleForm2
             If ablnIsRecurring Then
                 If AppSettings.SettingValue(StringDecoder.DecodeString("", 61885)) = StringDecoder.DecodeString("", 61084) Then
                     FilterTextBox.Text = CStr(_lastModifiedTicks)
-                    ApptDuration()
+                    UpdateDurationDisplay()
                 End If
 
                 Try
@@ -285,7 +285,7 @@ Partial Class ScheduleForm2
                         dblDuration = dblDuration * 60 * 24
                     End If
                     FilterTextBox.Text = CStr(dblDuration + alngDuration)
-                    ApptDuration()
+                    UpdateDurationDisplay()
                 End If
             End If
 

@@ -63,10 +63,10 @@ Partial Public Class ScheduleForm2
         End If
         If AppSettings.SettingValue("AppointmentGroup") = "TRUE" Then
             TitleLabel3.Text = AppSettings.FormatText("Appointment_And_Attendee_Detail", "Attendee_Detail", "", "", "") & ":"
-            LoadAttendees()
+            toolsMenu()
         Else
             TitleLabel3.Text = AppSettings.FormatText("Attendee_Detail", "Attendees", "", "", "") & ":"
-            LoadAttendees()
+            toolsMenu()
         End If
         StartTimePicker.CustomFormat = AppSettings.DataFolder
         EndTimePicker.CustomFormat = AppSettings.DataFolder

@@ -147,7 +147,7 @@ Partial Public Class ScheduleForm2
             End If
 
         ElseIf MainTabs.SelectedIndex = 2 Then
-            LoadOverview()
+            toolsMenu()
 
         ElseIf MainTabs.SelectedIndex = 3 Then
             RefreshHours(True)
@@ -172,7 +172,7 @@ Partial Public Class ScheduleForm2
             End If
 
         ElseIf MainTabs.SelectedIndex = 5 Then
-            LoadDetails()
+            ShowHistoryTree()
             RebuildTree()
 
         ElseIf MainTabs.SelectedIndex = 6 Then

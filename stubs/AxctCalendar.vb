@@ -35,6 +35,7 @@ Namespace AxCTCALENDARLib
 
     Public Class AxctCalendar
         Inherits Control
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Event DateChange(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateChangeEvent)
         Public Event DateClick(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateClickEvent)
@@ -74,6 +75,13 @@ Namespace AxCTCALENDARLib
         Public Property PrintWeekendColor As Object = Color.LightYellow
         Public Property PrintDateStart As Integer
         Public Property PrintDateEnd As Integer
+
+        ' the designers bracket their settings with these, as for an ActiveX host
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.Selectable, True)

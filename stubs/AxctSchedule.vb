@@ -7,6 +7,7 @@ Namespace AxCTSCHEDULELib
 
     Public Class AxctSchedule
         Inherits ctScheduleBase
+        Implements System.ComponentModel.ISupportInitialize
 
         Public Event BarAdded(ByVal sender As Object, ByVal e As _DctScheduleEvents_BarAddedEvent)
         Public Event BarDblClick(ByVal sender As Object, ByVal e As _DctScheduleEvents_BarDblClickEvent)
@@ -39,7 +40,7 @@ Namespace AxCTSCHEDULELib
         Private _viewDate As Integer = CInt(Date.Today.ToOADate())
         Private _dayStartMinute As Integer = 0
         Private _dayEndMinute As Integer = 1440
-        Private _pxPerHour As Double = 4
+        Private _pxPerMinute As Double = 0.1
         Private _timeType As CTSCHEDULELib.enumTimeType = CTSCHEDULELib.enumTimeType.TimeTypeWeekly
         Private _listWidth As Integer = 150
         Private _redraw As Boolean = True
@@ -120,7 +121,9 @@ Namespace AxCTSCHEDULELib
                 Return _dateStart
             End Get
             Set(ByVal value As Integer)
-                _dateStart = value : Changed()
+                _dateStart = value
+                If _viewDate < value Then _viewDate = value
+                Changed()
             End Set
         End Property
 
@@ -151,16 +154,20 @@ Namespace AxCTSCHEDULELib
             End Set
         End Property
 
-        ' pixels per hour; the minutes view counts it in 24ths
+        ' the width of a day in pixels; in the minutes view the width of an hour
         Public Property TimeDistance As Double
             Get
-                If _timeType = CTSCHEDULELib.enumTimeType.TimeTypeMinutes Then Return _pxPerHour / 24
-                Return _pxPerHour
+                If _timeType = CTSCHEDULELib.enumTimeType.TimeTypeMinutes Then Return _pxPerMinute * 60
+                Return _pxPerMinute * VisibleMinutes()
             End Get
             Set(ByVal value As Double)
                 If value <= 0 Then Exit Property
-                If _timeType = CTSCHEDULELib.enumTimeType.TimeTypeMinutes Then value *= 24
-                _pxPerHour = value : Changed()
+                If _timeType = CTSCHEDULELib.enumTimeType.TimeTypeMinutes Then
+                    _pxPerMinute = value / 60
+                Else
+                    _pxPerMinute = value / VisibleMinutes()
+                End If
+                Changed()
             End Set
         End Property
 
@@ -394,7 +401,7 @@ Namespace AxCTSCHEDULELib
             _viewDate = lDateStart
             Dim days As Integer = Math.Max(1, lDateEnd - lDateStart + If(lDateEnd = lDateStart, 1, 0))
             Dim w As Integer = Math.Max(50, Width - AreaLeft())
-            _pxPerHour = w / (days * (_dayEndMinute - _dayStartMinute) / 60.0)
+            _pxPerMinute = w / (days * CDbl(VisibleMinutes()))
             If nIndex > 0 Then TopRow = nIndex - 1
             Changed()
         End Sub
@@ -458,7 +465,7 @@ Namespace AxCTSCHEDULELib
         End Function
 
         Private Function PxPerMinute() As Double
-            Return Math.Max(0.0001, _pxPerHour / 60.0)
+            Return Math.Max(0.0001, _pxPerMinute)
         End Function
 
         ' x of a moment given as day number and minute
@@ -541,6 +548,13 @@ Namespace AxCTSCHEDULELib
         Private _dragMoved As Boolean
         Private _overIndex As Integer
         Private _overBar As Integer
+
+        ' the designers bracket their settings with these, as for an ActiveX host
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.Selectable, True)
@@ -923,16 +937,24 @@ Namespace AxCTSCHEDULELib
             End If
         End Sub
 
-        ' writes what the control shows to a JPG file (-1, -1: the control's own size)
+        ' writes the schedule to a JPG file: all rows and the days DateStart to DateEnd at the current
+        ' scale (a width or height of -1), or the given size
         Public Sub CreateJPG(ByVal sFile As String, ByVal nWidth As Integer, ByVal nHeight As Integer)
-            Dim w As Integer = If(nWidth > 0, nWidth, Math.Max(1, Width))
-            Dim h As Integer = If(nHeight > 0, nHeight, Math.Max(1, Height))
-            Using bmp As New Bitmap(w, h)
-                Using g As Graphics = Graphics.FromImage(bmp)
-                    DrawSchedule(g, w, h)
+            Dim oldView As Integer = _viewDate, oldTop As Integer = _topRow
+            _viewDate = _dateStart : _topRow = 0
+            Try
+                Dim w As Integer = nWidth, h As Integer = nHeight
+                If w <= 0 Then w = CInt(Math.Min(16000, Math.Ceiling(AreaLeft() + (_dateEnd - _dateStart + 1) * VisibleMinutes() * PxPerMinute()) + 1))
+                If h <= 0 Then h = Math.Min(16000, TitleHeight + _rows.Count * RowHeight() + 1)
+                Using bmp As New Bitmap(Math.Max(1, w), Math.Max(1, h))
+                    Using g As Graphics = Graphics.FromImage(bmp)
+                        DrawSchedule(g, bmp.Width, bmp.Height)
+                    End Using
+                    bmp.Save(sFile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 End Using
-                bmp.Save(sFile, System.Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            Finally
+                _viewDate = oldView : _topRow = oldTop
+            End Try
         End Sub
 
     End Class
