@@ -16,9 +16,9 @@ Partial Public Class MainForm
 
 
     Public Sub UpdateMenuState()
-        If MainTabs.Controls.Count < 1 Or AppSettings.SelectedIds = False Then
+        If MainTabs.Controls.Count < 1 Or AppSettings.IsDatabaseOpen() = False Then
 
-            If AppSettings.SelectedIds = False Then
+            If AppSettings.IsDatabaseOpen() = False Then
                 Me.Text = StringDecoder.DecodeString("", 59155)
             Else
                 Me.Text = StringDecoder.DecodeString("", 58819)
@@ -107,7 +107,7 @@ Partial Public Class MainForm
         EditButton.Enabled = False
 
 
-        If AppSettings.CommandTimeout = 9 Or MainTabs.Controls.Count < 1 Or AppSettings.SelectedIds = False Then
+        If AppSettings.CommandTimeout = 9 Or MainTabs.Controls.Count < 1 Or AppSettings.IsDatabaseOpen() = False Then
             ModeMenuItem.Enabled = False
             ExtraToolButton.Enabled = False
             DetailsButton.Enabled = False
@@ -131,7 +131,7 @@ Partial Public Class MainForm
             ModeScanMenuItem.Checked = False
             ExitMenuItem2.Checked = False
 
-            If AppSettings.SelectedIds = True Then ExtraToolButton.Enabled = True
+            If AppSettings.IsDatabaseOpen() = True Then ExtraToolButton.Enabled = True
             DetailsButton.Enabled = True
             EditButton.Enabled = True
 
@@ -145,7 +145,7 @@ Partial Public Class MainForm
             ModeScanMenuItem.Checked = False
             ExitMenuItem2.Checked = True
 
-            If AppSettings.SelectedIds = True Then ExtraToolButton.Enabled = True
+            If AppSettings.IsDatabaseOpen() = True Then ExtraToolButton.Enabled = True
             DetailsButton.Enabled = True
             EditButton.Enabled = True
             ReportMenuItem.Enabled = False

@@ -211,19 +211,19 @@ Partial Public Class MainForm
             q4 = Nothing
 
             _isStartupDone = True
-            _calendarView.MdiParent = Me
+            _calendarView.TopLevel = False
             _calendarView.Dock = DockStyle.Fill
-            _eventListView.MdiParent = Me
+            _eventListView.TopLevel = False
             _eventListView.Dock = DockStyle.Fill
-            _modeSettings.MdiParent = Me
+            _modeSettings.TopLevel = False
             _modeSettings.Dock = DockStyle.Fill
-            _calendarView2.MdiParent = Me
+            _calendarView2.TopLevel = False
             _calendarView2.Dock = DockStyle.Fill
-            _scheduleView.MdiParent = Me
+            _scheduleView.TopLevel = False
             _scheduleView.Dock = DockStyle.Fill
-            _filterState.MdiParent = Me
+            _filterState.TopLevel = False
             _filterState.Dock = DockStyle.Fill
-            _scheduleController.MdiParent = Me
+            _scheduleController.TopLevel = False
             _scheduleController.Dock = DockStyle.Fill
             _isStartupDone = False
             MainSplitContainer.Panel1.Controls.Add(_scheduleView)

@@ -6,6 +6,9 @@ Partial Public Class MainForm4
     Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteButton.Click
         Me.Save(False)
     End Sub
+    Private Sub OnSaveButtonClicked(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
+        Me.SaveSchedule()
+    End Sub
     Private Sub RefreshGrid()
         Dim OldCursor As Cursor = System.Windows.Forms.Cursor.Current
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor

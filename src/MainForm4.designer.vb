@@ -245,6 +245,7 @@ Partial Class MainForm4
         '
         'SaveButton
         '
+        Me.SaveButton.Enabled = False
         Me.SaveButton.Location = New System.Drawing.Point(596, 478)
         Me.SaveButton.Name = "SaveButton"
         Me.SaveButton.Size = New System.Drawing.Size(75, 24)
@@ -813,7 +814,6 @@ Partial Class MainForm4
         Me.PerformLayout()
 
     End Sub
-
 
     Friend WithEvents ActionButton As System.Windows.Forms.Button
     Friend WithEvents FilterComboBox As System.Windows.Forms.ComboBox

@@ -193,7 +193,7 @@ Partial Public Class MainForm5
         Me._isBusy = False
     End Sub
 
-    Private Sub LoadViewMode(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub LoadViewMode(ByVal sender As Object, ByVal e As EventArgs)
         Me._viewMode = CInt(New IniFile(AppSettings.AppDataDirectory & StringDecoder.DecodeString("CubitSettings4.dll", 62059)).ReadString(StringDecoder.DecodeString("ObjectRoleType", 59796), StringDecoder.DecodeString("y~brqb~b-tm,{}c,{}{", 58260), StringDecoder.DecodeString("{}c,{}c=~d,{}c,{}c+~brqb~b.", 60944)))
     End Sub
 

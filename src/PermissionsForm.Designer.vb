@@ -966,6 +966,7 @@ Partial Class PermissionsForm
         '
         'IconList
         '
+        Me.IconList.Images.AddStrip(New System.Drawing.Bitmap(16 * 17, 16))
         Me.IconList.TransparentColor = System.Drawing.Color.Transparent
         Me.IconList.Images.SetKeyName(0, StringDecoder.DecodeString("", 58327))
         Me.IconList.Images.SetKeyName(1, StringDecoder.DecodeString("", 60969))

@@ -276,7 +276,7 @@ Partial Public Class ScheduleForm2
 
         If Me.MainTabs.SelectedIndex = 2 Then
 
-            Me.toolsMenu()
+            Me.RefreshGrid()
 
             Exit Sub
 

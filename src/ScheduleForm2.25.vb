@@ -268,11 +268,11 @@ Partial Public Class ScheduleForm2
 
     End Sub
 
-    Private Sub NotesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextEditItem.Click
+    Private Sub NotesItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
         Call ShowNotes()
     End Sub
 
-    Private Sub CopyItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
+    Private Sub CopyItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextEditItem.Click
         Call CopyToGroups()
     End Sub
 

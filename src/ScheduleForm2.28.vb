@@ -30,7 +30,7 @@ Partial Public Class ScheduleForm2
         End If
     End Sub
 
-    Private Sub OnNewItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnNewItemClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RulesItem.Click
         If _isLoading2 = True Then
             MessageBox.Show(StringDecoder.DecodeString("The 'Edit Grouping' switch is disabled in Read-Only Mode.", 59623), StringDecoder.DecodeString("Read-Only Mode", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub

@@ -29,19 +29,42 @@ Partial Public Class ScheduleForm2
     End Sub
 
     '****************************************************************************
-    '**** Attachment lists: the blank row opens the menu to add one
+    '**** Linked entries of the appointment (blank row: add one) and of its resources
     '****************************************************************************
     Private Sub RefreshGrid()
-        DetailGrid.Rows.Clear()
         DetailsGrid.Rows.Clear()
+        DetailGrid.Rows.Clear()
+        If Not IsNumeric(IdTextBox.Text) Then Exit Sub
+        If _cachedData Is Nothing Then
+            _cachedData = modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS WHERE EARecType = -1 AND EARecID = " & CStr(CInt(IdTextBox.Text)), Nothing, False, False, False, False)
+        End If
+        If _cachedData.Tables.Count > 0 Then
+            For Each row As DataRow In _cachedData.Tables(0).Rows
+                DetailsGrid.Rows.Add(row("EAID"), row("EAPath"))
+            Next
+        End If
         DetailsGrid.Rows.Add(0, "")
+        For Each resourceId As String In _sourceText.Split(","c)
+            If IsNumeric(resourceId) Then
+                Dim entries As DataSet = modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS WHERE EARecType = -2 AND EARecID = " & CStr(CInt(resourceId)), Nothing, False, False, False, False)
+                If entries.Tables.Count > 0 Then
+                    For Each row As DataRow In entries.Tables(0).Rows
+                        DetailGrid.Rows.Add(row("EAID"), row("EAPath"))
+                    Next
+                End If
+            End If
+        Next
     End Sub
 
     '****************************************************************************
-    '**** Show the appointment's notes
+    '**** Recurring copies of this appointment
     '****************************************************************************
     Private Sub ShowNotes()
-        MsgBox(DescriptionTextBox2.Text, MsgBoxStyle.Information, TypeComboBox.Text)
+        Dim series As New RecurrenceForm
+        series.SeriesId = CInt(IdTextBox.Text)
+        series.StartDate = Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
+        series.ShowDialog()
+        series.Dispose()
     End Sub
 
     '****************************************************************************

@@ -145,6 +145,7 @@ Partial Class ScheduleForm2
         Me.ContextDeleteItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MenuSeparator = New System.Windows.Forms.ToolStripSeparator
         Me.SaveMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.RefreshMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
         Me.AddMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.CollapseMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.PrefsMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -326,8 +327,8 @@ Partial Class ScheduleForm2
         '
         'PageTwoTab
         '
-        Me.PageTwoTab.Controls.Add(Me.OptionsGroup)
-        Me.PageTwoTab.Controls.Add(Me.ApplyFilters)
+        Me.PageTwoTab.Controls.Add(Me.DetailsGrid)
+        Me.PageTwoTab.Controls.Add(Me.DetailGrid)
         Me.PageTwoTab.Padding = New System.Windows.Forms.Padding(3)
         Me.PageTwoTab.UseVisualStyleBackColor = True
         Me.PageTwoTab.Name = "PageTwoTab"
@@ -341,8 +342,8 @@ Partial Class ScheduleForm2
         '
         'DetailsTab
         '
-        Me.DetailsTab.Controls.Add(Me.DetailsGrid)
-        Me.DetailsTab.Controls.Add(Me.DetailGrid)
+        Me.DetailsTab.Controls.Add(Me.OptionsGroup)
+        Me.DetailsTab.Controls.Add(Me.ApplyFilters)
         Me.DetailsTab.Padding = New System.Windows.Forms.Padding(3)
         Me.DetailsTab.UseVisualStyleBackColor = True
         Me.DetailsTab.Name = "DetailsTab"
@@ -1334,8 +1335,8 @@ Partial Class ScheduleForm2
         '
         'ButtonMenu
         '
-        Me.ButtonMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContextEditItem, Me.ContextViewItem, Me.PasteMenuItem, Me.RefreshMenuItem, Me.ContextDeleteItem, Me.MenuSeparator, Me.SaveMenuItem2, Me.AddMenuItem, Me.CollapseMenuItem, Me.PrefsMenuItem, Me.BottomSeparator, Me.ContextCloseItem})
-        Me.ButtonMenu.Size = New System.Drawing.Size(201, 268)
+        Me.ButtonMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContextEditItem, Me.ContextViewItem, Me.PasteMenuItem, Me.RefreshMenuItem, Me.ContextDeleteItem, Me.MenuSeparator, Me.SaveMenuItem2, Me.RefreshMenuItem3, Me.AddMenuItem, Me.CollapseMenuItem, Me.PrefsMenuItem, Me.BottomSeparator, Me.ContextCloseItem})
+        Me.ButtonMenu.Size = New System.Drawing.Size(201, 290)
         Me.ButtonMenu.Name = "ButtonMenu"
         '
         'ContextEditItem
@@ -1371,6 +1372,11 @@ Partial Class ScheduleForm2
         '
         Me.SaveMenuItem2.Size = New System.Drawing.Size(200, 22)
         Me.SaveMenuItem2.Name = "SaveMenuItem2"
+        '
+        'RefreshMenuItem3
+        '
+        Me.RefreshMenuItem3.Size = New System.Drawing.Size(200, 22)
+        Me.RefreshMenuItem3.Name = "RefreshMenuItem3"
         '
         'AddMenuItem
         '

@@ -147,7 +147,7 @@ Partial Public Class ScheduleForm2
             End If
 
         ElseIf MainTabs.SelectedIndex = 2 Then
-            toolsMenu()
+            RefreshGrid()
 
         ElseIf MainTabs.SelectedIndex = 3 Then
             RefreshHours(True)

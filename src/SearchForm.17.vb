@@ -92,7 +92,7 @@ Partial Public Class SearchForm
         Dim column1 As New DataGridViewTextBoxColumn
         With column1
             .HeaderText = AppSettings.FormatText(StringDecoder.DecodeString("", 61097), StringDecoder.DecodeString("", 58281), "", "", "")
-            .Width = 1
+            .Width = 5
         End With
         ResultsGrid2.Columns.Add(column1)
 
@@ -140,7 +140,7 @@ Partial Public Class SearchForm
         Dim column1 As New DataGridViewTextBoxColumn
         With column1
             .HeaderText = AppSettings.FormatText(StringDecoder.DecodeString("", 61097), StringDecoder.DecodeString("", 58281), "", "", "")
-            .Width = 1
+            .Width = 5
         End With
         ItemGrid.Columns.Add(column1)
 

@@ -388,11 +388,19 @@ Partial Public Class SearchForm
     Private Sub ShowTabMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         RefreshTimer.Enabled = False
         Select Case MainTabs.SelectedIndex
-            Case 0 : TrayContextMenu.Show(MousePosition)
-            Case 1 : ListContextMenu.Show(MousePosition)
+            Case 0
+                AppSettings.PageSize = Convert.ToInt32(ResultsGrid4.CurrentRow.Cells(0).Value)
+                TrayContextMenu.Show(MousePosition)
+            Case 1
+                _entryId = Convert.ToInt32(DetailsGrid.CurrentRow.Cells(0).Value)
+                ListContextMenu.Show(MousePosition)
             Case 3 : ContextMenuTwo.Show(MousePosition)
-            Case 4 : EditorContextMenu.Show(MousePosition)
-            Case 5 : ContextMenu.Show(MousePosition)
+            Case 4
+                _currentEntryId = Convert.ToInt32(ResultsGrid.CurrentRow.Cells(0).Value)
+                EditorContextMenu.Show(MousePosition)
+            Case 5
+                _currentId = Convert.ToInt32(ItemsGrid.CurrentRow.Cells(0).Value)
+                ContextMenu.Show(MousePosition)
         End Select
     End Sub
 

@@ -233,7 +233,7 @@ Public Class TransactionEditForm
             Else
                 SQL = "INSERT INTO tblFinances (EntryID, CtrlID, MaintStamp, Xydatum, "
                 SQL &= "Amount,Description,Type,Centre,Private,PaidByParty,Receipted) "
-                SQL = SQL & "VALUES (" & CStr(NewEntryID) & ", " & CStr(AppSettings.DisplayPage) & ", " & CStr(AppSettings.DisplayPage) & ", " & CStr(m_ParentId) & ", '" & _
+                SQL = SQL & "VALUES (" & CStr(NewEntryID) & ", " & CStr(m_ParentId) & ", " & CStr(AppSettings.DisplayPage) & ", '" & _
                       Me.DatePicker.Value.ToString("yyyy-MM-dd") & "','" & _
                       CStr(dblAmount) & "','" & _
                       AppSettings.AddSingleQuotes(DescriptionBox.Text) & "','" & _

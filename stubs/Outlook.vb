@@ -119,12 +119,6 @@ Namespace Microsoft.Office.Interop.Outlook
             _parent = parent
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
         ' by name or by 1-based position
         Default Public ReadOnly Property Item(ByVal Index As Object) As MAPIFolder
             Get
@@ -217,7 +211,6 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Private _folder As MAPIFolder
         Private _list As List(Of Object)
-        Private _pos As Integer
 
         Friend Sub New(ByVal folder As MAPIFolder, ByVal list As List(Of Object))
             _folder = folder
@@ -241,15 +234,8 @@ Namespace Microsoft.Office.Interop.Outlook
         End Function
 
         Public Function GetFirst() As Object
-            _pos = 1
             If _list.Count = 0 Then Return Nothing
             Return _list(0)
-        End Function
-
-        Public Function GetNext() As Object
-            _pos += 1
-            If _pos > _list.Count Then Return Nothing
-            Return _list(_pos - 1)
         End Function
 
         ' a filter of [Property] op 'value' conditions joined by AND; other text filters nothing
@@ -302,12 +288,6 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Private _list As New List(Of UserProperty)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
         Public Function Add(ByVal Name As String, ByVal Type As OlUserPropertyType, Optional ByVal AddToFolderFields As Object = Nothing, Optional ByVal DisplayFormat As Object = Nothing) As UserProperty
             For Each p As UserProperty In _list
                 If p.Name = Name Then Return p
@@ -333,7 +313,6 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Attachments
-        Implements IEnumerable
 
         Private _list As New List(Of Attachment)
 
@@ -361,19 +340,13 @@ Namespace Microsoft.Office.Interop.Outlook
             _list.Remove(a)
         End Sub
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.ToArray().GetEnumerator()
-        End Function
-
     End Class
 
     Public Class Recipient
-        Public Property Name As String = ""
         Public Property Address As String = ""
     End Class
 
     Public Class Recipients
-        Implements IEnumerable
 
         Friend _list As New List(Of Recipient)
 
@@ -388,10 +361,6 @@ Namespace Microsoft.Office.Interop.Outlook
                 Return _list(CInt(Index) - 1)
             End Get
         End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.ToArray().GetEnumerator()
-        End Function
 
     End Class
 

@@ -1,0 +1,2 @@
+' Windows Forms want a single-threaded apartment.
+<Assembly: Apartment(System.Threading.ApartmentState.STA)>
