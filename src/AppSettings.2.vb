@@ -139,13 +139,16 @@ Partial Friend Module AppSettings
 
     Public Function ParseIntegerList(ByVal strList As String, Optional ByVal keepBlanks As Boolean = False) As ArrayList
         Dim result As New ArrayList
-        For Each strItem As String In strList.Split(","c)
+        For Each strItem As String In strList.Split(New String() {"|", vbCrLf, vbLf, ","}, StringSplitOptions.None)
             If IsNumeric(strItem) Then
                 result.Add(CInt(strItem))
             ElseIf keepBlanks Then
                 result.Add("")
             End If
         Next
+        While result.Count < 30
+            result.Add("")
+        End While
         Return result
     End Function
 

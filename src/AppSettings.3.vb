@@ -84,6 +84,8 @@ Partial Module AppSettings
       Try
          Dim driveno As String
          driveno = System.Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.Personal))
+         System.IO.Directory.CreateDirectory(AppDataDirectory & "\JallaTo Reference files")
+         System.IO.Directory.CreateDirectory(AppDataDirectory & StringDecoder.DecodeString("!sv./vl]x", 60375))
 
          Dim RemoteAsm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
          Dim RemoteVer As System.Version = RemoteAsm.GetName.Version
@@ -111,6 +113,12 @@ Partial Module AppSettings
          End If
          If Not File.Exists(AppDataDirectory & "Options.cfg") Then
             File.WriteAllText(AppDataDirectory & "Options.cfg", "")
+         End If
+         If Not File.Exists(AppDataDirectory & "\JallaTo Reference files\MonitorNoMeetings.txt") Then
+            File.WriteAllText(AppDataDirectory & "\JallaTo Reference files\MonitorNoMeetings.txt", "")
+         End If
+         If Not File.Exists(AppDataDirectory & "\JallaTo Reference files\MonitorIt.Cfg") Then
+            File.WriteAllText(AppDataDirectory & "\JallaTo Reference files\MonitorIt.Cfg", "")
          End If
       Catch ex As Exception
          MsgBox("Error occured updating files :-" & Err.Description)

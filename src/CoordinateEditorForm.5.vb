@@ -11,7 +11,7 @@ Partial Public Class CoordinateEditorForm
         If xValue.Contains("-") Then
             xValue = xValue.Replace("-", "")
         Else
-            xValue = xValue.Replace("", "")
+            xValue = xValue.Replace("+", "")
         End If
         xValue = ParseCoordinate(xValue)
         xValue = xValue / 1000
@@ -25,7 +25,7 @@ Partial Public Class CoordinateEditorForm
         If yValue.Contains("-") Then
             yValue = "-" + yValue.Replace("-", "")
         Else
-            yValue = yValue.Replace("", "")
+            yValue = yValue.Replace("+", "")
         End If
         yValue = ParseCoordinate(yValue)
         yValue = yValue / 1000

@@ -88,9 +88,9 @@ Public Class EventListView
             End If
             DataGridEvents.Rows.Clear()
             Dim endDate As Date = DateAdd(DateInterval.Day, _days, _startDate)
-            Dim events As DataTable = JallaTo.modSQL.SQL_Read_DataSet("SELECT ID, dtmStartDate, dtmEndDate, Subject, Description FROM Schedule", Nothing, True, False, False, False).Tables(0)
-            For Each row As DataRow In events.Select("dtmStartDate >= #" & _startDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "# AND dtmStartDate < #" & endDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#", "dtmStartDate")
-                DataGridEvents.Rows.Add(row("ID"), row("dtmStartDate"), row("dtmEndDate"), AppSettings.CleanValue("" & Convert.ToString(row("Subject"))), AppSettings.CleanValue("" & Convert.ToString(row("Description"))))
+            Dim events As DataTable = JallaTo.modSQL.SQL_Read_DataSet("SELECT AppointmentID, BeginDate, EndDate, Subject, Text FROM appointments", Nothing, True, False, False, False).Tables(0)
+            For Each row As DataRow In events.Select("BeginDate >= #" & _startDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "# AND BeginDate < #" & endDate.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#", "BeginDate")
+                DataGridEvents.Rows.Add(row("AppointmentID"), row("BeginDate"), row("EndDate"), AppSettings.CleanValue("" & Convert.ToString(row("Subject"))), AppSettings.CleanValue("" & Convert.ToString(row("Text"))))
             Next
         Catch ex As Exception
             MsgBox("Error loading the appointment list: " & Err.Description)

@@ -105,4 +105,10 @@ Partial Public Class MainForm
         RunUpdateCheck(False)
     End Sub
 
+    Private Sub OnSettingsClick(ByVal sender As Object, ByVal e As EventArgs) Handles SettingsMenuItem.Click
+        Dim settings As New SettingsDialog
+        settings.ShowDialog()
+        settings.Dispose()
+    End Sub
+
 End Class

@@ -30,8 +30,8 @@ Partial Public Class MainForm
         End Try
         Dim iVal As Integer
         Try
-            iVal = StringDecoder.DecodeString("", 60944)
-            Dim f2 As Double = StringDecoder.DecodeString("", 58982)
+            iVal = Val(StringDecoder.DecodeString("", 60944))
+            Dim f2 As Double = Val(StringDecoder.DecodeString("", 58982))
         Catch ex As Exception
             If MsgBox("Your computer does not have the following registry entry:" & vbNewLine & vbNewLine & "Required Value:  HKEY_CURRENT_USER\Control Panel\International" & vbNewLine & vbNewLine & "This is required to run JallaTo!  Do you want to fix this automatically?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Try

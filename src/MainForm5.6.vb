@@ -162,7 +162,7 @@ Partial Public Class MainForm5
 
         _reportBrowser.DocumentText = html.ToString
 
-        Do Until _reportBrowser.ReadyState = WebBrowserReadyState.Complete
+        Do Until _reportBrowser.ReadyState = WebBrowserReadyState.Complete Or _reportBrowser.ReadyState = WebBrowserReadyState.Uninitialized
             Application.DoEvents()
         Loop
     End Sub

@@ -82,7 +82,7 @@ Partial Public Class RecurrenceForm
             If IsNumeric(HoursBox.Text) = False Then HoursBox.Text = "0"
             If CInt(HoursBox.Text) <= 0 Then HoursBox.Text = "1"
             Block = 0
-            Do While (Offset < 5000) And ((EndByCountOption.Checked = True) And (Block < NumberOfItems) Or (EndByCountOption.Checked = False) And (DateDiff(DateInterval.Day, DateAdd(DateInterval.Day, Offset + 1, ItemHour), EndDatePicker.Value) >= 0))
+            Do While (Offset < 5000) And ((EndByCountOption.Checked = True) And (Block < NumberOfItems) Or (EndByCountOption.Checked = False) And (DateDiff(DateInterval.Day, DateAdd(DateInterval.Hour, Offset + CInt(HoursBox.Text), ItemHour), EndDatePicker.Value) >= 0))
                 Block = Block + 1
                 Offset = Offset + CInt(HoursBox.Text)
                 ItemArray.Add(Convert.ToString(FormatDateTime(DateAdd(DateInterval.Hour, Offset, ItemHour), DateFormat.GeneralDate)))

@@ -117,19 +117,19 @@ Partial Public Class ScheduleForm2
         End Select
         Try
             If AlarmFromComboBox.SelectedIndex = 0 Then
-                alarmDate = DateAdd(intervalText, -intervalCount,
+                alarmDate = DateAdd([Enum].Parse(GetType(DateInterval), intervalText, True), -intervalCount,
                             Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
                                                FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 1 Then
-                alarmDate = DateAdd(intervalText, -intervalCount,
+                alarmDate = DateAdd([Enum].Parse(GetType(DateInterval), intervalText, True), -intervalCount,
                             Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
                                                FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 2 Then
-                alarmDate = DateAdd(intervalText, intervalCount,
+                alarmDate = DateAdd([Enum].Parse(GetType(DateInterval), intervalText, True), intervalCount,
                             Convert.ToDateTime(FormatDateTime(StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
                                                FormatDateTime(StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             ElseIf AlarmFromComboBox.SelectedIndex = 3 Then
-                alarmDate = DateAdd(intervalText, intervalCount,
+                alarmDate = DateAdd([Enum].Parse(GetType(DateInterval), intervalText, True), intervalCount,
                             Convert.ToDateTime(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) + " " +
                                                FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
             End If

@@ -121,8 +121,8 @@ Public Class SnoozeReminderForm
                         End If
                         Dim row As DataRow
                         For Each row In dr
-                            Me.RemindersGrid.Rows.Add(row.Item("ID"), AppSettings.CleanValue(CStr(row.Item("LastModified"))), row.Item("Event_Reminder"), row.Item("Event_Reminder_X_Period"), _
-                                                        row.Item("Event_Reminder_Action"), AppSettings.CleanValue(CStr(row.Item("dtmStartDate"))), AppSettings.NormalizeSegments(AppSettings.CleanValue(CStr(row.Item("dtmEndDate"))), False), row.Item("Subject"), _
+                            Me.RemindersGrid.Rows.Add(row.Item("ID"), AppSettings.CleanValue(CStr(row.Item("LastModified"))), row.Item("Event_Reminder"), AppSettings.CleanValue(CStr(row.Item("dtmStartDate"))), _
+                                                        row.Item("Event_Reminder_X_Period"), AppSettings.NormalizeSegments(AppSettings.CleanValue(CStr(row.Item("dtmEndDate"))), False), row.Item("Subject"), row.Item("Event_Reminder_Action"), _
                                                         row.Item("Description"), row.Item("Approved"), row.Item("Selected_Calandar_Color"), row.Item("Event_Reminder_Text"), row.Item("LCRecurEventID"), row.Item("Color"))
                         Next row
 

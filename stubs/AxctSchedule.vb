@@ -259,8 +259,8 @@ Namespace AxCTSCHEDULELib
         Public Sub set_ItemData(ByVal nIndex As Integer, ByVal value As Integer)
             ItemData(nIndex) = value
         End Sub
-        Public Function get_ItemBackColor(ByVal nIndex As Integer) As Object
-            Return ItemBackColor(nIndex)
+        Public Function get_ItemBackColor(ByVal nIndex As Integer) As Color
+            Return RowAt(nIndex).BackColor
         End Function
         Public Sub set_CellPicture(ByVal nIndex As Integer, ByVal nColumn As Integer, ByVal value As Integer)
             CellPicture(nIndex, nColumn) = value
@@ -811,7 +811,7 @@ Namespace AxCTSCHEDULELib
 
             ' ruler: one cell a day
             Dim dayW As Double = VisibleMinutes() * PxPerMinute()
-            Dim firstDay As Integer = _viewDate + CInt(Math.Floor(-0.0 / Math.Max(1.0, dayW)))
+            Dim firstDay As Integer = _viewDate
             Dim lastDay As Integer = _viewDate + CInt(Math.Ceiling((w - left) / Math.Max(0.5, dayW)))
             Dim weekendC As Color = ToColor(WeekendColor)
             Dim textEvery As Integer = Math.Max(1, CInt(Math.Ceiling(24 / Math.Max(1.0, dayW))))
@@ -919,11 +919,19 @@ Namespace AxCTSCHEDULELib
                 End Using
                 Exit Sub
             End If
-            Dim back As Color = If(b.BackColor.IsEmpty, Color.SteelBlue, b.BackColor)
-            If s IsNot Nothing AndAlso s.FillType > 0 AndAlso Not s.BackColor.IsEmpty Then back = s.BackColor
-            Using br As New SolidBrush(back)
-                g.FillRectangle(br, r)
-            End Using
+            ' the bar's own colour, else its style's (a gradient for fill types above 0), else a plain one
+            Dim back As Color = b.BackColor
+            If back.IsEmpty And s IsNot Nothing Then back = s.BackColor
+            If back.IsEmpty Then back = Color.SteelBlue
+            If b.BackColor.IsEmpty And s IsNot Nothing AndAlso s.FillType > 0 AndAlso Not s.GradColorTo.IsEmpty AndAlso r.Height > 0 Then
+                Using br As New System.Drawing.Drawing2D.LinearGradientBrush(r, back, s.GradColorTo, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
+                    g.FillRectangle(br, r)
+                End Using
+            Else
+                Using br As New SolidBrush(back)
+                    g.FillRectangle(br, r)
+                End Using
+            End If
             Dim border As Color = If(nIndex = _listIndex And nBar = _bar, Color.Red, If(b.BorderColor.IsEmpty, Color.Black, b.BorderColor))
             Using p As New Pen(border)
                 g.DrawRectangle(p, r.X, r.Y, r.Width, r.Height)

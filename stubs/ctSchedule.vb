@@ -206,7 +206,7 @@ Namespace AxCTSCHEDULELib
             Public TimeStart As Integer
             Public TimeEnd As Integer
             Public Style As Integer
-            Public BackColor As Color = Color.SteelBlue
+            Public BackColor As Color = Color.Empty
             Public ForeColor As Color = Color.Black
             Public BorderColor As Color = Color.Black
             Public StartImage As Integer
@@ -264,6 +264,10 @@ Namespace AxCTSCHEDULELib
         Friend Shared Function ToColor(ByVal value As Object) As Color
             If value Is Nothing Then Return Color.Empty
             If TypeOf value Is Color Then Return CType(value, Color)
+            If TypeOf value Is String AndAlso Not IsNumeric(value) Then
+                If CStr(value).Trim() = "" Then Return Color.Empty
+                Return ColorTranslator.FromHtml(CStr(value))
+            End If
             Dim n As Long = CLng(Val(Convert.ToString(value)))
             Return ColorTranslator.FromWin32(CInt(n And &HFFFFFFL))
         End Function

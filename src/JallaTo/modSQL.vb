@@ -287,7 +287,7 @@ Module modSQL
                         insertString = insertString & SQL_Dataset.Tables(0).Columns(i).ColumnName & " = "
                         ' creating the update string - values are passed as parameters...
                         Select Case SQL_Dataset.Tables(0).Columns(i).DataType.Name
-                            Case "tinyint", "Double", "DateTime", "String"
+                            Case "tinyint", "Double", "DateTime", "String", "Int16", "Int32", "Int64", "Decimal", "Boolean"
                             Case Else
                                 MsgBox("Date =" & SQL_Dataset.Tables(0).Columns(i).DataType.Name)
                         End Select
@@ -317,7 +317,7 @@ Module modSQL
                     For i = 0 To (SQL_Dataset.Tables(0).Columns.Count - 1)
                         ' creating the insert string - values are passed as parameters...
                         Select Case SQL_Dataset.Tables(0).Columns(i).DataType.Name
-                            Case "tinyint", "Double", "DateTime", "String"
+                            Case "tinyint", "Double", "DateTime", "String", "Int16", "Int32", "Int64", "Decimal", "Boolean"
                             Case Else
                                 MsgBox("Date =" & SQL_Dataset.Tables(0).Columns(i).DataType.Name)
                         End Select

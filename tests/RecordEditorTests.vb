@@ -1,0 +1,84 @@
+' Editors that write one record through modSQL on a fresh MariaDB database: an expense of an event
+' (TransactionEditForm, J24) and a linked entry of a resource record (EntryEditorForm, as MainForm4 opens
+' it for J10). Each form is shown, filled and saved with its own buttons, then opened again on the record.
+<TestFixture>
+Public Class RecordEditorTests
+    Inherits ProgramTextFiles
+
+    <SetUp>
+    Public Sub CreateDatabase()
+        TestDatabase.Create()
+    End Sub
+
+    <TearDown>
+    Public Sub DropDatabase()
+        TestDatabase.Drop()
+    End Sub
+
+    ' Shows the form, runs the action and closes the form, failing on any message box it opens.
+    Private Shared Sub Use(ByVal form As Form, ByVal action As Action)
+        Using guard As New ModalGuard
+            form.Show()
+            action()
+            form.Close()
+            form.Dispose()
+            Assert.AreEqual("", guard.Report, "a message box opened")
+        End Using
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub ExpenseOfAnEventIsSavedAndOpenedAgain()
+        Dim expense As New TransactionEditForm With {.ParentId = 42, .EntryId = 0}
+        Use(expense, Sub()
+                         expense.DatePicker.Value = New Date(2026, 3, 2)
+                         expense.AmountBox.Text = "12.50"
+                         expense.DescriptionBox.Text = "Taxi to the venue"
+                         expense.TypeBox.Text = "Travel"
+                         expense.PaidCheckBox.Checked = True
+                         expense.SaveButton.PerformClick()
+                         Assert.IsTrue(expense.Saved)
+                         Assert.IsFalse(expense.SaveButton.Enabled)
+                     End Sub)
+        Assert.AreEqual("42|2026-03-02|12.5|Taxi to the venue|Travel|1|0", TestDatabase.Execute(
+            "SELECT CONCAT_WS('|', CtrlID, DATE(Xydatum), Amount, Description, Type, PaidByParty, Private) FROM tblFinances WHERE EntryID = " & expense.EntryId))
+
+        Dim again As New TransactionEditForm With {.EntryId = expense.EntryId}
+        Use(again, Sub()
+                       Assert.AreEqual("12.50", again.AmountBox.Text)
+                       Assert.AreEqual("Taxi to the venue", again.DescriptionBox.Text)
+                       Assert.AreEqual(New Date(2026, 3, 2), again.DatePicker.Value.Date)
+                       Assert.IsTrue(again.PaidCheckBox.Checked)
+                       Assert.AreEqual(42, again.ParentId)
+                       again.AmountBox.Text = "20"
+                       again.SaveButton.PerformClick()
+                   End Sub)
+        Assert.AreEqual(20.0, CDbl(TestDatabase.Execute("SELECT Amount FROM tblFinances WHERE EntryID = " & expense.EntryId)))
+        Assert.AreEqual(1L, CLng(TestDatabase.Execute("SELECT COUNT(*) FROM tblFinances")))
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub NoteOfAResourceIsSavedAndChanged()
+        ' MainForm4's "note" menu item: ParentId -2 (a resource), EntryId -3 (a new note)
+        Dim note As New EntryEditorForm With {.ParentId = -2, .EntryId = -3, .FileNumber = 7}
+        Use(note, Sub()
+                      Assert.IsFalse(note.SaveButton.Enabled)
+                      note.NameBox.Text = "Key is at the front desk"
+                      note.SaveButton.PerformClick()
+                      Assert.IsTrue(note.IsSaved)
+                  End Sub)
+        Assert.That(note.EntryId, Iz.GreaterThan(0))
+        Assert.AreEqual("7|-2|3|Key is at the front desk", TestDatabase.Execute(
+            "SELECT CONCAT_WS('|', EARecID, EARecType, EAType, EAPath) FROM EA_ATTACHMENTS WHERE EAID = " & note.EntryId))
+
+        ' opened from the record's grid by its id
+        Dim again As New EntryEditorForm With {.ParentId = -2, .EntryId = note.EntryId, .FileNumber = 7}
+        Use(again, Sub()
+                       Assert.AreEqual("Key is at the front desk", again.NameBox.Text)
+                       Assert.AreEqual(3, again.TypeCombo.SelectedIndex)
+                       again.NameBox.Text = "Key is with the caretaker"
+                       again.SaveButton.PerformClick()
+                       Assert.IsTrue(again.IsSaved)
+                   End Sub)
+        Assert.AreEqual("Key is with the caretaker", TestDatabase.Execute("SELECT GROUP_CONCAT(EAPath) FROM EA_ATTACHMENTS"))
+    End Sub
+End Class

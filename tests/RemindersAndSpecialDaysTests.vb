@@ -1,0 +1,120 @@
+' Forms of issue 11: the special days list with its editor (J22), the due reminders (J21,
+' MainForm.ShowReminders), the skills to assign to resources (J23, SkillAssignmentForm as the
+' appointment editor opens it; adding asks a question first) and the e-mail body view (J28).
+<TestFixture>
+Public Class RemindersAndSpecialDaysTests
+    Inherits ProgramTextFiles
+
+    <SetUp>
+    Public Sub CreateDatabase()
+        TestDatabase.Create()
+    End Sub
+
+    <TearDown>
+    Public Sub DropDatabase()
+        JallaTo.modSQL.Global_DataTable_SpecialDays = Nothing
+        TestDatabase.Drop()
+    End Sub
+
+    Private Shared Sub Use(ByVal form As Form, ByVal action As Action)
+        Using guard As New ModalGuard
+            form.Show()
+            action()
+            form.Close()
+            form.Dispose()
+            Assert.AreEqual("", guard.Report, "a message box opened")
+        End Using
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub SpecialDayIsSavedListedAndHandedToTheSchedule()
+        Dim editor As New ScheduleEntryForm With {.EntryId = 0}
+        Use(editor, Sub()
+                        editor.DatePicker.Value = New Date(2026, 12, 24)
+                        editor.NotesTextBox2.Text = "Christmas Eve"
+                        editor.YearlyCheckBox.Checked = True
+                        editor.SaveButton2.PerformClick()
+                        Assert.IsFalse(editor.SaveButton2.Enabled, "saved")
+                    End Sub)
+
+        Dim list As New SpecialDaysForm
+        Use(list, Sub()
+                      Dim days = list.DaysGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CInt(r.Cells(0).Value) > 0).ToList()
+                      Assert.AreEqual(1, days.Count)
+                      Assert.AreEqual(editor.EntryId, CInt(days(0).Cells(0).Value))
+                      Assert.AreEqual("Christmas Eve", days(0).Cells(2).Value)
+                  End Sub)
+        ' closing the list refreshes the table the schedule draws special days from
+        Dim cached = JallaTo.modSQL.Global_DataTable_SpecialDays.Select("HOLIDAYID = " & editor.EntryId)
+        Assert.AreEqual(1, cached.Length)
+        Assert.AreEqual(New Date(2026, 12, 24), CDate(cached(0)("HOLIDAYDATE")).Date)
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub SpecialDayOpenedFromTheListIsChanged()
+        TestDatabase.Execute("INSERT INTO HOLIDAYS VALUES (9, '2026-05-01', 'May Day', 0)")
+        Dim editor As New ScheduleEntryForm With {.EntryId = 9}
+        Use(editor, Sub()
+                        Assert.AreEqual("May Day", editor.NotesTextBox2.Text)
+                        Assert.AreEqual(New Date(2026, 5, 1), editor.DatePicker.Value.Date)
+                        Assert.IsFalse(editor.SaveButton2.Enabled)
+                        editor.DatePicker.Value = New Date(2026, 5, 4)
+                        editor.YearlyCheckBox.Checked = True
+                        editor.SaveButton2.PerformClick()
+                    End Sub)
+        Assert.AreEqual("2026-05-04|May Day|1", TestDatabase.Execute("SELECT CONCAT_WS('|', DATE(HOLIDAYDATE), HOLIDAYNOTES, ISYEARLY) FROM HOLIDAYS"))
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub DueReminderIsListedAndSnoozed()
+        Dim due As Date = Now.AddMinutes(-10)
+        TestDatabase.Execute("INSERT INTO Schedule (ID, Subject, Description, lngStartDateTime, Users, UserID, Event_Reminder, dtmStartDate, dtmEndDate, LastModified, Approved, Color) VALUES " &
+                             "(5, 'Call the caterer', 'menu', " & due.ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 255), " &
+                             "(6, 'Next week', '', " & Now.AddDays(7).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0)")
+        Dim reminders As New SnoozeReminderForm
+        Using guard As New ModalGuard
+            Assert.IsTrue(reminders.RefreshReminders(), "a reminder is due")
+            Assert.AreEqual("", guard.Report, "a message box opened")
+        End Using
+        Dim listed = reminders.RemindersGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
+        Assert.AreEqual(1, listed.Count)
+        Assert.AreEqual(5, CInt(listed(0).Cells(0).Value))
+        Dim shown As String = String.Join("|", listed(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)))
+        StringAssert.Contains("Call the caterer", shown)
+        Dim subjectColumn = reminders.RemindersGrid.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.HeaderText = "Subject").Index
+        Dim underSubject = listed(0).Cells(subjectColumn).Value
+        Use(reminders, Sub()
+                           reminders.RemindersGrid.CurrentCell = reminders.RemindersGrid.Rows(0).Cells(0)
+                           reminders.IntervalComboBox.SelectedIndex = 1 ' 15 minutes
+                           reminders.SnoozeButton.PerformClick()
+                       End Sub)
+        Dim snoozedUntil As Date = Date.ParseExact(CStr(TestDatabase.Execute("SELECT Snooze FROM Schedule WHERE ID = 5")), "yyyyMMddHHmmss", Nothing)
+        Assert.That(snoozedUntil, Iz.EqualTo(Now.AddMinutes(15)).Within(2).Minutes)
+        Assert.AreEqual("5|Snoozed", TestDatabase.Execute("SELECT CONCAT_WS('|', EventID, Action) FROM EventLog"))
+        ' the list shows each value under its own heading
+        Assert.AreEqual("Call the caterer", underSubject, "under the Subject heading: " & shown)
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub EmailViewClosedWithoutSavingAnswersNo()
+        Dim view As New EmailForm
+        Use(view, Sub()
+                      view.CloseButton.PerformClick()
+                      Assert.AreEqual(DialogResult.No, view.DialogResult)
+                  End Sub)
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub SkillsOfTheChosenResourcesAreOfferedForAssignment()
+        TestDatabase.Execute("INSERT INTO skill_tb (skill_id, skill_name) VALUES (1, 'First aid'), (2, 'Forklift'), (3, 'Welding')")
+        TestDatabase.Execute("INSERT INTO resource_tb (resource_id, resource_name, skill_ids) VALUES (10, 'Ann', ',1,'), (11, 'Bob', ',2,'), (12, 'Cy', ',3,')")
+        TestDatabase.Execute("INSERT INTO resource_skills_tb (resource_id, skill_id) VALUES (10, 1), (11, 2), (12, 3), (12, 1)")
+        ' the appointment's highlighted resources and its skills
+        Dim picker As New SkillAssignmentForm With {.ResourceFilter = "10,11", .SkillFilter = "1"}
+        Use(picker, Sub()
+                        Dim cells = Function(grid As DataGridView) grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToList()
+                        CollectionAssert.AreEqual({"First aid", "Forklift"}, cells(picker.SkillsGrid))
+                        CollectionAssert.AreEqual({"Ann", "Cy"}, cells(picker.ResourcesGrid))
+                    End Sub)
+    End Sub
+End Class
