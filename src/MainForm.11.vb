@@ -278,7 +278,7 @@ Partial Public Class MainForm
             ContentSplitContainer.Height = Me.StatusBar.Top - ContentSplitContainer.Top
         End If
     End Sub
-    Private Sub OnDateTimeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDateTimeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DatePicker.ValueChanged
         UpdateDatePicker()
     End Sub
 End Class
