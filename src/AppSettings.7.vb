@@ -146,7 +146,7 @@ Partial Friend Module AppSettings
 
             If Using_SQL_Server Then
                 Dim sSQL As String = ""
-                sSQL = sSQL & " SELECT * FROM Groups; SELECT * FROM HOLIDAYS; SELECT * FROM UndoProfiles ; SELECT * FROM GroupProfiles ;"
+                sSQL = sSQL & " SELECT * FROM Groups; SELECT * FROM Special_Days; SELECT * FROM UndoProfiles ; SELECT * FROM GroupProfiles ;"
                 Dim ds As DataSet = SQL_Read_DataSet(sSQL, Nothing, False, False, False, False)
 
                 If ds.Tables.Count <> 4 Then MsgBox("Error retrieving database: " & ds.Tables.Count & StringDecoder.DecodeString("", 60013))
@@ -171,7 +171,7 @@ Partial Friend Module AppSettings
                 Next
                 dTable = Nothing
 
-                Global_DataTable_SpecialDays = SQL_Read_DataSet(" Select * from HOLIDAYS;", Nothing, False, False, False, False).Tables(0)
+                Global_DataTable_SpecialDays = SQL_Read_DataSet(" Select * from Special_Days;", Nothing, False, False, False, False).Tables(0)
 
                 If Using_SQL_Server = False Then
                     Global_DataTable_DeletedEvents = SQL_Read_DataSet(" Select * from DeletedEvents;", Nothing, False, False, False, False).Tables(0)

@@ -89,9 +89,11 @@ Partial Module AppSettings
     End Function
 
     Public Function GetBookingDate(ByVal bookingId As Integer) As Date
-        Dim dsBooking As DataSet = JallaTo.modSQL.SQL_Read_DataSet("SELECT BeginDate FROM appointments WHERE AppointmentID = " & CStr(CInt(bookingId)), Nothing, False, False, False, False)
-        If dsBooking.Tables.Count > 0 AndAlso dsBooking.Tables(0).Rows.Count > 0 Then
-            Return CDate(dsBooking.Tables(0).Rows(0)(0)).Date
+        Dim dsBooking As DataSet = JallaTo.modSQL.SQL_Read_DataSet("SELECT AppointmentID, BeginDate FROM appointments", Nothing, False, False, False, False)
+        If dsBooking.Tables.Count > 0 Then
+            For Each booking As DataRow In dsBooking.Tables(0).Select("AppointmentID = " & CStr(bookingId))
+                Return CDate(booking("BeginDate")).Date
+            Next
         End If
         Return Date.Today
     End Function

@@ -33,6 +33,14 @@ Public Class EditOptionsDialog
 
     Public Sub New()
         InitializeComponent()
+        '**** the appointment groups, as the appointment editor lists them (ScheduleForm2.InitializeControls)
+        GroupCombo.Items.AddRange(New Object() { _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 60456), StringDecoder.DecodeString("", 62070), "", "", ""), _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 61572), StringDecoder.DecodeString("", 61974), "", "", ""), _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 57466), StringDecoder.DecodeString("", 58777), "", "", ""), _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 63245), StringDecoder.DecodeString("", 60098), "", "", ""), _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 61792), StringDecoder.DecodeString("", 62935), "", "", ""), _
+            AppSettings.FormatText(StringDecoder.DecodeString("", 61160), StringDecoder.DecodeString("", 58984), "", "", "")})
     End Sub
 
     Private Sub InitializeComponent()
@@ -207,7 +215,7 @@ Public Class EditOptionsDialog
         'FindReplaceFieldCombo
         '
         Me.FindReplaceFieldCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.FindReplaceFieldCombo.Items.AddRange(New Object() {"Type", "Description", "Category", "Sort", "Value", "Code", "View", "Operator", "Filter", "Name", "Region", "Category 2", "Status"})
+        Me.FindReplaceFieldCombo.Items.AddRange(New Object() {"", "", "", "", "", "", "", "", "", "", "", "", ""})
         Me.FindReplaceFieldCombo.Location = New System.Drawing.Point(40, 264)
         Me.FindReplaceFieldCombo.Name = "FindReplaceFieldCombo"
         Me.FindReplaceFieldCombo.Size = New System.Drawing.Size(200, 21)
@@ -239,7 +247,6 @@ Public Class EditOptionsDialog
         'OkButton
         '
         Me.OkButton.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.OkButton.Text = "OK"
         Me.OkButton.Location = New System.Drawing.Point(84, 380)
         Me.OkButton.Name = "OkButton"
         Me.OkButton.Size = New System.Drawing.Size(75, 23)

@@ -31,7 +31,7 @@ Partial Class EntryEditorForm
         '
         Me.TypeCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TypeCombo.FormattingEnabled = True
-        Me.TypeCombo.Items.AddRange(New Object() {"File", "Folder", "Web page", "Note", "Template"})
+        Me.TypeCombo.Items.AddRange(New Object() {"", "", "", "", ""})
         Me.TypeCombo.Location = New System.Drawing.Point(12, 12)
         Me.TypeCombo.Name = "TypeCombo"
         Me.TypeCombo.Size = New System.Drawing.Size(150, 21)
@@ -50,7 +50,7 @@ Partial Class EntryEditorForm
         Me.BrowseButton.Name = "BrowseButton"
         Me.BrowseButton.Size = New System.Drawing.Size(28, 23)
         Me.BrowseButton.TabIndex = 2
-        Me.BrowseButton.Text = "..."
+        Me.BrowseButton.Text = ""
         Me.BrowseButton.UseVisualStyleBackColor = True
         '
         'OpenButton
@@ -59,7 +59,7 @@ Partial Class EntryEditorForm
         Me.OpenButton.Name = "OpenButton"
         Me.OpenButton.Size = New System.Drawing.Size(72, 24)
         Me.OpenButton.TabIndex = 3
-        Me.OpenButton.Text = "Open"
+        Me.OpenButton.Text = ""
         Me.OpenButton.UseVisualStyleBackColor = True
         '
         'SaveButton
@@ -68,7 +68,7 @@ Partial Class EntryEditorForm
         Me.SaveButton.Name = "SaveButton"
         Me.SaveButton.Size = New System.Drawing.Size(72, 24)
         Me.SaveButton.TabIndex = 4
-        Me.SaveButton.Text = "Save"
+        Me.SaveButton.Text = ""
         Me.SaveButton.UseVisualStyleBackColor = True
         '
         'CloseButton
@@ -78,7 +78,7 @@ Partial Class EntryEditorForm
         Me.CloseButton.Name = "CloseButton"
         Me.CloseButton.Size = New System.Drawing.Size(72, 24)
         Me.CloseButton.TabIndex = 5
-        Me.CloseButton.Text = "Close"
+        Me.CloseButton.Text = ""
         Me.CloseButton.UseVisualStyleBackColor = True
         '
         'EntryEditorForm
@@ -99,7 +99,7 @@ Partial Class EntryEditorForm
         Me.Name = "EntryEditorForm"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Item"
+        Me.Text = ""
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -100,7 +100,12 @@ Public Class EntryEditorForm
     ''' </summary>
     Public Sub ChooseSource()
         If m_EntryId > 0 Then
-            m_EntryData = JallaTo.modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS WHERE EAID = " & CStr(m_EntryId), Nothing, False, False, False, False)
+            m_EntryData = JallaTo.modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS", Nothing, False, False, False, False)
+            If m_EntryData.Tables.Count > 0 Then
+                For Each otherRow As DataRow In m_EntryData.Tables(0).Select("EAID <> " & CStr(m_EntryId))
+                    m_EntryData.Tables(0).Rows.Remove(otherRow)
+                Next
+            End If
             If m_EntryData.Tables.Count > 0 AndAlso m_EntryData.Tables(0).Rows.Count > 0 Then
                 Dim row As DataRow = m_EntryData.Tables(0).Rows(0)
                 TypeCombo.SelectedIndex = CInt(Val(Convert.ToString(row("EAType"))))

@@ -18,7 +18,7 @@ Partial Public Class MainForm4
         Try
             Cursor = Cursors.WaitCursor
             target.Items.Clear()
-            Dim query As String = "SELECT " & columnName & " FROM resources WHERE " & columnName & " <> '' GROUP BY " & columnName & " ORDER BY " & columnName & " ASC"
+            Dim query As String = "SELECT * FROM CALENDAR_VIEW_" & columnName & "Expr1 WHERE " & columnName & " <> '' GROUP BY " & columnName & " ORDER BY " & columnName & " ASC"
             Dim data As DataSet = Nothing
             For Each row As DataRow In JallaTo.modSQL.SQL_Read_DataSet(query, data, False, False, False, False).Tables(0).Select
                 target.Items.Add(row(columnName))

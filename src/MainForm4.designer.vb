@@ -123,25 +123,25 @@ Partial Class MainForm4
         '
         Me.OpenMenuItem.Name = "OpenMenuItem"
         Me.OpenMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.OpenMenuItem.Text = "Add link to file"
+        Me.OpenMenuItem.Text = ""
         '
         'SaveMenuItem
         '
         Me.SaveMenuItem.Name = "SaveMenuItem"
         Me.SaveMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.SaveMenuItem.Text = "Add link to folder"
+        Me.SaveMenuItem.Text = ""
         '
         'DeleteMenuItem
         '
         Me.DeleteMenuItem.Name = "DeleteMenuItem"
         Me.DeleteMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.DeleteMenuItem.Text = "Add link to template"
+        Me.DeleteMenuItem.Text = ""
         '
         'RenameMenuItem
         '
         Me.RenameMenuItem.Name = "RenameMenuItem"
         Me.RenameMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.RenameMenuItem.Text = "Add note"
+        Me.RenameMenuItem.Text = ""
         '
         'FirstSeparator
         '
@@ -152,7 +152,7 @@ Partial Class MainForm4
         '
         Me.ToolsMenuItem.Name = "ToolsMenuItem"
         Me.ToolsMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.ToolsMenuItem.Text = "Add web page"
+        Me.ToolsMenuItem.Text = ""
         '
         'SecondSeparator
         '
@@ -163,7 +163,7 @@ Partial Class MainForm4
         '
         Me.ExitMenuItem.Name = "ExitMenuItem"
         Me.ExitMenuItem.Size = New System.Drawing.Size(180, 22)
-        Me.ExitMenuItem.Text = "Cancel"
+        Me.ExitMenuItem.Text = ""
         '
         'MainTabs
         '
@@ -186,7 +186,7 @@ Partial Class MainForm4
         Me.GeneralTab.Padding = New System.Windows.Forms.Padding(3)
         Me.GeneralTab.Size = New System.Drawing.Size(736, 436)
         Me.GeneralTab.TabIndex = 2
-        Me.GeneralTab.Text = "General"
+        Me.GeneralTab.Text = ""
         Me.GeneralTab.UseVisualStyleBackColor = True
         '
         'ScheduleTab
@@ -199,7 +199,7 @@ Partial Class MainForm4
         Me.ScheduleTab.Padding = New System.Windows.Forms.Padding(3)
         Me.ScheduleTab.Size = New System.Drawing.Size(736, 436)
         Me.ScheduleTab.TabIndex = 3
-        Me.ScheduleTab.Text = "Groups"
+        Me.ScheduleTab.Text = ""
         Me.ScheduleTab.UseVisualStyleBackColor = True
         '
         'MembersTab
@@ -210,7 +210,7 @@ Partial Class MainForm4
         Me.MembersTab.Padding = New System.Windows.Forms.Padding(3)
         Me.MembersTab.Size = New System.Drawing.Size(736, 436)
         Me.MembersTab.TabIndex = 4
-        Me.MembersTab.Text = "Skills"
+        Me.MembersTab.Text = ""
         Me.MembersTab.UseVisualStyleBackColor = True
         '
         'ReportsTab
@@ -221,7 +221,7 @@ Partial Class MainForm4
         Me.ReportsTab.Padding = New System.Windows.Forms.Padding(3)
         Me.ReportsTab.Size = New System.Drawing.Size(736, 436)
         Me.ReportsTab.TabIndex = 5
-        Me.ReportsTab.Text = "Attachments"
+        Me.ReportsTab.Text = ""
         Me.ReportsTab.UseVisualStyleBackColor = True
         '
         'NotesTab
@@ -232,7 +232,7 @@ Partial Class MainForm4
         Me.NotesTab.Padding = New System.Windows.Forms.Padding(3)
         Me.NotesTab.Size = New System.Drawing.Size(736, 436)
         Me.NotesTab.TabIndex = 6
-        Me.NotesTab.Text = "Hours"
+        Me.NotesTab.Text = ""
         Me.NotesTab.UseVisualStyleBackColor = True
         '
         'IdTextBox
@@ -250,7 +250,7 @@ Partial Class MainForm4
         Me.SaveButton.Name = "SaveButton"
         Me.SaveButton.Size = New System.Drawing.Size(75, 24)
         Me.SaveButton.TabIndex = 8
-        Me.SaveButton.Text = "Save"
+        Me.SaveButton.Text = ""
         Me.SaveButton.UseVisualStyleBackColor = True
         '
         'DeleteButton
@@ -259,7 +259,7 @@ Partial Class MainForm4
         Me.DeleteButton.Name = "DeleteButton"
         Me.DeleteButton.Size = New System.Drawing.Size(75, 24)
         Me.DeleteButton.TabIndex = 9
-        Me.DeleteButton.Text = "Delete"
+        Me.DeleteButton.Text = ""
         Me.DeleteButton.UseVisualStyleBackColor = True
         '
         'DetailsGroup2
@@ -304,7 +304,7 @@ Partial Class MainForm4
         Me.DetailsGroup2.Size = New System.Drawing.Size(724, 424)
         Me.DetailsGroup2.TabIndex = 10
         Me.DetailsGroup2.TabStop = False
-        Me.DetailsGroup2.Text = "Details"
+        Me.DetailsGroup2.Text = ""
         '
         'NameTextBox
         '
@@ -331,7 +331,7 @@ Partial Class MainForm4
         '
         Me.LanguageComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LanguageComboBox.FormattingEnabled = True
-        Me.LanguageComboBox.Items.AddRange(New Object() {"Per hour", "Per booking", "No cost"})
+        Me.LanguageComboBox.Items.AddRange(New Object() {"", "", ""})
         Me.LanguageComboBox.Location = New System.Drawing.Point(12, 104)
         Me.LanguageComboBox.Name = "LanguageComboBox"
         Me.LanguageComboBox.Size = New System.Drawing.Size(220, 21)
@@ -342,7 +342,7 @@ Partial Class MainForm4
         Me.ProfileCombo.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.ProfileCombo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ProfileCombo.FormattingEnabled = True
-        Me.ProfileCombo.Items.AddRange(New Object() {"0", "1", "2", "3", "4", "5", "6", "7"})
+        Me.ProfileCombo.Items.AddRange(New Object() {"", "", "", "", "", "", "", ""})
         Me.ProfileCombo.Location = New System.Drawing.Point(12, 132)
         Me.ProfileCombo.Name = "ProfileCombo"
         Me.ProfileCombo.Size = New System.Drawing.Size(220, 21)
@@ -410,7 +410,7 @@ Partial Class MainForm4
         Me.EmailTemplateButton.Name = "EmailTemplateButton"
         Me.EmailTemplateButton.Size = New System.Drawing.Size(26, 23)
         Me.EmailTemplateButton.TabIndex = 24
-        Me.EmailTemplateButton.Text = "..."
+        Me.EmailTemplateButton.Text = ""
         Me.EmailTemplateButton.UseVisualStyleBackColor = True
         '
         'ActionButton
@@ -419,7 +419,7 @@ Partial Class MainForm4
         Me.ActionButton.Name = "ActionButton"
         Me.ActionButton.Size = New System.Drawing.Size(26, 23)
         Me.ActionButton.TabIndex = 25
-        Me.ActionButton.Text = "..."
+        Me.ActionButton.Text = ""
         Me.ActionButton.UseVisualStyleBackColor = True
         '
         'ComboBox4
@@ -477,7 +477,7 @@ Partial Class MainForm4
         Me.CancelButton2.Name = "CancelButton2"
         Me.CancelButton2.Size = New System.Drawing.Size(26, 23)
         Me.CancelButton2.TabIndex = 33
-        Me.CancelButton2.Text = "..."
+        Me.CancelButton2.Text = ""
         Me.CancelButton2.UseVisualStyleBackColor = True
         '
         'ForeColorSwatch
@@ -529,7 +529,7 @@ Partial Class MainForm4
         Me.EnableCheckBox.Name = "EnableCheckBox"
         Me.EnableCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.EnableCheckBox.TabIndex = 39
-        Me.EnableCheckBox.Text = "Warn on missing skills"
+        Me.EnableCheckBox.Text = ""
         Me.EnableCheckBox.UseVisualStyleBackColor = True
         '
         'SecondOptionCheckBox
@@ -539,7 +539,7 @@ Partial Class MainForm4
         Me.SecondOptionCheckBox.Name = "SecondOptionCheckBox"
         Me.SecondOptionCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.SecondOptionCheckBox.TabIndex = 40
-        Me.SecondOptionCheckBox.Text = "Stop on missing skills"
+        Me.SecondOptionCheckBox.Text = ""
         Me.SecondOptionCheckBox.UseVisualStyleBackColor = True
         '
         'ApplyCheckBox
@@ -549,7 +549,7 @@ Partial Class MainForm4
         Me.ApplyCheckBox.Name = "ApplyCheckBox"
         Me.ApplyCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.ApplyCheckBox.TabIndex = 41
-        Me.ApplyCheckBox.Text = "Split units"
+        Me.ApplyCheckBox.Text = ""
         Me.ApplyCheckBox.UseVisualStyleBackColor = True
         '
         'ActiveCheckBox
@@ -559,7 +559,7 @@ Partial Class MainForm4
         Me.ActiveCheckBox.Name = "ActiveCheckBox"
         Me.ActiveCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.ActiveCheckBox.TabIndex = 42
-        Me.ActiveCheckBox.Text = "Remove units"
+        Me.ActiveCheckBox.Text = ""
         Me.ActiveCheckBox.UseVisualStyleBackColor = True
         '
         'DoubleAllowCheckBox
@@ -569,7 +569,7 @@ Partial Class MainForm4
         Me.DoubleAllowCheckBox.Name = "DoubleAllowCheckBox"
         Me.DoubleAllowCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.DoubleAllowCheckBox.TabIndex = 43
-        Me.DoubleAllowCheckBox.Text = "Allow double booking"
+        Me.DoubleAllowCheckBox.Text = ""
         Me.DoubleAllowCheckBox.UseVisualStyleBackColor = True
         '
         'AutoOpenCheckBox
@@ -579,7 +579,7 @@ Partial Class MainForm4
         Me.AutoOpenCheckBox.Name = "AutoOpenCheckBox"
         Me.AutoOpenCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.AutoOpenCheckBox.TabIndex = 44
-        Me.AutoOpenCheckBox.Text = "Open automatically"
+        Me.AutoOpenCheckBox.Text = ""
         Me.AutoOpenCheckBox.UseVisualStyleBackColor = True
         '
         'ResizeCheckBox
@@ -589,7 +589,7 @@ Partial Class MainForm4
         Me.ResizeCheckBox.Name = "ResizeCheckBox"
         Me.ResizeCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.ResizeCheckBox.TabIndex = 45
-        Me.ResizeCheckBox.Text = "Resize"
+        Me.ResizeCheckBox.Text = ""
         Me.ResizeCheckBox.UseVisualStyleBackColor = True
         '
         'CategoryTree
@@ -607,7 +607,7 @@ Partial Class MainForm4
         Me.OptionCheckBox.Name = "OptionCheckBox"
         Me.OptionCheckBox.Size = New System.Drawing.Size(150, 17)
         Me.OptionCheckBox.TabIndex = 47
-        Me.OptionCheckBox.Text = "Show all"
+        Me.OptionCheckBox.Text = ""
         Me.OptionCheckBox.UseVisualStyleBackColor = True
         '
         'DetailsGroup

@@ -4,7 +4,7 @@ Partial Public Class PermissionsForm
     Inherits Form
 
 
-    Public Sub SaveSchedule()
+    Private Sub SaveSchedule()
 
         Dim l_ValidChars As String
 

@@ -1,5 +1,3 @@
-Imports JallaTo
-
 Partial Public Class ScheduleForm2
     Inherits System.Windows.Forms.Form
 
@@ -25,7 +23,7 @@ Partial Public Class ScheduleForm2
     '****************************************************************************
     Private Sub PropagateAppt(ByVal NoMinReturn As Boolean)
         _currentRow = FillRecord(_currentRow)
-        modSQL.SQL_Write_DataSet("am_appointment", "", Nothing, _currentRow.Table.DataSet, False)
+        JallaTo.modSQL.SQL_Write_DataSet("am_appointment", "", Nothing, _currentRow.Table.DataSet, False)
     End Sub
 
     '****************************************************************************
@@ -36,19 +34,19 @@ Partial Public Class ScheduleForm2
         DetailGrid.Rows.Clear()
         If Not IsNumeric(IdTextBox.Text) Then Exit Sub
         If _cachedData Is Nothing Then
-            _cachedData = modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS WHERE EARecType = -1 AND EARecID = " & CStr(CInt(IdTextBox.Text)), Nothing, False, False, False, False)
+            _cachedData = JallaTo.modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS", Nothing, False, False, False, False)
         End If
         If _cachedData.Tables.Count > 0 Then
-            For Each row As DataRow In _cachedData.Tables(0).Rows
+            For Each row As DataRow In _cachedData.Tables(0).Select("EARecType = -1 AND EARecID = " & CStr(CInt(IdTextBox.Text)))
                 DetailsGrid.Rows.Add(row("EAID"), row("EAPath"))
             Next
         End If
         DetailsGrid.Rows.Add(0, "")
         For Each resourceId As String In _sourceText.Split(","c)
             If IsNumeric(resourceId) Then
-                Dim entries As DataSet = modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS WHERE EARecType = -2 AND EARecID = " & CStr(CInt(resourceId)), Nothing, False, False, False, False)
+                Dim entries As DataSet = JallaTo.modSQL.SQL_Read_DataSet("SELECT EAID, EARecID, EARecType, EAType, EAPath FROM EA_ATTACHMENTS", Nothing, False, False, False, False)
                 If entries.Tables.Count > 0 Then
-                    For Each row As DataRow In entries.Tables(0).Rows
+                    For Each row As DataRow In entries.Tables(0).Select("EARecType = -2 AND EARecID = " & CStr(CInt(resourceId)))
                         DetailGrid.Rows.Add(row("EAID"), row("EAPath"))
                     Next
                 End If

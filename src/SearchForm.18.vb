@@ -215,7 +215,7 @@ Partial Public Class SearchForm
             Dim dlgResult As Boolean = frmResource.LoadResourceById(Convert.ToInt32(ItemsGrid.CurrentRow.Cells.Item(0).Value))
 
             With frmResource
-                .SaveSchedule()
+                .DeleteResource(False)
             End With
             frmResource.Close()
             frmResource.Dispose()

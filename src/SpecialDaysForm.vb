@@ -15,14 +15,14 @@ Public Class SpecialDaysForm
         SelfClosed = True
         Try
             DaysGrid.Rows.Clear()
-            Dim SQL As String = "SELECT * FROM HOLIDAYS ORDER BY HOLIDAYDATE ASC"
+            Dim SQL As String = "SELECT * FROM TIME_Special_Collabs ORDER BY CollabName ASC"
             Dim SQL_DB As System.Data.DataSet = Nothing
 
-            Dim rows As DataRow() = modSQL.SQL_Read_DataSet(SQL, SQL_DB, False, False, False, False).Tables(0).Select("", "HOLIDAYDATE ASC")
+            Dim rows As DataRow() = modSQL.SQL_Read_DataSet(SQL, SQL_DB, False, False, False, False).Tables(0).Select("", "CollabName ASC")
             If rows.GetUpperBound(0) >= 0 Then
 
                 For Each row As DataRow In rows
-                    DaysGrid.Rows.Add(row("HOLIDAYID"), FormatDateTime(CDate(row("HOLIDAYDATE")), DateFormat.ShortDate), row("HOLIDAYNOTES"))
+                    DaysGrid.Rows.Add(row("CollabID"), FormatDateTime(CDate(row("CollabCreated")), DateFormat.ShortDate), row("CollabName"))
                 Next
             End If
 
@@ -48,7 +48,7 @@ Public Class SpecialDaysForm
     End Sub
 
     Private Sub SpecialDaysForm_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Dim SQL As String = "SELECT * FROM HOLIDAYS ORDER BY HOLIDAYDATE ASC"
+        Dim SQL As String = "SELECT * FROM time_special_days ORDER BY SpecialName ASC"
         Dim SQL_DB As System.Data.DataSet = Nothing
         Dim sqlDB_DataSet As DataSet = modSQL.SQL_Read_DataSet(SQL, SQL_DB, False, False, False, False)
         If sqlDB_DataSet.Tables.Count = 0 Then
