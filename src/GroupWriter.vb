@@ -1,5 +1,5 @@
 ''' <summary>
-''' Writes the texts of an appointment for its groups. Shown on its own by MainForm; used without
+''' Sends the texts of an appointment to its groups. Shown on its own by MainForm; used without
 ''' showing it by the appointment editor (WriteGroups).
 ''' </summary>
 Public Class GroupWriter
@@ -11,12 +11,12 @@ Public Class GroupWriter
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
     End Sub
 
-    ''' <summary>Writes groupText and writeText for each group of the list (separated by ;).</summary>
+    ''' <summary>Mails groupText (subject) and writeText (body) to the attendees of the groups of the list,
+    ''' the attendees the Outlook way (ScheduleForm.ProcessScheduleRow) invites.</summary>
     Public Sub WriteGroups(ByVal row As DataRow, ByVal groups As String, ByVal groupText As String, ByVal writeText As String)
-        For Each group As String In groups.Split(";"c)
-            If Len(group.Trim) > 0 Then
-                IO.File.AppendAllText(AppSettings.AppDataDirectory & group.Trim & ".txt", groupText & writeText & vbCrLf)
-            End If
+        Dim formatter As New DateFormatter
+        For Each recipient As String In AppSettings.BuildGroupList(groups, "", ";").Split(";"c)
+            If Len(recipient.Trim) > 0 Then formatter.NotifyOtherUser(row, groupText, writeText, recipient, "", "")
         Next
     End Sub
 

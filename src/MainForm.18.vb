@@ -203,7 +203,7 @@ Partial Public Class MainForm
     End Sub
     Public Function GetPageCount() As Integer
 
-        Return _filterState.CurrentLevel
+        Return _dayOffset
 
     End Function
     Public Function GetListWidth() As Integer

@@ -16,10 +16,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ShowNewDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FormatMenuItem.Click
-        Dim dialog As New EntryDialog With {.a = False}
-        dialog.ShowDialog()
-        ' ShowDialog only hides a modal form when it closes, so it is disposed here.
-        dialog.Dispose()
+        RefreshCurrentView()
 
         ' ShowDialog blocks until the dialog closes, so the view refreshes only after the entry is
         ' finished.
@@ -27,9 +24,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub ShowEditDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StyleMenuItem.Click
-        Dim dialog As New EntryDialog With {.a = True}
-        dialog.ShowDialog()
-        dialog.Dispose()
+        ReloadView()
 
         RefreshView()
     End Sub

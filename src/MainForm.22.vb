@@ -1,5 +1,3 @@
-Imports System.IO
-
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
@@ -48,15 +46,13 @@ Partial Public Class MainForm
         reminders.Dispose()
     End Sub
 
-    ''' <summary>A local database file must be writable before a job changes it.</summary>
-    Private Sub CheckReadOnly()
-        If File.Exists(AppSettings.ConfigValues(1)) Then
-            Dim attributes As FileAttributes = File.GetAttributes(AppSettings.ConfigValues(1))
-            If (attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
-                File.SetAttributes(AppSettings.ConfigValues(1), attributes And Not FileAttributes.ReadOnly)
-            End If
+    ''' <summary>True when the local database file is read-only (a job that changes it can't save).</summary>
+    Private Function CheckReadOnly() As Boolean
+        If IO.File.Exists(AppSettings.ConfigValues(1)) Then
+            Return (IO.File.GetAttributes(AppSettings.ConfigValues(1)) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly
         End If
-    End Sub
+        Return False
+    End Function
 
     ''' <summary>The status bar names the user who is logged in.</summary>
     Private Sub UpdateStatusBar()

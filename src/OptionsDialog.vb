@@ -70,6 +70,15 @@ Public Class OptionsDialog
         Me.ResumeLayout(False)
     End Sub
 
+    ''' <summary>In SilentMode the job goes on as confirmed and no dialog is shown.</summary>
+    Public Shadows Function ShowDialog() As System.Windows.Forms.DialogResult
+        If SilentMode Then
+            Confirmed = True
+            Return System.Windows.Forms.DialogResult.OK
+        End If
+        Return MyBase.ShowDialog()
+    End Function
+
     Private Sub OkButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
         Confirmed = True
         DialogResult = System.Windows.Forms.DialogResult.OK
