@@ -18,7 +18,6 @@ Friend Module Globals
     Public MyGV_strFelderNummer As String = "AppointmentID"
     Public MyGV_strSQLCalendarEntries As String = "SELECT * FROM appointments WHERE BeginDate BETWEEN "
     Public MyGV_strSQL_Format As String = "yyyy-MM-dd"
-    Public CalendarSortierung As String = "BeginDate"
 
     '****** Settings ******
     Public GlobalSDefaultunassignedrecordskey As String = ""
