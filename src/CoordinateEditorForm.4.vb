@@ -8,7 +8,7 @@ Partial Public Class CoordinateEditorForm
 
         Dim newLat As String = "", newAmount As String
         Dim s() As String
-        If coords.GetUpperBound(0) >= 3 AndAlso IsNumeric(coords(0).Trim) And IsNumeric(coords(1).Trim) And IsNumeric(coords(2).Trim) And IsNumeric(coords(3).Trim) Then
+        If coords.GetUpperBound(0) >= 3 AndAlso IsNumeric(coords(0).Trim) AndAlso IsNumeric(coords(1).Trim) AndAlso IsNumeric(coords(2).Trim) AndAlso IsNumeric(coords(3).Trim) Then
             coords(0) = CInt(coords(0).Trim * 1000000)
             coords(1) = CInt(coords(1).Trim * 1000000)
             coords(2) = CInt(coords(2).Trim * 1000000)
@@ -156,6 +156,8 @@ Partial Public Class CoordinateEditorForm
 
     Private Function getData(ByVal url As String) As String
         Try
+            ' a look-up that follows the setting's address with no "/" between them gets one
+            If Not url.StartsWith(_baseUrl & "/") Then url = url.Insert(Len(_baseUrl), "/")
             Dim client As New System.Net.WebClient
             Dim result As String = client.DownloadString(url)
             client.Dispose()

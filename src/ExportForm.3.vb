@@ -229,7 +229,7 @@ Partial Public Class ExportForm
     Private Sub HandleWeeklyChecked(sender As Object, e As EventArgs) Handles IconPictureBox2.Click
         DoubleSidedRadio.Checked = True
     End Sub
-    Private Sub HandleDailyChanged(sender As Object, e As EventArgs) Handles ResetButton.Click
+    Private Sub HandleDailyChanged(sender As Object, e As EventArgs) Handles OpenButton.Click, ResetButton.Click
         If DailyRadio.Checked = False Then
             ApplyDateSelection()
         Else

@@ -50,6 +50,7 @@ Public Class CoordinateEditorTests
             _asked.Add(context.Request.RawUrl)
         End SyncLock
         Dim body As String = If(context.Request.RawUrl = "/LAName/Leeds", "Local authorities" & vbCrLf & "Leeds,E08000035,West Yorkshire,2,,,,,53800000,-1550000" & vbCrLf, "")
+        If context.Request.RawUrl.StartsWith("/[") Then body = "Location found" & vbCrLf & "Leeds,E08000035,West Yorkshire,42" & vbCrLf
         Dim bytes = Text.Encoding.UTF8.GetBytes(body)
         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
         context.Response.Close()
@@ -77,6 +78,25 @@ Public Class CoordinateEditorTests
             Assert.AreEqual("-1.55,53.8", editor.ResultTextBox.Text)
             Assert.AreEqual("-1.55,53.8", editor.UserTextBox.Text)
             Assert.AreEqual("-1.55,53.8", editor.CurrentUser, "what the caller takes back")
+            editor.Close()
+        End Using
+    End Sub
+
+    ' Convert on the coordinates' tab: four numbers are looked up at <setting>/[..],[..],[..],[..] and the
+    ' case found is shown; fewer are answered as unusable.
+    <Test, Timeout(60000)>
+    Public Sub CoordinateIsLookedUpAndAnUnusableOneAnswered()
+        Using guard As New ModalGuard, editor As New CoordinateEditorForm
+            editor.LoadRow()
+            editor.Show()
+            editor.MainTabs.SelectedTab = editor.SummaryTab
+            editor.NotesTextBox.Text = "abc,1"
+            editor.CancelButton.PerformClick()
+            StringAssert.Contains("This is not a usable coordinate", guard.Report)
+            editor.NotesTextBox.Text = "53.8,-1.55,53.9,-1.4"
+            editor.CancelButton.PerformClick()
+            CollectionAssert.Contains(_asked, "/[53800000],[-1550000],[53900000],[-1400000]")
+            StringAssert.Contains("Case # 42", guard.Report)
             editor.Close()
         End Using
     End Sub
