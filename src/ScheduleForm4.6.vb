@@ -30,7 +30,7 @@ Partial Public Class ScheduleForm4
             End If
             ScheduleControl.ColumnText(2) = "Resource"
 
-            Dim foundRow As DataRow() = Global_DataTable_Groups.Select(" 2=2 " & FILTER_SQL, " 1=1 order by ix asc")
+            Dim foundRow As DataRow() = Global_DataTable_Groups.Select(" 2=2 " & FILTER_SQL, "ix asc")
 
             Dim ix As Integer = 0
             While (ix < foundRow.Length)

@@ -1,6 +1,7 @@
 ' Forms of issue 11: the special days list with its editor (J22), the due reminders (J21,
 ' MainForm.ShowReminders), the skills to assign to resources (J23, SkillAssignmentForm as the
-' appointment editor opens it; adding asks a question first) and the e-mail body view (J28).
+' appointment editor opens it; adding asks a question first), the skill tree (SkillRequirementForm)
+' and the e-mail body view (J28).
 <TestFixture>
 Public Class RemindersAndSpecialDaysTests
     Inherits ProgramTextFiles
@@ -116,5 +117,37 @@ Public Class RemindersAndSpecialDaysTests
                         CollectionAssert.AreEqual({"First aid", "Forklift"}, cells(picker.SkillsGrid))
                         CollectionAssert.AreEqual({"Ann", "Cy"}, cells(picker.ResourcesGrid))
                     End Sub)
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub DismissedReminderIsMarkedComplete()
+        TestDatabase.Execute("INSERT INTO Schedule (ID, Subject, Description, lngStartDateTime, Users, UserID, Event_Reminder, dtmStartDate, dtmEndDate, LastModified, Approved, Color) VALUES (5, 'Call', '', " &
+                             Now.AddMinutes(-10).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0)")
+        Dim reminders As New SnoozeReminderForm
+        ' the confirmation is answered Yes, any other box No
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = If(f.Text = "Dismiss Event", DialogResult.Yes, DialogResult.No))
+        answer.Start()
+        reminders.Show()
+        reminders.RefreshReminders()
+        reminders.RemindersGrid.CurrentCell = reminders.RemindersGrid.Rows(0).Cells(0)
+        reminders.DismissButton.PerformClick()
+        answer.Dispose()
+        reminders.Dispose()
+        Assert.AreEqual("COMP", TestDatabase.Execute("SELECT Approved FROM Schedule WHERE ID = 5"))
+        Assert.AreEqual("5|Dismissed", TestDatabase.Execute("SELECT CONCAT_WS('|', EventID, Action) FROM EventLog"))
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub ExpandedSkillListsItsLinkedGroups()
+        TestDatabase.Execute("INSERT INTO SKILLS (SID, Name) VALUES (1, 'Welding'), (2, 'First aid')")
+        TestDatabase.Execute("INSERT INTO SKILL_GROUPS (DID, Name) VALUES (10, 'Basic'), (11, 'Advanced')")
+        TestDatabase.Execute("INSERT INTO LINK_SKILLS_GROUPS (SID, DID) VALUES (1, 10), (1, 11), (2, 10)")
+        Dim tree As New SkillRequirementForm
+        Use(tree, Sub()
+                      Dim welding As TreeNode = tree.TreeViewSkills.Nodes("1")
+                      welding.Expand()
+                      CollectionAssert.AreEqual({"Advanced", "Basic"}, welding.Nodes.Cast(Of TreeNode)().Where(Function(n) n.Name <> "DIR1a2").Select(Function(n) n.Text).ToList())
+                  End Sub)
     End Sub
 End Class

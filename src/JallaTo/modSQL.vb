@@ -1449,7 +1449,7 @@ Module modSQL
 
                     cDatas = New MySqlDataAdapter(sSQL.Replace("[", "`").Replace("]", "`"), connMySQL)
                     Try
-                        Dim sTableName As String = ""
+                        Dim sTableName As String = MySqlDataAdapter.DefaultSourceTableName
                         Dim iStart As Integer
                         Dim iEnd As Integer
                         sSQL = sSQL & ";"
