@@ -8,7 +8,6 @@ Partial Module AppSettings
     Public HostName As String = ""
     Public CurrentSql As String = ""
     Public DataFilePath As String = ""
-    Public SelectedEntryId As Integer
     Public Period As String = ""
     Public Notes As String = ""
     Public IsOffline As Boolean

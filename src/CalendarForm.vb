@@ -247,10 +247,10 @@ Public Class CalendarForm
     Private Sub Calendar_DateDblClick(ByVal sender As Object, ByVal e As _DctCalendarEvents_DateDblClickEvent) Handles Calendar.DateDblClick
         If IsNumeric(Calendar.DateText2(e.nDate)) Then
             Dim iNummer As Integer = CInt(Calendar.DateText2(e.nDate))
-            AppSettings.SelectedEntryId = iNummer
+            AppSettings.PageSize = iNummer
             EditTimer.Enabled = True
         Else
-            AppSettings.SelectedEntryId = 0 : SearchTimer.Enabled = True
+            AppSettings.PageSize = 0 : SearchTimer.Enabled = True
         End If
     End Sub
 
@@ -259,9 +259,9 @@ Public Class CalendarForm
     End Sub
 
     Private Sub Edit_Event()
-        If AppSettings.SelectedEntryId > 0 Then
+        If AppSettings.PageSize > 0 Then
 
-            Dim iNummer As Integer = AppSettings.SelectedEntryId
+            Dim iNummer As Integer = AppSettings.PageSize
             AppSettings.AddToList(iNummer)
             Dim frmEntry As New ScheduleForm2
             frmEntry.LoadEntry(0, 0, "", "")

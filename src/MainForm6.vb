@@ -397,7 +397,7 @@ Public Class MainForm6
     Private Sub Try_To_Open_Selected_Event()
         If IsNumeric(DataGridEvents.CurrentRow.Cells(0).Value) Then
             If Convert.ToInt32(DataGridEvents.CurrentRow.Cells(0).Value) > 0 Then
-                AppSettings.SelectedEntryId = Convert.ToInt32(DataGridEvents.CurrentRow.Cells(0).Value)
+                AppSettings.PageSize = Convert.ToInt32(DataGridEvents.CurrentRow.Cells(0).Value)
                 AppSettings.AddToList(Convert.ToInt32(DataGridEvents.CurrentRow.Cells(0).Value))
                 Dim eventForm As New ScheduleForm2
                 eventForm.LoadEntry(0, Convert.ToInt32(DataGridEvents.CurrentRow.Cells(0).Value), "", "")
@@ -456,7 +456,7 @@ Public Class MainForm6
                 'RIGHT CLICK ON MULTIPLE EVENTS
                 If e.Button = Windows.Forms.MouseButtons.Right And DataGridEvents.SelectedRows.Count > 1 Then
                     If IsNumeric(DataGridEvents.Rows(e.RowIndex).Cells(0).Value) Then
-                        If Convert.ToInt32(DataGridEvents.Rows(e.RowIndex).Cells(0).Value) > 0 Then AppSettings.SelectedEntryId = Convert.ToInt32(DataGridEvents.Rows(e.RowIndex).Cells(0).Value)
+                        If Convert.ToInt32(DataGridEvents.Rows(e.RowIndex).Cells(0).Value) > 0 Then AppSettings.PageSize = Convert.ToInt32(DataGridEvents.Rows(e.RowIndex).Cells(0).Value)
                     End If
                     Try_To_Scan_Multi_Select()
                 End If

@@ -1,7 +1,7 @@
 Partial Public Class OptionsForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnChooseColorClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnChooseColorClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ColorSampleLabel.Click
         Dim history As String
         Dim settingsFile As IniFile = New IniFile(AppSettings.AppDataDirectory & "\persistence.sio")
         Dim storedHistory As String = Convert.ToString(settingsFile.ReadString("ColorRecents", "CSV", ""))

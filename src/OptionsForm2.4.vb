@@ -91,11 +91,11 @@ Partial Public Class OptionsForm2
         Next
     End Function
 
-    Private Sub FocusSearchBox(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FocusSearchBox(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If Me.ContentBox.Visible = True Then Me.ContentBox.Focus()
     End Sub
 
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         If Me.ApplyButton.Enabled = True Then
             Dim result As DialogResult
             If AppSettings.IniValue(StringDecoder.DecodeString("", 59046), StringDecoder.DecodeString("", 63680)) = StringDecoder.DecodeString("", 61084) Then
@@ -120,7 +120,7 @@ Partial Public Class OptionsForm2
         End If
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Load form settings
         Dim settingsFile As New IniFile(AppSettings.AppDataDirectory + StringDecoder.DecodeString("", 62059))
         'Set alternate dimensions/position if last closed normally

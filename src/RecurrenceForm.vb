@@ -363,7 +363,7 @@ Partial Public Class RecurrenceForm
                 Dim Parent As New ScheduleForm2()
                 Dim i As Integer
                 For i = 0 To ItemArray.Count - 1
-                    AppSettings.SelectedEntryId = 0
+                    AppSettings.PageSize = 0
                     Parent.LoadEntry(0, -1, "", "")
                     Parent.SetRowLocked(CreatedItem, True)
                     If JoinSeriesCheck.Checked = True Then

@@ -636,22 +636,22 @@ Public Class ScheduleForm
                             strId = ""
                             Dim intPos As Integer = InStr(strBody, StringDecoder.DecodeString("", 63446))
                             If intPos > 0 Then strId = strBody.Substring(intPos + 12, InStr(intPos, strBody, StringDecoder.DecodeString("", 59505)) - (intPos + 13))
-                            AppSettings.SelectedEntryId = 0
+                            AppSettings.PageSize = 0
                             If IsNumeric(strId) Then
                                 Dim strSQL_Command As String = StringDecoder.DecodeString("", 58911) & strId & StringDecoder.DecodeString("", 59678)
                                 Dim DS_Temp As DataSet = Nothing
                                 Dim DS_Results As DataSet = JallaTo.modSQL.SQL_Read_DataSet(strSQL_Command, DS_Temp, False, False, False, False)
-                                If DS_Results.Tables(0).Rows.Count > 0 Then AppSettings.SelectedEntryId = CInt(DS_Results.Tables(0).Rows(0)(StringDecoder.DecodeString("", 58281)))
+                                If DS_Results.Tables(0).Rows.Count > 0 Then AppSettings.PageSize = CInt(DS_Results.Tables(0).Rows(0)(StringDecoder.DecodeString("", 58281)))
                             End If
-                            If blnAddNew Or AppSettings.SelectedEntryId <> 0 Then
-                                If Not blnUpdate And AppSettings.SelectedEntryId > 0 Then Continue For
-                                If AppSettings.SelectedEntryId > 0 Then
-                                    frmEntry.LoadEntry(0, AppSettings.SelectedEntryId, "", "")
+                            If blnAddNew Or AppSettings.PageSize <> 0 Then
+                                If Not blnUpdate And AppSettings.PageSize > 0 Then Continue For
+                                If AppSettings.PageSize > 0 Then
+                                    frmEntry.LoadEntry(0, AppSettings.PageSize, "", "")
                                 Else
                                     frmEntry.LoadEntry(0, -1, "", "")
                                 End If
                                 strChanges = ""
-                                If AppSettings.SelectedEntryId > 0 Then
+                                If AppSettings.PageSize > 0 Then
                                     If CDate(frmEntry.StartDatePicker.Value.ToShortDateString()) <> CDate(FormatDateTime(objAppt.Start, DateFormat.ShortDate)) Or CDate(frmEntry.StartTimePicker.Value.ToLongTimeString()) <> CDate(FormatDateTime(objAppt.Start, DateFormat.LongTime)) Then
                                         strChanges = strChanges & AppSettings.FormatText(StringDecoder.DecodeString("", 58723), StringDecoder.DecodeString("", 62575), "", "", "") & StringDecoder.DecodeString("", 60875) & frmEntry.StartDatePicker.Value.ToShortDateString() & StringDecoder.DecodeString("", 61491) & frmEntry.StartTimePicker.Value.ToLongTimeString() & StringDecoder.DecodeString("", 57722) & FormatDateTime(objAppt.Start, DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(objAppt.Start, DateFormat.LongTime) & vbCrLf
                                     End If
@@ -693,7 +693,7 @@ Public Class ScheduleForm
                                         frmEntry.ShowDialog()
                                     Else
                                         If Len(strChanges) > 0 Then
-                                            dlgResult = MessageBox.Show(StringDecoder.DecodeString("", 60478) & AppSettings.SelectedEntryId & StringDecoder.DecodeString("", 58030) & strChanges & StringDecoder.DecodeString("", 63592), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                                            dlgResult = MessageBox.Show(StringDecoder.DecodeString("", 60478) & AppSettings.PageSize & StringDecoder.DecodeString("", 58030) & strChanges & StringDecoder.DecodeString("", 63592), StringDecoder.DecodeString("", 58085), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                                             If dlgResult = DialogResult.Yes Then
                                                 frmEntry.SaveSchedule(False, False, False, False, False, False)
                                             Else

@@ -145,7 +145,7 @@ Partial Public Class ScheduleForm2
                         Global_DataTable_Undo.AcceptChanges()
                     ElseIf myYN_Rescheduled = DialogResult.Yes Then
 
-                        AppSettings.SelectedEntryId = 0
+                        AppSettings.PageSize = 0
 
                         Call LoadEntry(Convert.ToInt32(foundRows(x)("CalendarID")), 0, "", "")
                         Call PopulateFromRow(foundRows(x), True)

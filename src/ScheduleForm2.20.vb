@@ -41,7 +41,7 @@ Partial Public Class ScheduleForm2
                 answer = MessageBox.Show(AppSettings.FormatText("Copy with this filter applied to the data?", "Cbang me filtrin e zbatuar?", "", "", ""), "", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
                 AppSettings.DefaultLanguage = Me.Left & ", " & Me.Top
-                AppSettings.SelectedEntryId = 0
+                AppSettings.PageSize = 0
 
                 Dim lg As ScheduleForm2
                 lg = New ScheduleForm2
@@ -86,7 +86,7 @@ Partial Public Class ScheduleForm2
             End If
 
             AppSettings.DefaultLanguage = Me.Left & ", " & Me.Top 'pass this to lookup to keep positioning
-            AppSettings.SelectedEntryId = 0
+            AppSettings.PageSize = 0
 
             Dim CopyFitler As ScheduleForm2
             CopyFitler = New ScheduleForm2

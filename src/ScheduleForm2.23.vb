@@ -64,7 +64,7 @@ Partial Public Class ScheduleForm2
                 If StartArray.Count > 1 Then
                     For i = 1 To StartArray.Count - 1
                         If CDate(StartArray(i)) <> CDate(EndArray(i)) Then
-                            AppSettings.SelectedEntryId = 0
+                            AppSettings.PageSize = 0
                             oForm = New ScheduleForm2
                             oForm.LoadEntry(0, 0, "", "")
                             oForm.SetRowLocked(CInt(IdTextBox.Text), True)

@@ -29,7 +29,7 @@ Partial Public Class ScheduleForm2
                     End If
                     If answer = DialogResult.Yes Then
                         For Each dr As DataRow In ds.Tables(0).Select
-                            AppSettings.SelectedEntryId = 0
+                            AppSettings.PageSize = 0
                             Dim f As New ScheduleForm2
                             f.LoadEntry(0, CInt(dr("Ga")), "", "")
                             f.AllowDelete = True

@@ -102,16 +102,16 @@ Partial Public Class ScheduleForm2
             End If
             _isLoading2 = False
             If entryId > 0 Then
-                AppSettings.SelectedEntryId = entryId
+                AppSettings.PageSize = entryId
                 LoadRecord(entryId, False)
             Else
-                If AppSettings.SelectedEntryId > 0 And entryId = 0 Then
-                    LoadRecord(AppSettings.SelectedEntryId, False)
+                If AppSettings.PageSize > 0 And entryId = 0 Then
+                    LoadRecord(AppSettings.PageSize, False)
                 Else
                     If AppSettings.IsLocked = False Then
                         _isLoading2 = True
                         _isChanged = True
-                        AppSettings.SelectedEntryId = 0
+                        AppSettings.PageSize = 0
                         Dim recordId As Integer
                         If newId = 0 Then
                             recordId = SQL_Get_NextID(1, 0, 0)

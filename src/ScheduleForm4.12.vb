@@ -156,7 +156,7 @@ Partial Public Class ScheduleForm4
 
         ScheduleControl.ListIndex = e.nIndex
         ScheduleControl.Bar = e.nBar
-        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
+        AppSettings.PageSize = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
         RefreshTimer.Enabled = True
 
     End Sub
@@ -220,9 +220,9 @@ Partial Public Class ScheduleForm4
             _barLengthMinutes = 1440 + _barLengthMinutes
         End If
 
-        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
+        AppSettings.PageSize = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
 
-        If AppSettings.SelectedEntryId > 0 And _dragStartX = 17 Then
+        If AppSettings.PageSize > 0 And _dragStartX = 17 Then
             UpdateToolTip()
             ScheduleControl.set_BarBorderColor(e.nIndex, e.nBar, 255)
             Exit Sub
@@ -285,7 +285,7 @@ Partial Public Class ScheduleForm4
         _isAutoScroll = True
         ScheduleControl.ListIndex = e.nIndex
         ScheduleControl.Bar = e.nBar
-        AppSettings.SelectedEntryId = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
+        AppSettings.PageSize = Convert.ToInt32(ScheduleControl.get_BarKeyID(e.nIndex, e.nBar))
         BarContextMenu.Show(Reporting.MainForm.AppContext, MousePosition.X - Reporting.MainForm.AppContext.Left + 6, MousePosition.Y - Reporting.MainForm.AppContext.Top - 29)
 
     End Sub

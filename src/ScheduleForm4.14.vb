@@ -29,7 +29,7 @@ Partial Public Class ScheduleForm4
 
     Private Sub ShowContextMenu()
         If _autoRefresh Then
-            AppSettings.SelectedEntryId = CInt(ScheduleControl.get_ItemCargo(ScheduleControl.ListIndex))
+            AppSettings.PageSize = CInt(ScheduleControl.get_ItemCargo(ScheduleControl.ListIndex))
             BarContextMenu.Show(Reporting.MainForm.AppContext, MousePosition.X - Reporting.MainForm.AppContext.Left + 6, MousePosition.Y - Reporting.MainForm.AppContext.Top - 29)
         Else
             AddGroupFromMenu.Enabled = Reporting.MainForm.AppContext.EnableAllMenuItem.Enabled

@@ -46,7 +46,7 @@ Partial Public Class ScheduleForm4
         _dragStartX = 0
     End Sub
 
-    Private Sub MenuClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs)
+    Private Sub MenuClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripDropDownClosingEventArgs) Handles BarContextMenu.Closing
         AppSettings.Caption = ""
     End Sub
 

@@ -125,7 +125,7 @@ Partial Public Class SearchForm
     End Sub
     Private Sub SelectCurrentRowId()
         If Convert.ToInt32(Me.ResultsGrid4.CurrentRow.Cells(0).Value) > 0 Then
-            AppSettings.SelectedEntryId = Convert.ToInt32(Me.ResultsGrid4.CurrentRow.Cells(0).Value)
+            AppSettings.PageSize = Convert.ToInt32(Me.ResultsGrid4.CurrentRow.Cells(0).Value)
         End If
     End Sub
     Private Sub OpenSearchAndReport()

@@ -68,7 +68,7 @@ Partial Public Class SearchForm
                         Dim entryData As DataSet = SQL_Read_DataSet(entrySql, Nothing, False, False, False, False)
                         If entryData.Tables(0).Rows.Count > 0 Then
                             RefreshTimer.Enabled = False
-                            AppSettings.SelectedEntryId = CInt(entryData.Tables(0).Rows(0)(StringDecoder.DecodeString("", 62566)))
+                            AppSettings.PageSize = CInt(entryData.Tables(0).Rows(0)(StringDecoder.DecodeString("", 62566)))
                             EditItem()
                         End If
                         entryData = Nothing
