@@ -33,27 +33,7 @@ End Class
 ' The appointment editor ScheduleForm2: its save path and its hours tab (J6, J7, J24).
 <TestFixture>
 Public Class AppointmentEditorTests
-
-    ' The forms' captions come from the program's text files (AppSettings.LoadTexts, read once per run); on
-    ' a fresh machine they are missing and the first caption shows a message box, so empty ones are put
-    ' where it reads them, and removed afterwards.
-    Private ReadOnly _textFiles As New List(Of String)
-
-    <OneTimeSetUp>
-    Public Sub CreateTextFiles()
-        For Each name As String In {"Hole.CFG", "Holebatch.CFG", "HOLEWORK.DAT", "Apptips.DAT", "word.CFG"}
-            Dim target As String = AppSettings.SourceFolder & name
-            If Not File.Exists(target) Then
-                File.WriteAllText(target, "")
-                _textFiles.Add(target)
-            End If
-        Next
-    End Sub
-
-    <OneTimeTearDown>
-    Public Sub DeleteTextFiles()
-        _textFiles.ForEach(AddressOf File.Delete)
-    End Sub
+    Inherits ProgramTextFiles
 
     Private Shared Function CreateEditor() As ScheduleForm2
         Using guard As New ModalGuard

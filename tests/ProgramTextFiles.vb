@@ -21,4 +21,15 @@ Public MustInherit Class ProgramTextFiles
     Public Sub DeleteTextFiles()
         _created.ForEach(AddressOf File.Delete)
     End Sub
+
+    ' Shows the form, runs the action and closes the form, failing on any message box it opens.
+    Protected Shared Sub Use(ByVal form As Form, ByVal action As Action)
+        Using guard As New ModalGuard
+            form.Show()
+            action()
+            form.Close()
+            form.Dispose()
+            Assert.AreEqual("", guard.Report, "a message box opened")
+        End Using
+    End Sub
 End Class

@@ -15,17 +15,6 @@ Public Class RecordEditorTests
         TestDatabase.Drop()
     End Sub
 
-    ' Shows the form, runs the action and closes the form, failing on any message box it opens.
-    Private Shared Sub Use(ByVal form As Form, ByVal action As Action)
-        Using guard As New ModalGuard
-            form.Show()
-            action()
-            form.Close()
-            form.Dispose()
-            Assert.AreEqual("", guard.Report, "a message box opened")
-        End Using
-    End Sub
-
     <Test, Timeout(60000)>
     Public Sub ExpenseOfAnEventIsSavedAndOpenedAgain()
         Dim expense As New TransactionEditForm With {.ParentId = 42, .EntryId = 0}

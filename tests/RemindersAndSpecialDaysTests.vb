@@ -17,16 +17,6 @@ Public Class RemindersAndSpecialDaysTests
         TestDatabase.Drop()
     End Sub
 
-    Private Shared Sub Use(ByVal form As Form, ByVal action As Action)
-        Using guard As New ModalGuard
-            form.Show()
-            action()
-            form.Close()
-            form.Dispose()
-            Assert.AreEqual("", guard.Report, "a message box opened")
-        End Using
-    End Sub
-
     <Test, Timeout(60000)>
     Public Sub SpecialDayIsSavedListedAndHandedToTheSchedule()
         Dim editor As New ScheduleEntryForm With {.EntryId = 0}
