@@ -50,12 +50,12 @@ Partial Public Class DateFormatter
                 Dim resources As DataSet = JallaTo.modSQL.SQL_Read_DataSet("SELECT * FROM Resource INNER JOIN EventType_Resource_Access ON Resource.ID = EventType_Resource_Access.ID WHERE " &
                                              owner & "EventType_Resource_Access.EventType_ID = " & AppSettings.QuoteSql(title) & ";", noDataSet, False, False, False, False)
                 For Each resourceRow As DataRow In resources.Tables(0).Select()
-                    queue.Add("INSERT INTO `Resource_Queue` (`ID`, `Resource_ID`) VALUES (" & CStr(resourceRow("Resource_ID")))
+                    queue.Add("INSERT INTO `Resource_Queue` (`ID`, `Resource_ID`) VALUES (" & nextId & ", " & CStr(resourceRow("Resource_ID")) & ")")
                 Next
                 resources = Nothing
             End If
             queue.Add("INSERT INTO `Event` (`QID`, `EventType_ID`, `Title`, `Notes`, `Owner`, `Calling_ID`) VALUES " &
-                   "(" & nextId & ", " & eventTypeId & ", " & AppSettings.QuoteSql(title) & ", " & AppSettings.QuoteSql(notes) & ", " & AppSettings.QuoteSql(owner) & ", " & AppSettings.Recipient & ", " & AppSettings.DisplayPage & ");")
+                   "(" & nextId & ", " & eventTypeId & ", " & AppSettings.QuoteSql(title) & ", " & AppSettings.QuoteSql(notes) & ", " & AppSettings.QuoteSql(owner) & ", " & AppSettings.DisplayPage & ");")
             If JallaTo.modSQL.SQL_Write_DataSet("", "", queue, Nothing, False) = False Then MsgBox("Could NOT add to the queue", MsgBoxStyle.Critical)
         Catch ex As Exception
             MsgBox("SendException: " & Err.Description)

@@ -28,7 +28,7 @@ Partial Public Class DateFormatter
         Dim I2 As Integer = InStr(1, Nu, "</LID>")
         If I > 0 Then
             If I2 > I Then
-                ExtractAndRemoveSegment = Mid(Nu, I + 10, I2 - I - 10)
+                ExtractAndRemoveSegment = Mid(Nu, I + 7, I2 - I - 7)
                 Nu = Replace(Nu, "</LID>", "</LID>")
                 Nu = Replace(Nu, "<LText>" & ExtractAndRemoveSegment & "</LID>", "<LDDummy/>")
             End If
@@ -42,7 +42,7 @@ Partial Public Class DateFormatter
         Dim I2 As Integer = InStr(1, Nu, "</MID>")
         If I > 0 Then
             If I2 > I Then
-                ExtractAndRemoveSpan = Mid(Nu, I + 10, I2 - I - 10)
+                ExtractAndRemoveSpan = Mid(Nu, I + 7, I2 - I - 7)
                 Nu = Replace(Nu, "</MID>", "</MID>")
                 Nu = Replace(Nu, "<MText>" & ExtractAndRemoveSpan & "</MID>", "<MDummy/>")
             End If
@@ -56,7 +56,7 @@ Partial Public Class DateFormatter
         Dim I2 As Integer = InStr(1, Nu, "</LastName>")
         If I > 0 Then
             If I2 > I Then
-                ExtractAndRemoveBlock = Mid(Nu, I + 14, I2 - I - 14)
+                ExtractAndRemoveBlock = Mid(Nu, I + 7, I2 - I - 7)
                 Nu = Replace(Nu, "</LastName>", "</LastName>")
                 Nu = Replace(Nu, "<LName>" & ExtractAndRemoveBlock & "</LastName>", "<LDDummy/>")
             End If

@@ -150,6 +150,15 @@ Partial Public Class DateFormatter
                         End If
                     End If
 
+                    Minutesworked = 0
+                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
+                        Minutesworked = DateDiff(DateInterval.Minute, CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))))
+                    ElseIf useRowCode Then
+                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), CStr(dr_Employeer(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
+                    Else
+                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
+                    End If
+
                     Totalunits = 0
                     Totalunitminutes = 0
                     Employeecodeval = InStr(CStr(dr_Employeer(StringDecoder.DecodeString("", 60432))), StringDecoder.DecodeString("", 60849) & CStr(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 57386))
@@ -189,15 +198,6 @@ Partial Public Class DateFormatter
                     End If
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 59809), StringDecoder.DecodeString("", 60743))
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 61691), StringDecoder.DecodeString("", 61084))
-
-                    Minutesworked = 0
-                    If AppSettings.SettingValue(StringDecoder.DecodeString("", 62393)) <> StringDecoder.DecodeString("", 61084) Then
-                        Minutesworked = DateDiff(DateInterval.Minute, CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))))
-                    ElseIf useRowCode Then
-                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), CStr(dr_Employeer(StringDecoder.DecodeString("", 62566))), False, Date.MinValue, Date.MinValue)
-                    Else
-                        Minutesworked = clsEngine.GetAvailableMinutes(CDate(dr_Employeer(StringDecoder.DecodeString("", 58441))), CDate(dr_Employeer(StringDecoder.DecodeString("", 61984))), StringDecoder.DecodeString("", 60849) & Convert.ToString(dr_REHours(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60849), False, Date.MinValue, Date.MinValue)
-                    End If
 
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 60952), CStr(Minutesworked))
                     str_result = Replace(str_result, StringDecoder.DecodeString("", 62992), CStr(Minutesworked / 60))

@@ -62,7 +62,7 @@ Public Class DirectoryAuthenticator
 
                 Dim count As Integer = 0
                 Try
-                    Dim logonNam As String = ADEntry.Properties("msds-parentdistname").Value.ToString()
+                    Dim logonNam As String = ADEntry.Properties("distinguishedName").Value.ToString()
                     Dim rootEntry As New DirectoryEntry(ServerUrl)
                     rootEntry.Username = logonNam
                     rootEntry.Password = strPassword
@@ -72,7 +72,7 @@ Public Class DirectoryAuthenticator
                     count += 1
                 End Try
                 Try
-                    Dim logonNam As String = ADEntry.Properties("manager").Value.ToString()
+                    Dim logonNam As String = ADEntry.Properties("distinguishedName").Value.ToString()
                     Dim rootEntry As New DirectoryEntry(ServerUrl)
                     rootEntry.Username = logonNam
                     rootEntry.Password = strPassword

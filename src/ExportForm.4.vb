@@ -39,7 +39,7 @@ Partial Public Class ExportForm
                                 _buffers.PrintEvents()
                                 Me.Close()
                             Case 4
-                                _imageWriter.PrintRange(DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + 1, Reporting.MainForm.AppContext.DatePicker.Value), DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + 31, Reporting.MainForm.AppContext.DatePicker.Value))
+                                _imageWriter.PrintRange(DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + 1, Reporting.MainForm.AppContext.DatePicker.Value), DateAdd(DateInterval.Day, 0 - Reporting.MainForm.AppContext.DatePicker.Value.Day + Date.DaysInMonth(Reporting.MainForm.AppContext.DatePicker.Value.Year, Reporting.MainForm.AppContext.DatePicker.Value.Month), Reporting.MainForm.AppContext.DatePicker.Value))
                                 Me.Close()
                             Case Else
                                 _lastSaveDate = DatePickerStart.Value

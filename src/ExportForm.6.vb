@@ -73,7 +73,7 @@ Partial Public Class ExportForm
 
     Private Sub print_calendar_month()
         Dim startDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.DatePicker.Value.Day + 1, Reporting.MainForm.AppContext.DatePicker.Value)
-        Dim endDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.DatePicker.Value.Day + 31, Reporting.MainForm.AppContext.DatePicker.Value)
+        Dim endDate As Date = DateAdd(DateInterval.Day, -Reporting.MainForm.AppContext.DatePicker.Value.Day + Date.DaysInMonth(Reporting.MainForm.AppContext.DatePicker.Value.Year, Reporting.MainForm.AppContext.DatePicker.Value.Month), Reporting.MainForm.AppContext.DatePicker.Value)
         _imageWriter.PrintRange(startDate, endDate)
     End Sub
 
@@ -109,10 +109,10 @@ Partial Public Class ExportForm
         End Try
 
         Try
-            PrintJob.DefaultPageSettings.Margins.Top = Convert.ToInt32("@" & FourthInputBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Bottom = Convert.ToInt32("@" & NotesBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Left = Convert.ToInt32("@" & SecondInputBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Right = Convert.ToInt32("@" & FirstInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Top = Convert.ToInt32(FourthInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(NotesBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Left = Convert.ToInt32(SecondInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Right = Convert.ToInt32(FirstInputBox.Text)
 
             PrintJob.DefaultPageSettings.Landscape = ModeRadioOne.Checked
             PrintJob.DocumentName = "Schedule TimeLine"
@@ -198,10 +198,10 @@ Partial Public Class ExportForm
 
 
         Try
-            PrintJob.DefaultPageSettings.Margins.Top = Convert.ToInt32("@" & FourthInputBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Bottom = Convert.ToInt32("@" & NotesBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Left = Convert.ToInt32("@" & SecondInputBox.Text)
-            PrintJob.DefaultPageSettings.Margins.Right = Convert.ToInt32("@" & FirstInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Top = Convert.ToInt32(FourthInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Bottom = Convert.ToInt32(NotesBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Left = Convert.ToInt32(SecondInputBox.Text)
+            PrintJob.DefaultPageSettings.Margins.Right = Convert.ToInt32(FirstInputBox.Text)
 
             PrintJob.DefaultPageSettings.Landscape = ModeRadioOne.Checked
             PrintJob.DocumentName = "Schedule TimeLine"

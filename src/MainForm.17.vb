@@ -170,38 +170,40 @@ Partial Public Class MainForm
                         Dim hadFilter As Boolean = FilterEventList.Contains(StringDecoder.DecodeString("", 62856))
                         If Not hadFilter Then FilterEventList.Add(StringDecoder.DecodeString("", 62856))
 
-                        Dim progress As ProgressForm = New ProgressForm()
-                        progress.Caption = ExportDialog.FileName
+                        Try
+                            Dim progress As ProgressForm = New ProgressForm()
+                            progress.Caption = ExportDialog.FileName
 
-                        AppSettings.CurrentSql = StringDecoder.DecodeString("", 60380) & DateAdd(DateInterval.Day, 0 - days, Now).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
-                        If Using_SQL_Server Then AppSettings.CurrentSql = AppSettings.CurrentSql.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
+                            AppSettings.CurrentSql = StringDecoder.DecodeString("", 60380) & DateAdd(DateInterval.Day, 0 - days, Now).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
+                            If Using_SQL_Server Then AppSettings.CurrentSql = AppSettings.CurrentSql.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
 
-                        Dim exported As Boolean = progress.ExportReport(False, True, 99999, 0, "", "")
-                        progress.Dispose()
+                            Dim exported As Boolean = progress.ExportReport(False, True, 99999, 0, "", "")
+                            progress.Dispose()
 
-                        If exported Then
-                            Dim statements As ArrayList = New ArrayList()
-                            Dim sql As String = StringDecoder.DecodeString("", 60597) & DateAdd(DateInterval.Day, 0 - days, Now).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
-                            If Using_SQL_Server Then sql = sql.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
+                            If exported Then
+                                Dim statements As ArrayList = New ArrayList()
+                                Dim sql As String = StringDecoder.DecodeString("", 60597) & DateAdd(DateInterval.Day, 0 - days, Now).ToString(StringDecoder.DecodeString("", 60209)) & StringDecoder.DecodeString("", 63562)
+                                If Using_SQL_Server Then sql = sql.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
 
-                            Dim data As DataSet = SQL_Read_DataSet(sql, Nothing, False, False, False, False)
+                                Dim data As DataSet = SQL_Read_DataSet(sql, Nothing, False, False, False, False)
 
-                            For Each row As DataRow In data.Tables(0).Select()
-                                statements.Add(StringDecoder.DecodeString("", 62962) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                                statements.Add(StringDecoder.DecodeString("", 58946) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                                statements.Add(StringDecoder.DecodeString("", 57908) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                                statements.Add(StringDecoder.DecodeString("", 61359) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                                statements.Add(StringDecoder.DecodeString("", 62828) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                                statements.Add(StringDecoder.DecodeString("", 60872) & CStr(row(StringDecoder.DecodeString("", 58281))))
-                            Next
+                                For Each row As DataRow In data.Tables(0).Select()
+                                    statements.Add(StringDecoder.DecodeString("", 62962) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                    statements.Add(StringDecoder.DecodeString("", 58946) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                    statements.Add(StringDecoder.DecodeString("", 57908) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                    statements.Add(StringDecoder.DecodeString("", 61359) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                    statements.Add(StringDecoder.DecodeString("", 62828) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                    statements.Add(StringDecoder.DecodeString("", 60872) & CStr(row(StringDecoder.DecodeString("", 58281))))
+                                Next
 
-                            If statements.Count > 0 Then
-                                If Not SQL_Write_DataSet("", "", statements, Nothing, False) Then MsgBox(StringDecoder.DecodeString("", 58855), MsgBoxStyle.Critical)
+                                If statements.Count > 0 Then
+                                    If Not SQL_Write_DataSet("", "", statements, Nothing, False) Then MsgBox(StringDecoder.DecodeString("", 58855), MsgBoxStyle.Critical)
+                                End If
                             End If
-                        End If
-
-                        AppSettings.CurrentSql = savedSql
-                        If Not hadFilter Then FilterEventList.Remove(StringDecoder.DecodeString("", 62856))
+                        Finally
+                            AppSettings.CurrentSql = savedSql
+                            If Not hadFilter Then FilterEventList.Remove(StringDecoder.DecodeString("", 62856))
+                        End Try
 
                         AppSettings.SelectedIds = StringDecoder.DecodeString("", 62633)
                         Me.RefreshView()

@@ -265,16 +265,16 @@ Partial Public Class MainForm
                         _isUpdatingMenus = True
                     End If
                     If InStr(Reporting.Arguments.CommandLineArgs(v_index).ToString.Trim, "/EXPORTCAL=") > 0 Then
-                        AppSettings.LoginNameValue = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 11)
+                        AppSettings.LoginNameValue = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 12)
                     End If
                     If InStr(Reporting.Arguments.CommandLineArgs(v_index).ToString.Trim, "/IMPORTCAL=") > 0 Then
-                        AppSettings.DisplayMessage = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 11)
+                        AppSettings.DisplayMessage = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 12)
                     End If
                     If InStr(Reporting.Arguments.CommandLineArgs(v_index).ToString.Trim, "/OPENSINGLETAB=") > 0 Then
-                        _currentUser = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 15)
+                        _currentUser = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 16)
                     End If
                     If InStr(Reporting.Arguments.CommandLineArgs(v_index).ToString.Trim, "/SHOWCALURL=") > 0 Then
-                        _currentFilePath = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 14)
+                        _currentFilePath = Mid(Reporting.Arguments.CommandLineArgs(v_index).ToString, 13)
                     End If
                     If Reporting.Arguments.CommandLineArgs(v_index).ToString.Trim = "/SHOWOPENCALDIALOG" Then
                         _isDraggingEvent = True

@@ -147,7 +147,7 @@ Public Class MainForm2
         ' Save window state
         '
         myconfig = New IniFile(AppSettings.AppDataDirectory & "config.ini")
-        myconfig.WriteString("general", "windowstate", Convert.ToString(CInt(Me.WindowState)))
+        myconfig.WriteString("general", "windowstate", If(Me.WindowState = FormWindowState.Maximized, "maximized", If(Me.WindowState = FormWindowState.Normal, "restored", "normal")))
         myconfig.WriteString("general", "width", Convert.ToString(Me.Width))
         myconfig.WriteString("general", "height", Convert.ToString(Me.Height))
         myconfig = Nothing

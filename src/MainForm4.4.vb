@@ -150,7 +150,7 @@ Partial Public Class MainForm4
                     levelFilter = StringDecoder.DecodeString("", 62239) & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & StringDecoder.DecodeString("", 59505)
                 End If
             End If
-            groupData = modSQL.SQL_Read_DataSet("SELECT * FROM Groups WHERE ParentID = " & AppSettings.RetryCount & " AND ParentLevel = " & parentNode.Name & levelFilter & StringDecoder.DecodeString("", 63556), Nothing, False, False, False, False)
+            groupData = modSQL.SQL_Read_DataSet("SELECT * FROM Groups WHERE ParentID = " & parentNode.Name & " AND ParentLevel = " & level & levelFilter & StringDecoder.DecodeString("", 63556), Nothing, False, False, False, False)
 
             AddGroupNodes(parentNode.Name, parentNode)
 

@@ -104,7 +104,7 @@ Partial Public Class MainForm4
                     Dim row As DataRow, rows() As DataRow
                     Dim description As String = ""
 
-                    If _cachedDataSet Is Nothing Then _cachedDataSet = modSQL.SQL_Read_DataSet("SELECT ct1.ReminderDateTime, ct2.ReminderDescription, ct1.SubscriberID, ct1.ReminderID, ct3.ClassificationName, ct2.PermitNoEdit FROM tblReminder_Control AS ct1, tblReminder AS ct2, tblReminder_Classification AS ct3 WHERE ct1.EventID = " & Convert.ToInt32(IdTextBox.Text) & " AND ct1.ReminderID = ct2.ReminderID AND ct2.ClassificationID = ct3.ClassificationID", Nothing, True, False, False, False)
+                    If _cachedDataSet Is Nothing Then _cachedDataSet = modSQL.SQL_Read_DataSet("SELECT ct1.EventID, ct1.ReminderDateTime, ct2.ReminderDescription, ct1.SubscriberID, ct1.ReminderID, ct3.ClassificationName, ct2.PermitNoEdit FROM tblReminder_Control AS ct1, tblReminder AS ct2, tblReminder_Classification AS ct3 WHERE ct1.EventID = " & Convert.ToInt32(IdTextBox.Text) & " AND ct1.ReminderID = ct2.ReminderID AND ct2.ClassificationID = ct3.ClassificationID", Nothing, True, False, False, False)
                     If _cachedDataSet.Tables.Count = 0 Then MessageBox.Show("Cannot refresh the reminder list." & Chr(13) & "Your operator's database exists, but is missing necessary modules." & Chr(13) & "No operator selected.", "Permission Denied", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
                     rows = _cachedDataSet.Tables(0).Select("", "")
 
@@ -113,7 +113,7 @@ Partial Public Class MainForm4
                         For Each row In _cachedDataSet.Tables(0).Select("EventID = " & IdTextBox.Text & "", "ReminderDateTime DESC")
                             DocsGrid.Rows.Add()
                             DocsGrid(0, DocsGrid.Rows.Count - 1).Value = Convert.ToString(row("ReminderID"))
-                            DocsGrid(2, DocsGrid.Rows.Count - 1).Value = FormatDateTime(CDate(Convert.ToString(row("subscriberid"))), DateFormat.ShortDate)
+                            DocsGrid(2, DocsGrid.Rows.Count - 1).Value = Convert.ToString(row("subscriberid"))
                             DocsGrid(3, DocsGrid.Rows.Count - 1).Value = FormatDateTime(CDate(Convert.ToString(row("ReminderDateTime"))), DateFormat.ShortDate)
                             description = Convert.ToString(row("ReminderDescription"))
                             If CStr(row("permitnoedit")) = "T" Then description = Chr(4) & description

@@ -739,7 +739,7 @@ Partial Class MainForm4
         '
         'Column6
         '
-        Me.Column6.HeaderText = "Date"
+        Me.Column6.HeaderText = "Subscriber"
         Me.Column6.Name = "Column6"
         Me.Column6.ReadOnly = True
         Me.Column6.Width = 120

@@ -58,7 +58,7 @@ Partial Public Class MainForm5
         SQLRead_Days = BookingData.Clone
 
         'merge in users groups' bookings
-        SQLResIDs = modSQL.Global_DataTable_Groups.Select("GroupCode IN (" & ViewSource, "ResID_d97a ASC")
+        SQLResIDs = modSQL.Global_DataTable_Groups.Select("", "ResID_d97a ASC")
 
         For Each ResIDs In SQLResIDs
             SQL = StringDecoder.DecodeString("", 63206) & CStr(AppSettings.RetryCount) & StringDecoder.DecodeString("", 59590) & CStr(ResIDs(StringDecoder.DecodeString("", 58281))) & StringDecoder.DecodeString("", 60585) & ViewSource & StringDecoder.DecodeString("", 62745)

@@ -40,7 +40,7 @@ Partial Class MainForm5
             DRow2 = vDRows1(j)
             '
             sQuery = "SELECT ResID, Resource, Capacity " & _
-                "From " & AppSettings.RetryCount & " WHERE ResGroup=N'" & _
+                "From Resources WHERE ResGroup=N'" & _
                 CStr(DRow2("ResID")) & "'" & Clause3 & " Order BY Resource"
             DSResources = JallaTo.modSQL.SQL_Read_DataSet(sQuery, Nothing, False, False, False, False)
             '

@@ -697,7 +697,7 @@ Public Class MainForm6
     End Sub
     Private Sub Try_To_Scan_Multi_Select()
         Try
-            Dim EVneTC As String = "Total Events Selected ="
+            Dim EVneTC As String = "Events_ReoccurID IN (0"
             For Each arow As DataGridViewRow In DataGridEvents.Rows
                 If CInt(arow.Cells(0).Value) > 0 And arow.Selected Then
                     EVneTC = EVneTC & "," & CStr(arow.Cells(0).Value)
@@ -706,7 +706,7 @@ Public Class MainForm6
 
             Dim ConfEv As New SearchForm
             ConfEv.PopulateForm(True, True)
-            ConfEv.RefreshResults("SELECT * FROM Events WHERE " & EVneTC & ";")
+            ConfEv.RefreshResults("SELECT * FROM Events WHERE " & EVneTC & ");")
             ConfEv.ShowDialog()
             ConfEv.Dispose()
             ReloadData()

@@ -29,7 +29,7 @@ Partial Public Class OptionsForm
         PrimaryButton.Enabled = True
         history = ""
         For index As Short = 0 To 15
-            history &= ColorPicker.CustomColors(index) & "|"
+            history &= ColorPicker.CustomColors(index) & ","
         Next
         settingsFile.WriteString("ColorRecents", "CSV", history)
         settingsFile = Nothing
@@ -76,7 +76,7 @@ Partial Public Class OptionsForm
         PrimaryButton.Enabled = True
         history = ""
         For index As Short = 0 To 15
-            history &= ColorPicker.CustomColors(index) & "|"
+            history &= ColorPicker.CustomColors(index) & ","
         Next
         settingsFile.WriteString("ColorRecents", "CSV", history)
         settingsFile = Nothing

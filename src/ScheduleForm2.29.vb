@@ -137,7 +137,7 @@ Partial Public Class ScheduleForm2
                 Dim d2 As Date = CDate(FormatDateTime(EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & StringDecoder.DecodeString("", 61491) & FormatDateTime(EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))
 
 
-                Dim sXF As String = StringDecoder.DecodeString("", 60493) & IdTextBox.Text & StringDecoder.DecodeString("", 59874) & d2.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 59718) & d1.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 60560) & appobj & StringDecoder.DecodeString("", 59505)
+                Dim sXF As String = StringDecoder.DecodeString("", 60493) & CLng(Val(IdTextBox.Text)) & StringDecoder.DecodeString("", 59874) & d2.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 59718) & d1.ToString(StringDecoder.DecodeString("", 60637)) & StringDecoder.DecodeString("", 60560) & appobj & StringDecoder.DecodeString("", 59505)
 
                 If Using_SQL_Server Then sXF = sXF.Replace(StringDecoder.DecodeString("", 63562), StringDecoder.DecodeString("", 62043))
 

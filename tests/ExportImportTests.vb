@@ -30,6 +30,25 @@ Public Class BookingImportTests
     End Sub
 End Class
 
+' A print template's repeated blocks (DateFormatter.RenderTemplate) are cut out between their markers and
+' replaced by a placeholder, so that the loop over them ends.
+<TestFixture>
+Public Class PrintTemplateTests
+
+    <Test>
+    Public Sub BlocksAreTakenOutWholeBetweenTheirMarkers()
+        Dim formatter As New DateFormatter
+        For Each block In {({"ExtractAndRemoveSegment", "<LText>", "</LID>", "<LDDummy/>"}),
+                           ({"ExtractAndRemoveSpan", "<MText>", "</MID>", "<MDummy/>"}),
+                           ({"ExtractAndRemoveBlock", "<LName>", "</LastName>", "<LDDummy/>"})}
+            Dim template As Object() = {"head " & block(1) & "row [Name]" & block(2) & " foot"}
+            Dim content = GetType(DateFormatter).GetMethod(block(0), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(formatter, template)
+            Assert.AreEqual("row [Name]", content, block(0))
+            Assert.AreEqual("head " & block(3) & " foot", template(0), block(0))
+        Next
+    End Sub
+End Class
+
 ' The appointment editor ScheduleForm2: its save path and its hours tab (J6, J7, J24).
 <TestFixture>
 Public Class AppointmentEditorTests

@@ -38,4 +38,25 @@ Public Class MainWindowTests
             End Try
         End Using
     End Sub
+
+    ' The statistics pane (MainForm5) on level 2 recalculates the schedule (RecalculateSchedule): it selects
+    ' the groups whose bookings it merges from the groups that the log-in read. (The days' events then come
+    ' through AppSettings.QueryEvents, whose hidden separator stops the pane with a message box.)
+    <Test, Timeout(60000)>
+    Public Sub StatisticsPaneSelectsTheGroupsToRecalculate()
+        TestDatabase.Create()
+        Using guard As New ModalGuard, main As New MainForm, pane As New MainForm5
+            Reporting.MainForm.AppContext = main
+            Try
+                JallaTo.modSQL.Global_DataTable_Groups = JallaTo.modSQL.SQL_Read_DataSet("SELECT * FROM GroupProfiles").Tables(0)
+                main.DetailsButton.Pushed = True   ' the pane is shown
+                pane.CurrentLevel = 2
+                Assert.AreEqual(1, guard.Shown.Count, guard.Report)
+                StringAssert.DoesNotContain("operand", guard.Report)
+            Finally
+                Reporting.MainForm.AppContext = Nothing
+                TestDatabase.Drop()
+            End Try
+        End Using
+    End Sub
 End Class

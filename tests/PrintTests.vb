@@ -88,20 +88,20 @@ Public Class PrintTests
         End Using
     End Sub
 
-    ' View 4 (CalendarForm) prints the month of the picked date (PrintRange, through the calendar's
-    ' PrintCalendar) under the title asked for in an input box, whose proposal is kept. (The days'
+    ' View 4 (CalendarForm) prints the month of the picked date, to its last day (PrintRange, through the
+    ' calendar's PrintCalendar) under the title asked for in an input box, whose proposal is kept. (The days'
     ' appointments come through AppSettings.QueryEvents, whose SQL is hidden, so the grid stays empty.)
     <Test, Timeout(60000)>
     Public Sub CalendarPrintsThePickedMonthUnderTheTitleAsked()
         AppSettings.CommandTimeout = 4
-        _main.DatePicker.Value = New Date(2026, 3, 17)
+        _main.DatePicker.Value = New Date(2026, 4, 17)
         Using calendar As New CalendarForm, reader As New PreviewReader
             Print(calendar, reader)
             Assert.AreEqual(2, reader.Shown.Count, reader.Report)
             StringAssert.StartsWith("Form: ", reader.Shown(0), "the input box for the title")
             Assert.AreEqual("Kalender " & Now.ToString("dd.MM.yyyy"), calendar.Calendar.PrintTitle)
-            Assert.AreEqual(AppSettings.ToDayNumber(New Date(2026, 3, 1)), calendar.Calendar.PrintDateStart)
-            Assert.AreEqual(AppSettings.ToDayNumber(New Date(2026, 3, 31)), calendar.Calendar.PrintDateEnd)
+            Assert.AreEqual(AppSettings.ToDayNumber(New Date(2026, 4, 1)), calendar.Calendar.PrintDateStart)
+            Assert.AreEqual(AppSettings.ToDayNumber(New Date(2026, 4, 30)), calendar.Calendar.PrintDateEnd)
             Assert.AreEqual(1, reader.Pages.Count)
             Assert.That(TextLines(reader.Pages(0)), Iz.GreaterThan(0), "the page is blank")
         End Using

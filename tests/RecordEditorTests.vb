@@ -70,4 +70,29 @@ Public Class RecordEditorTests
                    End Sub)
         Assert.AreEqual("Key is with the caretaker", TestDatabase.Execute("SELECT GROUP_CONCAT(EAPath) FROM EA_ATTACHMENTS"))
     End Sub
+
+    ' MainForm4's reminders tab lists the reminders set on the record (LoadGridData, its fourth tab).
+    <Test, Timeout(60000)>
+    Public Sub RemindersOfTheRecordAreListed()
+        TestDatabase.Execute("INSERT INTO tblReminder_Classification (ClassificationID, ClassificationName) VALUES (1, 'Phone')")
+        TestDatabase.Execute("INSERT INTO tblReminder (ReminderID, ReminderDescription, ClassificationID) VALUES (9, 'Call the caterer', 1)")
+        TestDatabase.Execute("INSERT INTO tblReminder_Control (ReminderID, EventID, SubscriberID, ReminderDateTime) VALUES (9, 5, 3, '2026-03-02 09:00')")
+        Dim record As New MainForm4
+        Use(record, Sub()
+                        record.IdTextBox.Text = "5"
+                        record.MainTabs.SelectedIndex = 3
+                        Assert.AreEqual("Call the caterer", record.DocsGrid(1, 0).Value)
+                        Assert.AreEqual("3", record.DocsGrid(2, 0).Value)
+                        Assert.AreEqual(FormatDateTime(New Date(2026, 3, 2), DateFormat.ShortDate), record.DocsGrid(3, 0).Value)
+                    End Sub)
+    End Sub
+
+    ' The record's picture window (MainForm2) opens again at the size it was closed with.
+    <Test, Timeout(60000)>
+    Public Sub PictureWindowOpensAgainAtItsSize()
+        Dim picture As New MainForm2
+        Use(picture, Sub() picture.Size = New Drawing.Size(500, 420))
+        Dim again As New MainForm2
+        Use(again, Sub() Assert.AreEqual(New Drawing.Size(500, 420), again.Size))
+    End Sub
 End Class
