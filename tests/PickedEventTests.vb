@@ -54,13 +54,14 @@ Public Class PickedEventTests
         Using guard As New ModalGuard
             Dim options As New OptionsForm
             Try
+                Dim click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 options.ColorSampleLabel.BackColor = Drawing.Color.Red
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(options.ColorSampleLabel, {EventArgs.Empty})
+                click.Invoke(options.ColorSampleLabel, {EventArgs.Empty})
                 StringAssert.Contains("OptionsForm.OnChooseColorClick", guard.Report)
                 Assert.AreEqual(Drawing.Color.Red.ToArgb(), options.ColorSampleLabel.ForeColor.ToArgb())
                 ' a second pick reads back the custom colours that the first one kept
                 guard.Shown.Clear()
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(options.ColorSampleLabel, {EventArgs.Empty})
+                click.Invoke(options.ColorSampleLabel, {EventArgs.Empty})
                 Assert.AreEqual(1, guard.Shown.Count, guard.Report)   ' the picker alone, no error box
             Finally
                 options.Dispose()
