@@ -81,7 +81,7 @@ Partial Public Class ScheduleForm2
                 'need to get a list of the black resources resources
                 Dim TestBlack As String = ""
                 ds2 = SQL_Read_DataSet(StringDecoder.DecodeString("", 60946) & TestBlack & StringDecoder.DecodeString("", 57351) & strRedRes & "))", Nothing, False, False, False, False)
-                ds3 = SQL_Read_DataSet("select ResourceID , PARENTID from resources Where  PARENTID IN (" & strBlackRes & "))", Nothing, False, False, False, False)
+                ds3 = SQL_Read_DataSet("select ResourceID , PARENTID from resources Where  PARENTID IN (" & strBlackRes & ")", Nothing, False, False, False, False)
                 Dim bevents As Integer = 0
                 Dim revents As Integer = 0
 

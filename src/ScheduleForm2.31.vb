@@ -144,7 +144,7 @@ Partial Public Class ScheduleForm2
                 If ApplyGroupColor(node.Name) Then
                     _sourceText = _sourceText & StringDecoder.DecodeString("", 60849) & node.Name & StringDecoder.DecodeString("", 60849)
                     node.Text = CStr(itemRows(0)(StringDecoder.DecodeString("", 61316)))
-                    If CInt(quantity) > 0 Then
+                    If Val(quantity) > 0 Then
                         node.Text = node.Text & StringDecoder.DecodeString("", 63623) & quantity & StringDecoder.DecodeString("", 58796)
                         _editedText = _editedText & StringDecoder.DecodeString("", 60849) & node.Name & StringDecoder.DecodeString("", 57386) & quantity & StringDecoder.DecodeString("", 60849)
                     End If

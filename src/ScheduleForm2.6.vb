@@ -83,7 +83,7 @@ Partial Public Class ScheduleForm2
                     _hasChanges = True
                 End If
             Else
-                SQL_Write_DataSet("", "INSERT INTO am_appointment (idam_appointment,use,Computer,ProgramName,LastEdit) VALUES (" & IdTextBox.Text & "," & AppSettings.DisplayPage & "@" & System.Environment.MachineName & "," & AppSettings.AddSingleQuotes(AppSettings.Subject & " " & AppSettings.HostName) & "," & Now.ToString("yyyy-MM-dd HH:mm:ss") & ")", Nothing, Nothing, False)
+                SQL_Write_DataSet("", "INSERT INTO am_appointment (idam_appointment,[use],Computer,ProgramName,LastEdit) VALUES (" & IdTextBox.Text & ",'session_" & AppSettings.DisplayPage & "@" & System.Environment.MachineName & "','" & System.Environment.MachineName & "','" & AppSettings.AddSingleQuotes(AppSettings.Subject & " " & AppSettings.HostName) & "','" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", Nothing, Nothing, False)
             End If
             rows = Nothing
         End If

@@ -196,8 +196,8 @@ Partial Public Class ScheduleForm2
         If File.Exists(_imagePath) Then
             ImagePicture.ImageLocation = _imagePath
         ElseIf Len(_imagePath) > 22 Then
-            If _imagePath.Substring(0, 21) = "VByte_Array_String_" Then
-                ImagePicture.Image = DecodeBase64Image(_imagePath.Substring(22))
+            If _imagePath.Substring(0, 19) = "VByte_Array_String_" Then
+                ImagePicture.Image = DecodeBase64Image(_imagePath.Substring(19))
             End If
         End If
     End Sub

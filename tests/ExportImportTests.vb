@@ -83,6 +83,25 @@ Public Class AppointmentEditorTests
         End Using
     End Sub
 
+    ' Opening an appointment that no one is editing writes its edit lock: this session at this computer.
+    <Test, Timeout(60000)>
+    Public Sub OpeningAnAppointmentWritesItsEditLock()
+        TestDatabase.Create()
+        Try
+            Using form As ScheduleForm2 = CreateEditor(), main As New MainForm
+                Reporting.MainForm.AppContext = main
+                form.IdTextBox.Text = "7"
+                Using guard As New ModalGuard
+                    form.Show()
+                End Using
+                Reporting.MainForm.AppContext = Nothing
+                Assert.AreEqual("session_" & AppSettings.DisplayPage & "@" & Environment.MachineName, TestDatabase.Execute("SELECT `use` FROM am_appointment WHERE idam_appointment = 7"))
+            End Using
+        Finally
+            TestDatabase.Drop()
+        End Try
+    End Sub
+
     ' The hours tab of an event (RefreshHours, run when the tab is chosen) lists the event's cost entries from
     ' Projects_Employees and shows their total in the price box.
     <Test, Timeout(60000)>
