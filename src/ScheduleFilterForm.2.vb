@@ -105,7 +105,7 @@ Partial Public Class ScheduleFilterForm
                 Next
 
 
-                If Len(Filter_Event_SQL) > 1 Then Filter_Event_SQL = "AND (" + Filter_Event_SQL.Substring(0, Len(Filter_Event_SQL) - 3) + ")"
+                If Len(Filter_Event_SQL) > 1 Then Filter_Event_SQL = "AND (" + Filter_Event_SQL.Substring(4, Len(Filter_Event_SQL) - 5) + ")"
             Else
                 If FilterEventList.Contains("Holiday") = True Then
                     count = 0
@@ -127,7 +127,7 @@ Partial Public Class ScheduleFilterForm
                         End If
                     Next
 
-                    If Len(Filter_Event_SQL) > 1 Then Filter_Event_SQL = "AND (" + Filter_Event_SQL.Substring(0, Len(Filter_Event_SQL) - 3) + ")"
+                    If Len(Filter_Event_SQL) > 1 Then Filter_Event_SQL = "AND (" + Filter_Event_SQL.Substring(4, Len(Filter_Event_SQL) - 5) + ")"
                 End If
             End If
         End If

@@ -95,6 +95,7 @@ Partial Public Class ScheduleFilterForm
 
         If CalendarDataSet.Tables.Count = 0 Then
             'nothing happens here, folder was most likely deleted
+            _isLoading = False
             Exit Sub
         End If
 

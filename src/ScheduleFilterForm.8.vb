@@ -63,7 +63,7 @@ Partial Public Class ScheduleFilterForm
                 Ds_Wrk.Merge(Ds_Event)
             End If
 
-            search = "SELECT E.* FROM " & CStr(AppSettings.RetryCount)
+            search = "SELECT TOP " & CStr(AppSettings.RetryCount) & " E.* FROM "
             search &= StringDecoder.DecodeString("", 57528)
             search &= AppSettings.JoinColumnValues(Nothing, Nothing, Filter_Event_SQL, False)
             search &= " Order By E.Group;"

@@ -621,7 +621,7 @@ Public Class ScheduleForm
                     If openItems.Count <= 0 Then
                         If Not blnCommandLine Then
                             MessageBox.Show(StringDecoder.DecodeString("", 63648) & strParts(2) & StringDecoder.DecodeString("", 62043), StringDecoder.DecodeString("", 58085), MessageBoxButtons.OK, MessageBoxIcon.Information)
-                            Exit For
+                            Continue For
                         End If
                     ElseIf openItems.Count > 0 Then
                         If Not blnCommandLine Then

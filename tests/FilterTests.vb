@@ -1,7 +1,8 @@
 ' The schedule filter (J12): what ScheduleFilterForm hands the views when its dialog closes
 ' (modSQL.Filter_Resource_SQL built from the chosen resource ids) and the filter file it saves.
-' Not covered: hidden event types (Filter_Event_SQL goes through AppSettings.ReplaceDateTokens, whose
-' hidden date markers make it throw for any condition), loading a filter file (its hidden section markers
+' Hidden event types are checked only as far as the condition that BuildFilterSql builds (it then goes
+' through AppSettings.ReplaceDateTokens, whose hidden date markers make it throw for any condition).
+' Not covered: loading a filter file (its hidden section markers
 ' leave every line unread and end in a message box) and the dialog's Load (its trees come from a hidden
 ' DataTable.Select expression that ends in a message box).
 <TestFixture>
@@ -68,6 +69,40 @@ Public Class FilterTests
             CollectionAssert.AreEqual({"", "3", "15", "", "4"}, IO.File.ReadAllLines(file))
         Finally
             If IO.File.Exists(file) Then IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub HiddenEventTypesBecomeOneBracketedCondition()
+        JallaTo.modSQL.FilterEventList.AddRange({"4", "7"})
+        Try
+            GetType(ScheduleFilterForm).GetMethod("BuildFilterSql", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_form, Nothing)
+        Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is FormatException
+        End Try
+        Assert.AreEqual("AND (eventtype <> '4' AND eventtype <> '7')", JallaTo.modSQL.Filter_Event_SQL)
+    End Sub
+
+    ' A resource whose read returns no table (here its query is a hidden text and fails) leaves the next
+    ' expanded resource to be filled in all the same (its stand-in child is cleared).
+    <Test, Timeout(60000)>
+    Public Sub ResourceThatReadsNoTableLetsTheNextOneExpand()
+        TestDatabase.Create()
+        Dim groups As DataTable = JallaTo.modSQL.Global_DataTable_Groups
+        Try
+            JallaTo.modSQL.Global_DataTable_Groups = New DataTable()
+            JallaTo.modSQL.Global_DataTable_Groups.Columns.Add("GROUPID", GetType(Integer))
+            Dim first As TreeNode = _form.ResourceTree.Nodes.Add("5", "Rooms"), second As TreeNode = _form.ResourceTree.Nodes.Add("6", "Vans")
+            first.Nodes.Add("", "_G")
+            second.Nodes.Add("", "_G")
+            Using guard As New ModalGuard
+                first.Expand()
+                second.Expand()
+                Assert.AreEqual("", guard.Report, "a message box opened")
+            End Using
+            Assert.AreEqual(0, second.Nodes.Count)
+        Finally
+            JallaTo.modSQL.Global_DataTable_Groups = groups
+            TestDatabase.Drop()
         End Try
     End Sub
 
