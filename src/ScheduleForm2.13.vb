@@ -25,6 +25,7 @@ Partial Public Class ScheduleForm2
             For Each reservationText In reservationNumbers.Split(",")
                 If IsNumeric(reservationText) Then
                     If CInt(reservationText) > 0 Then
+                        If found = 1 Then reservationFilter &= " OR "
                         reservationFilter &= "ReservationNumber=" & reservationText
                         found = 1
                     End If
@@ -40,16 +41,17 @@ Partial Public Class ScheduleForm2
                 endTime = DateAdd(DateInterval.Minute, bufferMinutes, endTime)
                 startTime = DateAdd(DateInterval.Minute, -bufferMinutes, startTime)
                 query = ""
-                query = "select distinct reservations.Name, appointments.* from appointments,reservations where " & reservationFilter & ") AND reservations.ReservationNumber=appointments.Reservation"
+                query = "select distinct reservations.Name, appointments.* from appointments,reservations where reservations.ReservationNumber IN (" & reservationFilter & ") AND reservations.ReservationNumber=appointments.Reservation"
                 reservationData = SQL_Read_DataSet(query, Nothing, False, False, False, False)
                 reservationFilter = "SELECT ReservationNumber from reservations where "
                 found = 0
                 For Each reservationRow In reservationData.Tables(0).Select
+                    If found = 1 Then reservationFilter &= " OR "
                     reservationFilter &= "ReservationNumber=" & CStr(reservationRow.Item("ReservationNumber"))
                     found = 1
                 Next
                 If found = 1 Then
-                    query = "select distinct reservations.Name, appointments.RoomNumber, appointments.AppointmentID, appointments.Length,appointments.Text, appointments.BeginDate from appointments,reservations where Appointments.BeginDate<'" & endTime.ToString("yyyy-MM-dd HH:mm:ss") & "' AND Appointments.EndDate>'" & startTime.ToString("yyyy-MM-dd HH:mm:ss") & "' AND reservations.ReservationNumber=appointments.Reservation AND appointments.AppointmentID<>" & _expandDepth & " AND (" & reservationFilter & ")"
+                    query = "select distinct reservations.Name, appointments.RoomNumber, appointments.AppointmentID, appointments.Length,appointments.Text, appointments.BeginDate from appointments,reservations where Appointments.BeginDate<'" & endTime.ToString("yyyy-MM-dd HH:mm:ss") & "' AND Appointments.EndDate>'" & startTime.ToString("yyyy-MM-dd HH:mm:ss") & "' AND reservations.ReservationNumber=appointments.Reservation AND appointments.AppointmentID<>" & _expandDepth & " AND reservations.ReservationNumber IN (" & reservationFilter & ")"
                     If Using_SQL_Server Then query = query.Replace(" from appointments,", " FROM appointments WITH(NOLOCK),")
                     overlapData = SQL_Read_DataSet(query, Nothing, False, False, False, False)
                     usedCount = 0

@@ -49,7 +49,7 @@ Partial Public Class ScheduleForm2
 
                 lg.CodeTextBox.Text = IdTextBox.Text
 
-                If answer = Windows.Forms.DialogResult.No Then 'copy the filter settings
+                If answer = Windows.Forms.DialogResult.Yes Then 'copy the filter settings
                     lg.StartDatePicker.Value = Me.StartDatePicker.Value
                     lg.StartTimePicker.Value = Me.StartTimePicker.Value
                     lg.EndDatePicker.Value = Me.EndDatePicker.Value

@@ -207,7 +207,7 @@ Partial Public Class ScheduleForm2
                                 msc1(3) = msc1(3).Replace("[EndPrevious", DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime))).ToString("yyyy-MM-dd HH:mm:ss"))
                             End If
                             If Using_SQL_Server Then
-                                msc1(3) = msc1(3).Replace("[DECRYPT]", "ENCRYPTBYPASSPHRASE")
+                                msc1(3) = msc1(3).Replace("[DECRYPT]", "DECRYPTBYPASSPHRASE")
                             End If
                             tmpdt5 = DateAdd(DateInterval.Minute, 0 - CInt(msc1(4)), CDate(FormatDateTime(Me.StartDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.StartTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
                             tmpdt6 = DateAdd(DateInterval.Minute, CInt(msc1(4)), CDate(FormatDateTime(Me.EndDatePicker.Value, Microsoft.VisualBasic.DateFormat.ShortDate) & " " & FormatDateTime(Me.EndTimePicker.Value, Microsoft.VisualBasic.DateFormat.LongTime)))
@@ -264,13 +264,13 @@ Partial Public Class ScheduleForm2
                             End If
                         ElseIf msc1(1) = "SQLFIRST" Then
                             If Using_SQL_Server Then
-                                msc1(3) = msc1(3).Replace("[DECRYPT]", "ENCRYPTBYPASSPHRASE")
+                                msc1(3) = msc1(3).Replace("[DECRYPT]", "DECRYPTBYPASSPHRASE")
                             End If
                             ds = SQL_Read_DataSet(msc1(3), Nothing, False, False, False, False)
                             _totalAmount += ds.Tables(0).Rows.Count
                         ElseIf msc1(1) = "SQLSUMMINUTES" Then
                             If Using_SQL_Server Then
-                                msc1(3) = msc1(3).Replace("[DECRYPT]", "ENCRYPTBYPASSPHRASE")
+                                msc1(3) = msc1(3).Replace("[DECRYPT]", "DECRYPTBYPASSPHRASE")
                             End If
                             ds = SQL_Read_DataSet(msc1(3), Nothing, False, False, False, False)
                             For Each dr In ds.Tables(0).Select()

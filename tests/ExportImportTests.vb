@@ -108,4 +108,24 @@ Public Class AppointmentEditorTests
             TestDatabase.Drop()
         End Try
     End Sub
+
+    ' Saving checks the chosen reservations, a comma list of their numbers, for overlapping bookings
+    ' (CollectConflicts); with two numbers its queries run, and reservations with no bookings give no conflict.
+    <Test, Timeout(60000)>
+    Public Sub ConflictCheckRunsForTwoReservations()
+        TestDatabase.Create()
+        Try
+            TestDatabase.Execute("INSERT INTO reservations (ReservationNumber, Name) VALUES (1, 'Room A'), (2, 'Room B')")
+            Using form As ScheduleForm2 = CreateEditor()
+                form.CodeBox.Text = "0,0,0,0,0" ' the event's time zone code: none
+                Using guard As New ModalGuard
+                    Dim found = GetType(ScheduleForm2).GetMethod("CollectConflicts", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, New Object() {"", "", "1,2"})
+                    Assert.AreEqual("", guard.Report, "a message box opened")
+                    Assert.IsFalse(CBool(found))
+                End Using
+            End Using
+        Finally
+            TestDatabase.Drop()
+        End Try
+    End Sub
 End Class
