@@ -289,6 +289,8 @@ Partial Public Class ProgressForm
                     If colExecuteCommands.Count > 0 Then
                         If Not SQL_Write_DataSet("", "", colExecuteCommands, Nothing, False) Then
                             If Not pbSilent Then MsgBox("Save  failed", MsgBoxStyle.Critical)
+                            SaveScheduleChanges = False
+                            Exit Function
                         End If
                     Else
                         If Not pbSilent Then

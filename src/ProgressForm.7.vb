@@ -42,6 +42,7 @@ Partial Public Class ProgressForm
 
                 If UCase(fields(0)) = StringDecoder.DecodeString("", 62551) And UCase(fields(2)) = StringDecoder.DecodeString("", 59770) Then
                     fields(3) = StringDecoder.DecodeString("", 58112)
+                    output.Append(StringDecoder.DecodeString("", 60166) & Join(fields, StringDecoder.DecodeString("", 57951) & StringDecoder.DecodeString("", 60166)) & StringDecoder.DecodeString("", 57951) & StringDecoder.DecodeString("", 61925))
                 ElseIf UCase(fields(0)) = StringDecoder.DecodeString("", 63726) Then
                     output.Append(StringDecoder.DecodeString("", 63473) & fields(1) & StringDecoder.DecodeString("", 61738) & fields(2) & StringDecoder.DecodeString("", 59857))
                 ElseIf UCase(fields(0)) = StringDecoder.DecodeString("", 60343) Then

@@ -486,7 +486,7 @@ Partial Public Class ProgressForm
                                                         If IsNumeric(fields(7)) = False Then fields(7) = StringDecoder.DecodeString("", 60944)
                                                         If IsNumeric(fields(12)) = False Then fields(12) = StringDecoder.DecodeString("", 60944)
 
-                                                        If IsNumeric(fields(27)) = False Then fields(14) = StringDecoder.DecodeString("", 60944)
+                                                        If IsNumeric(fields(14)) = False Then fields(14) = StringDecoder.DecodeString("", 60944)
                                                         If IsNumeric(fields(27)) = False Then fields(27) = StringDecoder.DecodeString("", 63586)
 
                                                         fields(39) = Now.ToString(StringDecoder.DecodeString("", 60637))

@@ -600,6 +600,7 @@ Public Class ResourcePickerForm
                 AddSubNodes(CLng(objNode.Name), objNode)
 
                 If rsRes.Tables.Count = 0 Then
+                    mblnPopulateTreeView = False
                     Exit Sub
                 End If
 

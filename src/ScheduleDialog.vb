@@ -58,14 +58,14 @@ Public Class ScheduleDialog
             objList = New ArrayList
 
             If Me._txtDay.SelectedIndex >= 2 Then
-                objList.Add("APPOINTMENTID=" & lngAppointmentID & ",FACILITYID=" & Me.intApptID & ",FACILITYID=" & (Me._txtDay.SelectedIndex - 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
+                objList.Add("APPOINTMENTID=" & lngAppointmentID & ",FACILITYID=" & Me.intApptID & ",WEEKDAY=" & (Me._txtDay.SelectedIndex - 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
             ElseIf Me._txtDay.SelectedIndex = 0 Then
                 For k = 0 To 6
-                    objList.Add("APPOINTMENTID=" & lngAppointmentID + k & ",FACILITYID=" & Me.intApptID & ",FACILITYID=" & (k + 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
+                    objList.Add("APPOINTMENTID=" & lngAppointmentID + k & ",FACILITYID=" & Me.intApptID & ",WEEKDAY=" & (k + 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
                 Next
             ElseIf Me._txtDay.SelectedIndex = 1 Then
                 For k = 0 To 4
-                    objList.Add("APPOINTMENTID=" & lngAppointmentID + k & ",FACILITYID=" & Me.intApptID & ",FACILITYID=" & (k + 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
+                    objList.Add("APPOINTMENTID=" & lngAppointmentID + k & ",FACILITYID=" & Me.intApptID & ",WEEKDAY=" & (k + 1) & ",STARTTIME='" & Me._txtTimeStart.Value.ToString("HH:mm:ss") & "',ENDTIME='" & Me._txtTimeEnd.Value.ToString("HH:mm:ss") & "'")
                 Next
             End If
 

@@ -5,6 +5,7 @@ Public Class ScheduleEngine
     Private _slotStarts As New ArrayList
     Private _slotEnds As New ArrayList
     Private _loadedScheduleId As String
+    Private _loadedIncludeAll As Boolean
     Private _costScheduleId As Integer = CInt(AppSettings.SettingValue(StringDecoder.DecodeString("", 63363)))
     Private _scheduleData As DataSet
 
@@ -579,10 +580,11 @@ part_three:
     Private Sub RefreshScheduleData(ByVal scheduleId As String, Optional ByVal includeAll As Boolean = False)
 
         If IsNumeric(scheduleId) Then scheduleId = StringDecoder.DecodeString("", 60849) & scheduleId & StringDecoder.DecodeString("", 60849)
-        If scheduleId = Me._loadedScheduleId Then
+        If scheduleId = Me._loadedScheduleId And includeAll = Me._loadedIncludeAll Then
             Exit Sub
         Else
             Me._loadedScheduleId = scheduleId
+            Me._loadedIncludeAll = includeAll
         End If
 
         '******************************************

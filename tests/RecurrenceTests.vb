@@ -104,3 +104,33 @@ Public Class RecurrenceTests
         CollectionAssert.AreEqual({New Date(2026, 3, 15, 9, 30, 0), New Date(2027, 3, 15, 9, 30, 0)}, Generate("yearly_events"))
     End Sub
 End Class
+
+' The resource picker (ResourcePickerForm) loads a group's children when the group is expanded; while it
+' loads them, the expansions it causes itself are skipped.
+<TestFixture>
+Public Class ResourcePickerTests
+
+    <Test, Timeout(60000)>
+    Public Sub AGroupWhoseChildQueryReadsNoTableLeavesTheNextGroupToLoad()
+        Dim groups As DataTable = JallaTo.modSQL.Global_DataTable_Groups
+        JallaTo.modSQL.Global_DataTable_Groups = New DataTable
+        JallaTo.modSQL.Global_DataTable_Groups.Columns.Add("ParentID", GetType(Integer))
+        JallaTo.modSQL.bForceError = True ' every read gives a data set with no tables
+        Try
+            Using picker As New ResourcePickerForm, guard As New ModalGuard
+                Dim expand = GetType(ResourcePickerForm).GetMethod("GroupTree_BeforeExpand", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                Dim first = picker.GroupTree.Nodes.Add("5", "first group")
+                Dim second = picker.GroupTree.Nodes.Add("6", "second group")
+                first.Nodes.Add("0", "+")
+                second.Nodes.Add("0", "+")
+                expand.Invoke(picker, New Object() {picker.GroupTree, New TreeViewCancelEventArgs(first, False, TreeViewAction.Expand)})
+                expand.Invoke(picker, New Object() {picker.GroupTree, New TreeViewCancelEventArgs(second, False, TreeViewAction.Expand)})
+                Assert.AreEqual(0, second.Nodes.Count, "the second group's placeholder was not replaced by a load")
+                Assert.AreEqual("", guard.Report)
+            End Using
+        Finally
+            JallaTo.modSQL.bForceError = False
+            JallaTo.modSQL.Global_DataTable_Groups = groups
+        End Try
+    End Sub
+End Class
