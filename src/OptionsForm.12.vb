@@ -7,7 +7,7 @@ Partial Public Class OptionsForm
     Private Sub CopyProfileFiles(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondaryButton.Click
         Dim l_folder_name = System.Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "\" & AppSettings.AppName & ""
         Dim l_Userfolder_name = System.Convert.ToString(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
-        Dim l_User_Folder_name = "C:\Documents and Settings\" & Now.ToString("yyyyMMddHHmm")
+        Dim l_User_Folder_name = Now.ToString("yyyyMMddHHmm")
         System.IO.Directory.CreateDirectory(l_Userfolder_name + "\" + AppSettings.AppName + "\Scheduler files\" + l_User_Folder_name + "\")
         Dim d As New IO.DirectoryInfo(l_folder_name + "\Scheduler files\")
         Dim aryFI() As IO.FileInfo = d.GetFiles("*.sched")

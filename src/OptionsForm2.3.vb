@@ -6,8 +6,8 @@ Partial Public Class OptionsForm2
 #Region " Form Setup"
     Private Sub ApplyLocalizedText()
         Me.Text = AppSettings.FormatText("VBJallaTo:", "Configure VBJallaTo", "", "", "")
-        Me.SaveButton.Text = AppSettings.FormatText("Save/Add", "Save/Add", "", "", "")
-        Me.ApplyButton.Text = AppSettings.FormatText("Delete", "Delete", "", "", "")
+        Me.SaveButton.Text = AppSettings.FormatText("Delete", "Delete", "", "", "")
+        Me.ApplyButton.Text = AppSettings.FormatText("Save/Add", "Save/Add", "", "", "")
         Me.CloseButton.Text = AppSettings.FormatText("OK", "OK", "", "", "")
         Me.DetailsGroup.Text = AppSettings.FormatText("Administrator Details", "Administrator Details", "", "", "")
         Me.DetailsTab.Text = AppSettings.FormatText("Security Groups", "Security Groups", "", "", "")

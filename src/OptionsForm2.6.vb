@@ -69,7 +69,6 @@ Partial Public Class OptionsForm2
                         & StringDecoder.DecodeString("", 59676))
                 lst.Add(sSQL)
 
-                _isDirty = False
                 SaveButton.Enabled = True
             Else
 
@@ -132,6 +131,7 @@ Partial Public Class OptionsForm2
             Next
 
             If modSQL.SQL_Write_DataSet("", "", lst, Nothing, False) Then
+                _isDirty = False
                 Me.ApplyButton.Enabled = False
             End If
         Catch ex As Exception

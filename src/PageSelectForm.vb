@@ -72,7 +72,7 @@ Public Class PageSelectForm
             Dim i As Integer = 0
             sSQL = ""
             For Each dr In ds.Tables(0).Select
-                sSQL &= CStr(dr("Id")) & ","
+                sSQL &= CStr(dr("username_id")) & ","
             Next
             sSQL &= "0"
             Dim sDateTemp As String = sSQL
@@ -82,9 +82,9 @@ Public Class PageSelectForm
             rngDates = Nothing
             For Each dr2 In dsCalendar.Tables(0).Select
                 ResultGrid.RowCount += 1
-                ResultGrid.Item(0, ResultGrid.RowCount - 1).Value = CStr(dr2("Id"))
+                ResultGrid.Item(0, ResultGrid.RowCount - 1).Value = CStr(dr2("username_id"))
                 ResultGrid.Item(1, ResultGrid.RowCount - 1).Value = CStr(dr2("username"))
-                rngDates = ds.Tables(0).Select("username_id = " & CStr(dr2("Id")))
+                rngDates = ds.Tables(0).Select("username_id = " & CStr(dr2("username_id")))
                 If rngDates.GetUpperBound(0) >= 0 Then
                     iUsedMinutes = CInt(rngDates(0)("minutes"))
                     iUsedMinutes = CInt((iUsedMinutes / iTotalMinutes) * 100)

@@ -1,7 +1,8 @@
 ' The picked event's id (AppSettings.PageSize) reaching the appointment editor (J7), and handlers that
 ' the first commit left unjoined, reached from their controls: the bar menu's closing (J5), the options'
 ' colour label (J13), the group editor's Load and FormClosing (J14). The database stays closed, so the
-' editor's hidden record query ends in its message box, which the guard answers and names.
+' editor's hidden record query ends in its message box, which the guard answers and names. Also the
+' options' copy of profile files (J13) and the group editor's buttons and failed save (J14).
 <TestFixture>
 Public Class PickedEventTests
 
@@ -83,6 +84,71 @@ Public Class PickedEventTests
                 editor.Close()
                 StringAssert.Contains("< OptionsForm2.OnFormClosing", guard.Report)
             Finally
+                AppSettings.AllowEdit = allowEdit
+                editor.Dispose()
+            End Try
+        End Using
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub CopyingProfileFilesKeepsTheUsersCopyInADatedFolder()
+        Dim sharedFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), AppSettings.AppName, "Scheduler files")
+        Dim userFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), AppSettings.AppName, "Scheduler files")
+        Dim name As String = Guid.NewGuid().ToString("N") & ".sched"
+        Directory.CreateDirectory(sharedFolder)
+        Directory.CreateDirectory(userFolder)
+        File.WriteAllText(Path.Combine(sharedFolder, name), "shared")
+        File.WriteAllText(Path.Combine(userFolder, name), "own")
+        Dim stamps As String() = {Now.ToString("yyyyMMddHHmm"), Now.AddMinutes(1).ToString("yyyyMMddHHmm")}
+        Using guard As New ModalGuard   ' answers No to copying the shared file over the user's own
+            Dim options As New OptionsForm
+            Try
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(options.SecondaryButton, {EventArgs.Empty})
+                Assert.IsTrue(Array.Exists(stamps, Function(s) File.Exists(Path.Combine(userFolder, s, name))), guard.Report)
+            Finally
+                options.Dispose()
+                File.Delete(Path.Combine(sharedFolder, name))
+                File.Delete(Path.Combine(userFolder, name))
+                For Each s As String In stamps
+                    Dim kept As String = Path.Combine(userFolder, s)
+                    If Directory.Exists(kept) Then File.Delete(Path.Combine(kept, name)) : Directory.Delete(kept)
+                Next
+            End Try
+        End Using
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub GroupEditorsButtonsAreCaptionedAsTheyAct()
+        Dim editor As New OptionsForm2
+        Try
+            ' SaveButton runs the delete flow (SaveSchedule), ApplyButton saves (SavePages)
+            Assert.AreEqual(AppSettings.FormatText("Delete", "Delete", "", "", ""), editor.SaveButton.Text)
+            Assert.AreEqual(AppSettings.FormatText("Save/Add", "Save/Add", "", "", ""), editor.ApplyButton.Text)
+        Finally
+            editor.Dispose()
+        End Try
+    End Sub
+
+    <Test, Timeout(60000)>
+    Public Sub NewGroupThatFailedToSaveIsStillNew()
+        Dim editor As New OptionsForm2
+        Dim allowEdit As Boolean = AppSettings.AllowEdit
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim isNew = GetType(OptionsForm2).GetField("_isDirty", flags)
+        Using guard As New ModalGuard
+            Try
+                AppSettings.AllowEdit = True
+                Dim groups As New DataSet
+                groups.Tables.Add()
+                GetType(OptionsForm2).GetField("_dataSet", flags).SetValue(editor, groups)
+                editor.PageTree.Nodes.Add("0", "root")
+                editor.IdTextBox.Text = "5"
+                isNew.SetValue(editor, True)   ' as CreateSchedule leaves a group not written yet
+                JallaTo.modSQL.bForceError = True   ' the database write fails
+                GetType(OptionsForm2).GetMethod("SavePages", flags).Invoke(editor, Nothing)
+                Assert.IsTrue(CBool(isNew.GetValue(editor)), guard.Report)
+            Finally
+                JallaTo.modSQL.bForceError = False
                 AppSettings.AllowEdit = allowEdit
                 editor.Dispose()
             End Try
