@@ -72,6 +72,7 @@ Public Class FilterTests
         End Try
     End Sub
 
+    ' The event types left out of the view become one bracketed condition of inequalities.
     <Test, Timeout(60000)>
     Public Sub HiddenEventTypesBecomeOneBracketedCondition()
         JallaTo.modSQL.FilterEventList.AddRange({"4", "7"})

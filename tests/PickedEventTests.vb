@@ -90,6 +90,7 @@ Public Class PickedEventTests
         End Using
     End Sub
 
+    ' The options' copy button keeps the user's own copy of a shared profile file in a dated folder beside it.
     <Test, Timeout(60000)>
     Public Sub CopyingProfileFilesKeepsTheUsersCopyInADatedFolder()
         Dim sharedFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), AppSettings.AppName, "Scheduler files")
@@ -117,6 +118,7 @@ Public Class PickedEventTests
         End Using
     End Sub
 
+    ' The group editor's buttons are captioned by what they run: delete and save.
     <Test, Timeout(60000)>
     Public Sub GroupEditorsButtonsAreCaptionedAsTheyAct()
         Dim editor As New OptionsForm2
@@ -129,6 +131,7 @@ Public Class PickedEventTests
         End Try
     End Sub
 
+    ' A new group whose write fails stays new, so the next save inserts it.
     <Test, Timeout(60000)>
     Public Sub NewGroupThatFailedToSaveIsStillNew()
         Dim editor As New OptionsForm2
