@@ -75,6 +75,7 @@ Partial Module AppSettings
             Dim destinationFile As String = driveno + "\" + "Sched_it" + AppName + "\" + "Holebatch.mdb"
             Dim sourceFile As String = driveno + StringDecoder.DecodeString("", 60266)
             Dim SourceExists As Boolean = File.Exists(sourceFile)
+            System.IO.Directory.CreateDirectory(driveno & "\" & "Sched_it" & AppName)
             If SourceExists = True Then File.Copy(sourceFile, destinationFile, True)
          End If
       Catch ex As Exception

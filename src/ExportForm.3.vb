@@ -188,7 +188,7 @@ Partial Public Class ExportForm
     Private Sub HandleGrayscaleChanged(sender As Object, e As EventArgs) Handles GrayscaleCheckBox.CheckedChanged
 
         If GrayscaleCheckBox.Checked = True Then
-            HighQualityCheckBox.Enabled = True
+            HighQualityCheckBox.Checked = False
             ActiveCheckBox.Checked = False
             ArchiveCheck.Checked = False
             PageWidthTextBox.Enabled = False

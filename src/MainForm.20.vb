@@ -32,6 +32,7 @@ Partial Public Class MainForm
         FileChooser.FileName = ""
         FileChooser.Filter = StringDecoder.DecodeString("", 58677)
         Dim ShowSuccess = FileChooser.ShowDialog()
+        If ShowSuccess <> DialogResult.OK Then Exit Sub
         FileChooser.OpenFile()
 
         AppSettings.SaveSetting(1, FileChooser.FileName)

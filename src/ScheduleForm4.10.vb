@@ -127,6 +127,7 @@ Partial Public Class ScheduleForm4
 
             End If
         Catch ex As Exception
+            MsgBox("Schedule: " & Err.Description)
         End Try
         Reporting.MainForm.AppContext.StatusLabel.Text = ""
         Cursor = Cursors.Arrow

@@ -24,8 +24,6 @@ Partial Public Class ScheduleForm4
                 str = StringDecoder.DecodeString("", 60849) & AppSettings.LogFilePath & StringDecoder.DecodeString("", 60849)
             End If
 
-            str = StringDecoder.DecodeString("", 60849) & AppSettings.LogFilePath & StringDecoder.DecodeString("", 60849)
-
             ' display the auto number form
             Dim obAutoNum As New ScheduleForm2
 

@@ -45,7 +45,7 @@ Partial Public Class ScheduleForm4
                     Else
                         Staff = "where "
                     End If
-                    Staff = Staff & " and game_date>='" &
+                    Staff = Staff & "game_date>='" &
                         DateAdd(DateInterval.Day, Reporting.MainForm.AppContext.CurrentTabIndex, Reporting.MainForm.AppContext.DatePicker.Value).ToString("") & "' and game_date<= '" &
                         Reporting.MainForm.AppContext.DatePicker.Value.ToString("") & "'"
                 Else

@@ -240,7 +240,7 @@ Partial Public Class ScheduleForm4
                                 End If
                             End If
 
-                            ctlThisSchedule.set_BarText(i, intLineCount, strText)
+                            ctlThisSchedule.set_BarText(i, intLineCount, strText & ctlThisSchedule.get_BarText(i, intLineCount))
 
                             If Len(AppSettings.Comment) > 5 Then
                                 If AppSettings.Comment.Substring(5, 1) = "$" Then

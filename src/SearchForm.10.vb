@@ -285,11 +285,11 @@ Partial Public Class SearchForm
             Try
                 If AppSettings.IsConnectionValid(False) Then
 
-                    Dim clientFilter As String = "clientid in ("
+                    Dim clientFilter As String = "clientid in (0"
 
                     For Each row As DataGridViewRow In ResultsGrid.Rows
                         If IsNumeric(row.Cells(0).Value) Then
-                            If CInt(row.Cells(0).Value) > 0 Then clientFilter += "" & CStr(row.Cells(0).Value)
+                            If CInt(row.Cells(0).Value) > 0 Then clientFilter += "," & CStr(row.Cells(0).Value)
 
                         End If
                     Next

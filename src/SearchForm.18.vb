@@ -27,15 +27,15 @@ Partial Public Class SearchForm
         Dim sSQL As String = "SELECT ResourceID, Resource, FName, UserName FROM tblResource WHERE Resource_ResourceType = '" & CategoryCombo.Text.Replace("'", "''") & "'"
 
         If CommentTextBox.Text <> "" Then
-            sSQL = sSQL & " Where (UserName LIKE '%" & CommentTextBox.Text.Replace("'", "''") & "%')"
+            sSQL = sSQL & " AND (UserName LIKE '%" & CommentTextBox.Text.Replace("'", "''") & "%')"
         End If
         If Len(AppSettings.ExtraFilter) > 2 Then
             If AppSettings.ExtraFilter.Substring(0, 1) = "I" Then
                 'read all
             ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "T" Then
-                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), True) & "'"
+                sSQL = sSQL & " AND CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), True) & "'"
             Else
-                sSQL = sSQL & " WHERE CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "'"
+                sSQL = sSQL & " AND CustomerCode = '" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & "'"
             End If
         End If
         _groupDataSet = Nothing

@@ -11,9 +11,9 @@ Partial Public Class SearchForm
         Try
             d = Trim(d)
             d = d.Replace(Chr(10), " ")
-            If d.Substring(0, 7) = "normal " Or d.Substring(0, 2) = "N " Then
+            If Mid(d, 1, 7) = "normal " Or Mid(d, 1, 2) = "N " Then
                 CategoryBox.SelectedIndex = 1
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -22,9 +22,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 5) = "Shift" Or d.Substring(0, 2) = "S " Then
+            ElseIf Mid(d, 1, 5) = "Shift" Or Mid(d, 1, 2) = "S " Then
                 CategoryBox.SelectedIndex = 0
-                If d.Substring(6, 3) = "Off" Then
+                If Mid(d, 7, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 17, InStr(17, d, "/") - 17)
                     d = Mid(d, InStr(17, d, "/") + 1)
@@ -33,9 +33,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 13, InStr(13, d, "/") - 13)
                     d = Mid(d, InStr(13, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Standby" Or d.Substring(0, 2) = "SB" Then
+            ElseIf Mid(d, 1, 7) = "Standby" Or Mid(d, 1, 2) = "SB" Then
                 CategoryBox.SelectedIndex = 9
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -44,9 +44,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Consult" Or d.Substring(0, 2) = "C " Then
+            ElseIf Mid(d, 1, 7) = "Consult" Or Mid(d, 1, 2) = "C " Then
                 CategoryBox.SelectedIndex = 10
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -55,9 +55,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Support" Or d.Substring(0, 2) = "P " Then
+            ElseIf Mid(d, 1, 7) = "Support" Or Mid(d, 1, 2) = "P " Then
                 CategoryBox.SelectedIndex = 11
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -66,9 +66,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Process" Or d.Substring(0, 2) = "PR" Then
+            ElseIf Mid(d, 1, 7) = "Process" Or Mid(d, 1, 2) = "PR" Then
                 CategoryBox.SelectedIndex = 12
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -77,7 +77,7 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Absence" Or d.Substring(0, 2) = "A " Then
+            ElseIf Mid(d, 1, 7) = "Absence" Or Mid(d, 1, 2) = "A " Then
                 CategoryBox.SelectedIndex = 13
                 If (Mid(d, 9, 1)) = "@" Then
                     DetailBox.Text = "Consult"
@@ -88,7 +88,7 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = ""
                     d = Mid(d, InStr(9, d, " ") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Holiday" Or d.Substring(0, 2) = "H " Then
+            ElseIf Mid(d, 1, 7) = "Holiday" Or Mid(d, 1, 2) = "H " Then
                 CategoryBox.SelectedIndex = 14
                 If (Mid(d, 9, 1)) = "@" Then
                     DetailBox.Text = "Consult"
@@ -99,9 +99,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = ""
                     d = Mid(d, InStr(9, d, " ") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Vacation" Or d.Substring(0, 2) = "V " Then
+            ElseIf Mid(d, 1, 7) = "Vacation" Or Mid(d, 1, 2) = "V " Then
                 CategoryBox.SelectedIndex = 15
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -110,9 +110,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Medical" Or d.Substring(0, 2) = "D " Then
+            ElseIf Mid(d, 1, 7) = "Medical" Or Mid(d, 1, 2) = "D " Then
                 CategoryBox.SelectedIndex = 16
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -121,9 +121,9 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf d.Substring(0, 7) = "Sabbath" Or d.Substring(0, 2) = "SA" Then
+            ElseIf Mid(d, 1, 7) = "Sabbath" Or Mid(d, 1, 2) = "SA" Then
                 CategoryBox.SelectedIndex = 17
-                If d.Substring(8, 3) = "Off" Then
+                If Mid(d, 9, 3) = "Off" Then
                     DetailBox.Text = "Off"
                     PathTextBox2.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                     d = Mid(d, InStr(19, d, "/") + 1)
@@ -132,22 +132,22 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                     d = Mid(d, InStr(15, d, "/") + 1)
                 End If
-            ElseIf Mid(d, 1, 8) = "Training" Or d.Substring(0, 2) = "T " Then
+            ElseIf Mid(d, 1, 8) = "Training" Or Mid(d, 1, 2) = "T " Then
                 CategoryBox.SelectedIndex = 4
                 d = ParseTitleAndValue(d, "Training")
-            ElseIf Mid(d, 1, 9) = "Interview" Or d.Substring(0, 2) = "IW" Then
+            ElseIf Mid(d, 1, 9) = "Interview" Or Mid(d, 1, 2) = "IW" Then
                 CategoryBox.SelectedIndex = 2
                 d = ParseTitleAndValue(d, "Interview")
-            ElseIf Mid(d, 1, 2) = "IT" Or d.Substring(0, 2) = "IT" Then
+            ElseIf Mid(d, 1, 2) = "IT" Or Mid(d, 1, 2) = "IT" Then
                 CategoryBox.SelectedIndex = 5
                 d = ParseTitleAndValue(d, "IT")
-            ElseIf Mid(d, 1, 6) = "dept. " Or d.Substring(0, 2) = "dP" Then
+            ElseIf Mid(d, 1, 6) = "dept. " Or Mid(d, 1, 2) = "dP" Then
                 CategoryBox.SelectedIndex = 6
                 d = ParseTitleAndValue(d, "dept. ")
-            ElseIf Mid(d, 1, 8) = "Meeting@" Or d.Substring(0, 2) = "" Then
+            ElseIf Mid(d, 1, 8) = "Meeting@" Or Mid(d, 1, 2) = "" Then
                 CategoryBox.SelectedIndex = 7
                 d = ParseTitleAndValue(d, "")
-            ElseIf Mid(d, 1, 6) = "Clean-" Or d.Substring(0, 2) = "CE" Then
+            ElseIf Mid(d, 1, 6) = "Clean-" Or Mid(d, 1, 2) = "CE" Then
                 CategoryBox.SelectedIndex = 3
                 If Mid(d, 8, 1) = "@" Then
                     DetailBox.Text = "Consult"
@@ -158,7 +158,7 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = ""
                     d = Mid(d, InStr(8, d, " ") + 1)
                 End If
-            ElseIf Mid(d, 1, 10) = "outside-of" Or d.Substring(0, 2) = "" Then
+            ElseIf Mid(d, 1, 10) = "outside-of" Or Mid(d, 1, 2) = "" Then
                 CategoryBox.SelectedIndex = 18
                 If Mid(d, 12, 1) = "@" Then
                     DetailBox.Text = "Consult"
@@ -169,7 +169,7 @@ Partial Public Class SearchForm
                     PathTextBox2.Text = ""
                     d = Mid(d, InStr(12, d, " ") + 1)
                 End If
-            ElseIf Mid(d, 1, 9) = "Personal/" Or d.Substring(0, 2) = "AP" Then
+            ElseIf Mid(d, 1, 9) = "Personal/" Or Mid(d, 1, 2) = "AP" Then
                 CategoryBox.SelectedIndex = 8
                 If Mid(d, 12, 1) = "@" Then DetailBox.SelectedIndex = 0
                 If Mid(d, 12, 1) = "+" Then DetailBox.SelectedIndex = 1
@@ -198,9 +198,9 @@ Partial Public Class SearchForm
                     LanguageComboBox.Text = "am"
                 End If
                 d = Trim(d) & "/"
-                If d.Substring(0, 7) = "normal " Or d.Substring(0, 2) = "N " Then
+                If Mid(d, 1, 7) = "normal " Or Mid(d, 1, 2) = "N " Then
                     DistrictCombo.SelectedIndex = 1
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -209,9 +209,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 5) = "Shift" Or d.Substring(0, 2) = "S " Then
+                ElseIf Mid(d, 1, 5) = "Shift" Or Mid(d, 1, 2) = "S " Then
                     DistrictCombo.SelectedIndex = 0
-                    If d.Substring(6, 3) = "Off" Then
+                    If Mid(d, 7, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 17, InStr(17, d, "/") - 17)
                         d = Mid(d, InStr(17, d, "/") + 1)
@@ -220,9 +220,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 13, InStr(13, d, "/") - 13)
                         d = Mid(d, InStr(13, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Standby" Or d.Substring(0, 2) = "SB" Then
+                ElseIf Mid(d, 1, 7) = "Standby" Or Mid(d, 1, 2) = "SB" Then
                     DistrictCombo.SelectedIndex = 9
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -231,9 +231,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Consult" Or d.Substring(0, 2) = "C " Then
+                ElseIf Mid(d, 1, 7) = "Consult" Or Mid(d, 1, 2) = "C " Then
                     DistrictCombo.SelectedIndex = 10
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -242,9 +242,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Support" Or d.Substring(0, 2) = "P " Then
+                ElseIf Mid(d, 1, 7) = "Support" Or Mid(d, 1, 2) = "P " Then
                     DistrictCombo.SelectedIndex = 11
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -253,9 +253,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Process" Or d.Substring(0, 2) = "PR" Then
+                ElseIf Mid(d, 1, 7) = "Process" Or Mid(d, 1, 2) = "PR" Then
                     DistrictCombo.SelectedIndex = 12
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -264,7 +264,7 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Absence" Or d.Substring(0, 2) = "A " Then
+                ElseIf Mid(d, 1, 7) = "Absence" Or Mid(d, 1, 2) = "A " Then
                     DistrictCombo.SelectedIndex = 13
                     If (Mid(d, 9, 1)) = "@" Then
                         GroupCombo.Text = "Consult"
@@ -275,7 +275,7 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = ""
                         d = Mid(d, InStr(9, d, " ") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Holiday" Or d.Substring(0, 2) = "H " Then
+                ElseIf Mid(d, 1, 7) = "Holiday" Or Mid(d, 1, 2) = "H " Then
                     DistrictCombo.SelectedIndex = 14
                     If (Mid(d, 9, 1)) = "@" Then
                         GroupCombo.Text = "Consult"
@@ -286,9 +286,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = ""
                         d = Mid(d, InStr(9, d, " ") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Vacation" Or d.Substring(0, 2) = "V " Then
+                ElseIf Mid(d, 1, 7) = "Vacation" Or Mid(d, 1, 2) = "V " Then
                     DistrictCombo.SelectedIndex = 15
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -297,9 +297,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Medical" Or d.Substring(0, 2) = "D " Then
+                ElseIf Mid(d, 1, 7) = "Medical" Or Mid(d, 1, 2) = "D " Then
                     DistrictCombo.SelectedIndex = 16
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -308,9 +308,9 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf d.Substring(0, 7) = "Sabbath" Or d.Substring(0, 2) = "SA" Then
+                ElseIf Mid(d, 1, 7) = "Sabbath" Or Mid(d, 1, 2) = "SA" Then
                     DistrictCombo.SelectedIndex = 17
-                    If d.Substring(8, 3) = "Off" Then
+                    If Mid(d, 9, 3) = "Off" Then
                         GroupCombo.Text = "Off"
                         KeywordTextBox.Text = Mid(d, 19, InStr(19, d, "/") - 19)
                         d = Mid(d, InStr(19, d, "/") + 1)
@@ -319,22 +319,22 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = Mid(d, 15, InStr(15, d, "/") - 15)
                         d = Mid(d, InStr(15, d, "/") + 1)
                     End If
-                ElseIf Mid(d, 1, 8) = "Training" Or d.Substring(0, 2) = "T " Then
+                ElseIf Mid(d, 1, 8) = "Training" Or Mid(d, 1, 2) = "T " Then
                     DistrictCombo.SelectedIndex = 4
                     d = ParseSecondaryTitleAndValue(d, "Training")
-                ElseIf Mid(d, 1, 9) = "Interview" Or d.Substring(0, 2) = "IW" Then
+                ElseIf Mid(d, 1, 9) = "Interview" Or Mid(d, 1, 2) = "IW" Then
                     DistrictCombo.SelectedIndex = 2
                     d = ParseSecondaryTitleAndValue(d, "Interview")
-                ElseIf Mid(d, 1, 2) = "IT" Or d.Substring(0, 2) = "IT" Then
+                ElseIf Mid(d, 1, 2) = "IT" Or Mid(d, 1, 2) = "IT" Then
                     DistrictCombo.SelectedIndex = 5
                     d = ParseSecondaryTitleAndValue(d, "IT")
-                ElseIf Mid(d, 1, 6) = "dept. " Or d.Substring(0, 2) = "dP" Then
+                ElseIf Mid(d, 1, 6) = "dept. " Or Mid(d, 1, 2) = "dP" Then
                     DistrictCombo.SelectedIndex = 6
                     d = ParseSecondaryTitleAndValue(d, "dept. ")
-                ElseIf Mid(d, 1, 8) = "Meeting@" Or d.Substring(0, 2) = "" Then
+                ElseIf Mid(d, 1, 8) = "Meeting@" Or Mid(d, 1, 2) = "" Then
                     DistrictCombo.SelectedIndex = 7
                     d = ParseSecondaryTitleAndValue(d, "Meeting@")
-                ElseIf Mid(d, 1, 6) = "Clean-" Or d.Substring(0, 2) = "CE" Then
+                ElseIf Mid(d, 1, 6) = "Clean-" Or Mid(d, 1, 2) = "CE" Then
                     DistrictCombo.SelectedIndex = 3
                     If Mid(d, 8, 1) = "@" Then
                         GroupCombo.Text = "Consult"
@@ -345,7 +345,7 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = ""
                         d = Mid(d, InStr(8, d, " ") + 1)
                     End If
-                ElseIf Mid(d, 1, 10) = "outside-of" Or d.Substring(0, 2) = "" Then
+                ElseIf Mid(d, 1, 10) = "outside-of" Or Mid(d, 1, 2) = "" Then
                     DistrictCombo.SelectedIndex = 18
                     If Mid(d, 12, 1) = "@" Then
                         GroupCombo.Text = "Consult"
@@ -356,7 +356,7 @@ Partial Public Class SearchForm
                         KeywordTextBox.Text = ""
                         d = Mid(d, InStr(12, d, " ") + 1)
                     End If
-                ElseIf Mid(d, 1, 9) = "Personal/" Or d.Substring(0, 2) = "AP" Then
+                ElseIf Mid(d, 1, 9) = "Personal/" Or Mid(d, 1, 2) = "AP" Then
                     DistrictCombo.SelectedIndex = 8
                     If Mid(d, 12, 1) = "@" Then GroupCombo.SelectedIndex = 0
                     If Mid(d, 12, 1) = "+" Then GroupCombo.SelectedIndex = 1

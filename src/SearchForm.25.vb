@@ -257,7 +257,7 @@ Partial Public Class SearchForm
         Me.Cursor = Cursors.WaitCursor
         If MainTabs.SelectedIndex <> 2 Then MainTabs.SelectedIndex = 2 'Switch to the Event Searching Tab
         ' Building SQL query
-        Str_Search_SQL = "SELECT e.* , r.*, c.* FROM Columns c, Events e, Forms r WHERE r.EventID = e.EventID AND c.ColumnID = r.ColumnID AND startdate >= '" & CategoryCombo.Text.Replace("'", "''") & " 12:00:00 AM' AND startdate <= '" & DatePicker.Value.ToString("G") & " 11:59:00 PM'"
+        Str_Search_SQL = "SELECT e.* , r.*, c.* FROM Columns c, Events e, Forms r WHERE r.EventID = e.EventID AND c.ColumnID = r.ColumnID AND startdate >= '" & CategoryCombo.Text.Replace("'", "''") & " 12:00:00 AM' AND startdate <= '" & DatePicker.Value.ToString("d") & " 11:59:00 PM'"
         'Add on Additional Parts of the Query based on the user-choices in the Serch Events GUI
         If SearchBox.Text <> "All" Then Str_Search_SQL &= " AND e.EventName LIKE '%" & SearchBox.Text.Replace("All", "%").Replace("'", "''") & "%'" 'Events part of the Serch. Remove all instances of All and replace with % for all entries that match
         ItemGrid.Rows.Clear() 'clear search results table before searching

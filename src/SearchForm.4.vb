@@ -16,7 +16,7 @@ Partial Public Class SearchForm
         _printFormat.Trimming = StringTrimming.EllipsisCharacter
 
         _sortDirection = 0
-        For Each column As DataGridViewColumn In _printGrid.Columns
+        For Each column As DataGridViewColumn In prtSearchResults.Columns
             If column.Visible Then _sortDirection += column.Width
         Next
 
@@ -43,9 +43,9 @@ Partial Public Class SearchForm
         If _printPageCount = 1 Then
             columnOffsets.Clear() : columnWidths.Clear() : columnTypes.Clear()
 
-            For Each column As DataGridViewColumn In _printGrid.Columns
+            For Each column As DataGridViewColumn In prtSearchResults.Columns
                 If column.Visible Then
-                    Dim width As Double = column.Width / _printGrid.Width
+                    Dim width As Double = column.Width / prtSearchResults.Width
                     width = CInt((e.MarginBounds.Width - 20) * width)
                     expensesCounter = Convert.ToInt32(e.Graphics.MeasureString(column.HeaderText, column.InheritedStyle.Font, CInt(width)).Height - 0)
                     columnOffsets.Add(printLeft)
@@ -60,12 +60,12 @@ Partial Public Class SearchForm
 
         End If
 
-        If expensesCounter < 1400 Then expensesCounter = 14
+        If expensesCounter < 14 Then expensesCounter = 14
 
         Dim row As DataGridViewRow
-        While _currentRowIndex < _printGrid.Rows.Count
+        While _currentRowIndex < prtSearchResults.Rows.Count
             If _focusRowIndex >= 0 Then _currentRowIndex = _focusRowIndex
-            row = _printGrid.Rows(_currentRowIndex)
+            row = prtSearchResults.Rows(_currentRowIndex)
 
             If printTop + expensesCounter >= e.MarginBounds.Height + e.MarginBounds.Top Then
 
@@ -84,7 +84,7 @@ Partial Public Class SearchForm
                 printTop = e.MarginBounds.Top
 
                 columnIndex = 0
-                For Each column As DataGridViewColumn In _printGrid.Columns
+                For Each column As DataGridViewColumn In prtSearchResults.Columns
                     If column.Visible Then
 
                         e.Graphics.FillRectangle(New SolidBrush(Color.LightGray), New Rectangle(Convert.ToInt32(columnOffsets(columnIndex)), printTop, Convert.ToInt32(columnWidths(columnIndex)), expensesCounter))
@@ -131,15 +131,15 @@ Partial Public Class SearchForm
 
     Private Sub DrawHeaderAndFooter(ByVal e As PrintPageEventArgs, ByVal rowCount As Integer)
         Dim pageText As String = "Page " + _printPageCount.ToString()
-        e.Graphics.DrawString(_headerText, _printGrid.Font, Brushes.Black, _
-                e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(_headerText, _printGrid.Font, e.MarginBounds.Width).Width), _
+        e.Graphics.DrawString(_headerText, prtSearchResults.Font, Brushes.Black, _
+                e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(_headerText, prtSearchResults.Font, e.MarginBounds.Width).Width), _
                 e.MarginBounds.Top + e.MarginBounds.Height + 0)
 
         e.Graphics.DrawString(Now.ToLongDateString + " at " + Now.ToShortTimeString, _
-            _printGrid.Font, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top + e.MarginBounds.Height + 0)
+            prtSearchResults.Font, Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top + e.MarginBounds.Height + 0)
 
-        e.Graphics.DrawString(pageText, _printGrid.Font, Brushes.Black, _
-            e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(pageText, _printGrid.Font, e.MarginBounds.Width).Width) / 2, _
+        e.Graphics.DrawString(pageText, prtSearchResults.Font, Brushes.Black, _
+            e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(pageText, prtSearchResults.Font, e.MarginBounds.Width).Width) / 2, _
             e.MarginBounds.Top + e.MarginBounds.Height + 0)
     End Sub
 

@@ -71,8 +71,8 @@ Partial Public Class SearchForm
         End If
 
         If EnableCheckBox.Checked Then
-            str = "((] [EVENT_DATE] >= '" & EndDatePicker.Value.ToString("yyyy-MM-dd") & "' "
-            str += "AND [EVENT_DATE] <= '" & StartDatePicker.Value.ToString("yyyy-MM-dd") & "') "
+            str = "((] [EVENT_DATE] >= '" & StartDatePicker.Value.ToString("yyyy-MM-dd") & "' "
+            str += "AND [EVENT_DATE] <= '" & EndDatePicker.Value.ToString("yyyy-MM-dd") & "') "
         Else
             str = "((] [EVENT_DATE] >= '" & StartDatePicker.Value.ToString("yyyy-MM-dd") & "') "
             str += "AND [EVENT_DATE] < '" & DateAdd(DateInterval.Day, 1, EndDatePicker.Value).ToString("yyyy-MM-dd") & "') "

@@ -2,6 +2,10 @@ Imports System.Windows.Forms
 Public Class SettingsDialog
 
     Private Sub OkBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkBtn.Click
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) = CStr(AppSettings.BoolToShort(FirstCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = CStr(AppSettings.BoolToShort(SecondCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = CStr(AppSettings.BoolToShort(ThirdCheckBox.Checked))
+        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = CStr(AppSettings.BoolToShort(FourthCheckBox.Checked))
         DialogResult = Windows.Forms.DialogResult.OK
         Close()
     End Sub
@@ -15,7 +19,6 @@ Public Class SettingsDialog
         If SecondCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62551)) = CStr(AppSettings.BoolToShort(SecondCheckBox.Checked))
     End Sub
 
     Private Sub FirstCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FirstCheckBox.CheckedChanged
@@ -24,21 +27,18 @@ Public Class SettingsDialog
             ThirdCheckBox.Checked = False
             FourthCheckBox.Checked = False
         End If
-        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 62441)) = CStr(AppSettings.BoolToShort(FirstCheckBox.Checked))
     End Sub
 
     Private Sub ThirdCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ThirdCheckBox.CheckedChanged
         If ThirdCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 59281)) = CStr(AppSettings.BoolToShort(ThirdCheckBox.Checked))
     End Sub
 
     Private Sub FourthCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FourthCheckBox.CheckedChanged
         If FourthCheckBox.Checked Then
             FirstCheckBox.Checked = False
         End If
-        AppSettings.IniValue(StringDecoder.DecodeString("", 63049), StringDecoder.DecodeString("", 58163)) = CStr(AppSettings.BoolToShort(FourthCheckBox.Checked))
     End Sub
 
     ''' <summary>

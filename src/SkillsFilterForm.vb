@@ -196,7 +196,7 @@ Public Class SkillsFilterForm
 
             For Each drResourceGroup In dsSkill.Tables(0).Select("", "resource_group_name")
                 If CStr(drResourceGroup("resource_group_ID")) = parentNode.Name Then
-                    treeNodeResourceGroup = parentNode.Nodes.Add(CStr(drResourceGroup("resource")), CStr(drResourceGroup("resource_group_name")))
+                    treeNodeResourceGroup = parentNode.Nodes.Add(CStr(drResourceGroup("resource")), CStr(drResourceGroup("resource")))
                     If selectedFilter.Contains("," & treeNodeResourceGroup.Name & ",") Then
                         'this node is already selected
                         treeNodeResourceGroup.BackColor = SystemColors.MenuHighlight

@@ -66,9 +66,11 @@ Public Class SnoozeReminderForm
             s = ""
             If Not Using_SQL_Server Then
                 Tasks = SQL_Read_DataSet("Select * from Schedule AS Sched where (Sched.lngStartDateTime <= " & Now.ToString("yyyyMMddHHmmss") & _
+                                        ") and (Sched.Snooze <= " & Now.ToString("yyyyMMddHHmmss") & ") and (Sched.Approved is null or Sched.Approved <> 'COMP'" & _
                                         ") and (Sched.Users like '%;" & CStr(AppSettings.DisplayPage) & ";%' or UserID = " & CStr(AppSettings.DisplayPage) & ")", Nothing, True, False, False, False)
             Else
                 Tasks = SQL_Read_DataSet("Select * from Schedule where (lngStartDateTime <= " & Now.ToString("yyyyMMddHHmmss") & _
+                                        ") and (Snooze <= " & Now.ToString("yyyyMMddHHmmss") & ") and (Approved is null or Approved <> 'COMP'" & _
                                         ") and (Users like '%;" & CStr(AppSettings.DisplayPage) & ";%' or UserID = " & CStr(AppSettings.DisplayPage) & ")", Nothing, True, False, False, False)
             End If
 
