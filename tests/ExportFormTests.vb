@@ -16,6 +16,10 @@ Public Class ExportFormTests
             export.ConfigureExport(main.DatePicker.Value, 6, Nothing)
             export.Show()
             Assert.IsTrue(export.DetailTabs.Visible, "the first page")
+            ' grayscale and high quality exclude each other, as the other picture options do
+            export.HighQualityCheckBox.Checked = True
+            export.GrayscaleCheckBox.Checked = True
+            Assert.IsFalse(export.HighQualityCheckBox.Checked, "high quality beside grayscale")
             export.DailyRadio.Checked = True
             export.OpenButton.PerformClick()
             Assert.IsFalse(export.DetailTabs.Visible, "still on the first page")

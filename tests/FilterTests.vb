@@ -108,18 +108,22 @@ Public Class FilterTests
     End Sub
 
     ' The resource groups picker the filter dialog opens (SkillsFilterForm, ScheduleFilterForm.8:374) lists
-    ' the groups from its plain SQL on resource_groups.
+    ' the groups from its plain SQL on resource_groups, and a group's resources when it is expanded.
     <Test, Timeout(60000)>
     Public Sub ResourceGroupsToFilterByAreListed()
         TestDatabase.Create()
         Try
             TestDatabase.Execute("INSERT INTO resource_groups (resource_group_ID, resource_group_name, event_Count) VALUES (3, 'Rooms', 2), (4, 'Vans', 1)")
+            TestDatabase.Execute("INSERT INTO resources (ResourceID, Resource, resource_group_ID, resource_group_name) VALUES (1, 'Room A', 3, 'Rooms'), (2, 'Room B', 3, 'Rooms')")
             Using guard As New ModalGuard, picker As New SkillsFilterForm
                 picker.FilterEvents = False
                 picker.Show()
                 Assert.AreEqual("", guard.Report, "a message box opened")
                 CollectionAssert.AreEqual({"Rooms", "Vans"}, picker.SkillsTree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToList())
                 Assert.AreEqual("3", picker.SkillsTree.Nodes(0).Name)
+                ' an expanded group lists its resources by name
+                picker.SkillsTree.Nodes(0).Expand()
+                CollectionAssert.AreEquivalent({"Room A", "Room B"}, picker.SkillsTree.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToList())
                 picker.Close()
             End Using
         Finally

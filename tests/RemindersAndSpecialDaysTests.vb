@@ -1,7 +1,7 @@
 ' Forms of issue 11: the special days list with its editor (J22), the due reminders (J21,
 ' MainForm.ShowReminders), the skills to assign to resources (J23, SkillAssignmentForm as the
 ' appointment editor opens it; adding asks a question first), the skill tree (SkillRequirementForm)
-' and the e-mail body view (J28).
+' and the e-mail body view and the four-option settings dialog (J28).
 <TestFixture>
 Public Class RemindersAndSpecialDaysTests
     Inherits ProgramTextFiles
@@ -61,14 +61,15 @@ Public Class RemindersAndSpecialDaysTests
         Dim due As Date = Now.AddMinutes(-10)
         TestDatabase.Execute("INSERT INTO Schedule (ID, Subject, Description, lngStartDateTime, Users, UserID, Event_Reminder, dtmStartDate, dtmEndDate, LastModified, Approved, Color) VALUES " &
                              "(5, 'Call the caterer', 'menu', " & due.ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 255), " &
-                             "(6, 'Next week', '', " & Now.AddDays(7).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0)")
+                             "(6, 'Next week', '', " & Now.AddDays(7).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0), " &
+                             "(7, 'Book the room', '', " & due.ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW() + INTERVAL 1 HOUR, NOW(), NOW(), '', 0)")
         Dim reminders As New SnoozeReminderForm
         Using guard As New ModalGuard
             Assert.IsTrue(reminders.RefreshReminders(), "a reminder is due")
             Assert.AreEqual("", guard.Report, "a message box opened")
         End Using
         Dim listed = reminders.RemindersGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).ToList()
-        Assert.AreEqual(1, listed.Count)
+        Assert.AreEqual(2, listed.Count)
         Assert.AreEqual(5, CInt(listed(0).Cells(0).Value))
         Dim shown As String = String.Join("|", listed(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)))
         StringAssert.Contains("Call the caterer", shown)
@@ -78,6 +79,9 @@ Public Class RemindersAndSpecialDaysTests
                            reminders.RemindersGrid.CurrentCell = reminders.RemindersGrid.Rows(0).Cells(0)
                            reminders.IntervalComboBox.SelectedIndex = 1 ' 15 minutes
                            reminders.SnoozeButton.PerformClick()
+                           ' the list is read again without the snoozed reminder
+                           Assert.AreEqual(7, CInt(reminders.RemindersGrid.Rows(0).Cells(0).Value))
+                           Assert.AreEqual(1, reminders.RemindersGrid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
                        End Sub)
         Dim snoozedUntil As Date = Date.ParseExact(CStr(TestDatabase.Execute("SELECT Snooze FROM Schedule WHERE ID = 5")), "yyyyMMddHHmmss", Nothing)
         Assert.That(snoozedUntil, Iz.EqualTo(Now.AddMinutes(15)).Within(2).Minutes)
@@ -93,6 +97,27 @@ Public Class RemindersAndSpecialDaysTests
                       view.CloseButton.PerformClick()
                       Assert.AreEqual(DialogResult.No, view.DialogResult)
                   End Sub)
+    End Sub
+
+    ' The four-option settings dialog keeps its options (in OP.ini) when OK is pressed, and none on Cancel.
+    <Test, Timeout(60000)>
+    Public Sub SettingsAreKeptOnOkOnly()
+        Dim options As String = AppSettings.AppDataDirectory & "OP.ini"
+        Dim old As Byte() = If(File.Exists(options), File.ReadAllBytes(options), Nothing)
+        Try
+            File.Delete(options)
+            Dim settings As New SettingsDialog
+            Use(settings, Sub()
+                              settings.SecondCheckBox.Checked = Not settings.SecondCheckBox.Checked
+                              settings.CancelBtn.PerformClick()
+                          End Sub)
+            Assert.IsFalse(File.Exists(options), "kept when cancelled")
+            settings = New SettingsDialog
+            Use(settings, Sub() settings.OkBtn.PerformClick())
+            Assert.IsTrue(File.Exists(options), "kept on OK")
+        Finally
+            If old Is Nothing Then File.Delete(options) Else File.WriteAllBytes(options, old)
+        End Try
     End Sub
 
     <Test, Timeout(60000)>
@@ -112,7 +137,8 @@ Public Class RemindersAndSpecialDaysTests
     <Test, Timeout(60000)>
     Public Sub DismissedReminderIsMarkedComplete()
         TestDatabase.Execute("INSERT INTO Schedule (ID, Subject, Description, lngStartDateTime, Users, UserID, Event_Reminder, dtmStartDate, dtmEndDate, LastModified, Approved, Color) VALUES (5, 'Call', '', " &
-                             Now.AddMinutes(-10).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0)")
+                             Now.AddMinutes(-10).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW(), NOW(), NOW(), '', 0), (6, 'Write', '', " &
+                             Now.AddMinutes(-10).ToString("yyyyMMddHHmmss") & ", ';" & AppSettings.DisplayPage & ";', " & AppSettings.DisplayPage & ", -1, NOW() + INTERVAL 1 HOUR, NOW(), NOW(), '', 0)")
         Dim reminders As New SnoozeReminderForm
         ' the confirmation is answered Yes, any other box No
         Dim answer As New Timer With {.Interval = 100}
@@ -123,7 +149,10 @@ Public Class RemindersAndSpecialDaysTests
         reminders.RemindersGrid.CurrentCell = reminders.RemindersGrid.Rows(0).Cells(0)
         reminders.DismissButton.PerformClick()
         answer.Dispose()
+        ' the list is read again without the dismissed reminder
+        Dim left = reminders.RemindersGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CInt(r.Cells(0).Value)).ToList()
         reminders.Dispose()
+        CollectionAssert.AreEqual({6}, left)
         Assert.AreEqual("COMP", TestDatabase.Execute("SELECT Approved FROM Schedule WHERE ID = 5"))
         Assert.AreEqual("5|Dismissed", TestDatabase.Execute("SELECT CONCAT_WS('|', EventID, Action) FROM EventLog"))
     End Sub
