@@ -88,6 +88,34 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ' The search grid's print (J11, SearchForm's PasteMenuItem) previews the grid that the menu hands it, its
+    ' current row under a header that wraps: the header and row cells take the height measured for that
+    ' header, so its LightGray band is over two lines of 14/100". (Mono's column styles don't inherit the
+    ' grid's font, so the columns are given it; a message that Load leaves queued would close the page setup.)
+    <Test, Timeout(60000)>
+    Public Sub SearchGridPrintKeepsAWrappedHeaderWhole()
+        Using search As New SearchForm, reader As New PreviewReader
+            search.Show()
+            Application.DoEvents()
+            reader.Shown.Clear()
+            Dim grid = search.ResultsGrid4
+            grid.Columns.Clear()
+            For Each header In {"Id", "The planned start of the appointment"}
+                grid.Columns.Add(New DataGridViewTextBoxColumn With {.HeaderText = header, .Width = 60, .DefaultCellStyle = New DataGridViewCellStyle With {.Font = grid.Font}})
+            Next
+            grid.Rows.Add(1, "first")
+            grid.Rows.Add(2, "second")
+            grid.CurrentCell = grid(0, 1)
+            search.PasteMenuItem.PerformClick()
+            Assert.AreEqual("DialogForm: Page Setup" & vbLf & "PrintPreviewDialog: ", reader.Report)
+            Assert.AreEqual(1, reader.Pages.Count)
+            ' the band: the most LightGray pixels in one column of pixels, in 1/100" of the paper
+            Dim page = reader.Pages(0)
+            Dim band = Enumerable.Range(0, page.Width).Max(Function(x) Enumerable.Range(0, page.Height \ 4).Count(Function(y) page.GetPixel(x, y).ToArgb() = Drawing.Color.LightGray.ToArgb()))
+            Assert.That(band * search.PrintJob.DefaultPageSettings.PaperSize.Height / page.Height, Iz.GreaterThan(2 * 14))
+        End Using
+    End Sub
+
     ' View 4 (CalendarForm) prints the month of the picked date, to its last day (PrintRange, through the
     ' calendar's PrintCalendar) under the title asked for in an input box, whose proposal is kept. (The days'
     ' appointments come through AppSettings.QueryEvents, whose SQL is hidden, so the grid stays empty.)
@@ -110,7 +138,8 @@ End Class
 
 ' Reads the print previews that the program shows modally (the pages their preview control rendered)
 ' and closes them; any other modal window is named and answered with its accept button (an input box
-' keeps its proposal) or "No". (ModalGuard would close a preview before its pages are read.)
+' keeps its proposal) or "No", the last opened first (a message box that a preview's paint opens, before
+' the preview). (ModalGuard would close a preview before its pages are read.)
 Public NotInheritable Class PreviewReader
     Implements IDisposable
 
@@ -125,7 +154,7 @@ Public NotInheritable Class PreviewReader
     End Sub
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
             If Not f.Modal Then Continue For
             Dim preview = TryCast(f, PrintPreviewDialog)
             If preview IsNot Nothing Then
