@@ -199,7 +199,7 @@ Public Class MainForm2
         SaveDialog.AddExtension = True
         SaveDialog.Filter = "(Pictures)|*.jpg"
         SaveDialog.FileName = "picture" & CStr(Me.FileNumber) & ".jpg"
-        SaveDialog.ShowDialog()
+        If SaveDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         If Len(SaveDialog.FileName) > 0 Then g_sPicture = SaveDialog.FileName
         Saved = True
         ClearDesktop()

@@ -23,7 +23,7 @@ Partial Public Class MainForm5
             ElseIf AppSettings.ExtraFilter.Substring(0, 1) = "+" Then
                 sResourceFilterSQL &= " OR " & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter.Substring(1), False) & ")"
             Else
-                sResourceFilterSQL &= " WHERE (" & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ")"
+                sResourceFilterSQL &= If(Len(sResourceFilterSQL) > 0, " AND (", " WHERE (") & AppSettings.JoinColumnValues(Nothing, Nothing, AppSettings.ExtraFilter, False) & ")"
             End If
         End If
 

@@ -639,7 +639,8 @@ Partial Public Class OptionsForm
 
             ShowGridCheck.Checked = ini.ReadString(StringDecoder.DecodeString("", 57812), StringDecoder.DecodeString("", 62422), StringDecoder.DecodeString("", 60944))
 
-            Dim rd As String = File.ReadAllText(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 59973))
+            Dim rd As String = ""
+            If File.Exists(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 59973)) Then rd = File.ReadAllText(AppSettings.AppDataDirectory & StringDecoder.DecodeString("", 59973))
             RetryDelayTextBox.Text = rd
             result = (Len(RetryDelayTextBox.Text) = 0)
             If result Then RetryDelayTextBox.Text = StringDecoder.DecodeString("", 58338)

@@ -45,7 +45,7 @@ Partial Public Class OptionsForm2
         Me.ApplyButton.Enabled = True
         customMasOld = ""
         For w As Int16 = 0 To 15
-            customMasOld &= Me.ColorPicker.CustomColors(w) & " "
+            customMasOld &= Me.ColorPicker.CustomColors(w) & ","
         Next
         mk.WriteString("common", "custommas", customMasOld)
         mk = Nothing
@@ -82,7 +82,7 @@ Partial Public Class OptionsForm2
         Me.ApplyButton.Enabled = True
         customMasOld = ""
         For w As Int16 = 0 To 15
-            customMasOld &= Me.ColorPicker.CustomColors(w) & " "
+            customMasOld &= Me.ColorPicker.CustomColors(w) & ","
         Next
         mk.WriteString("common", "custommas", customMasOld)
         mk = Nothing

@@ -203,12 +203,12 @@ FormLoad:
             BorderGroupBox.Enabled = True
             AdvancedGroupBox.Enabled = True
             AdminCheckBox.Enabled = True
-            AllowViewCheck.Enabled = True
+            AllowViewCheck.Enabled = Not disabled
 
-            BackupCheck.Enabled = True
-            CanEditCheck.Enabled = True
-            SettingsEditCheckBox.Enabled = True
-            ReportsEditCheckBox.Enabled = True
+            BackupCheck.Enabled = Not disabled And (AllowViewCheck.Checked = False)
+            CanEditCheck.Enabled = Not disabled And (AllowViewCheck.Checked = False)
+            SettingsEditCheckBox.Enabled = Not disabled And (AllowViewCheck.Checked = False)
+            ReportsEditCheckBox.Enabled = Not disabled And (AllowViewCheck.Checked = False)
         End If
     End Sub
 

@@ -296,7 +296,7 @@ Partial Public Class ProgressForm
 
                 For Each row As DataRow In allRows
 
-                    If CStr(row(StringDecoder.DecodeString("", 59195))) = StringDecoder.DecodeString("", 60944) Or CStr(row(StringDecoder.DecodeString("", 59195))) = "" Then
+                    If Convert.ToString(row(StringDecoder.DecodeString("", 59195))) = StringDecoder.DecodeString("", 60944) Or Convert.ToString(row(StringDecoder.DecodeString("", 59195))) = "" Then
                         row(StringDecoder.DecodeString("", 59195)) = row(StringDecoder.DecodeString("", 58281))
                     End If
 

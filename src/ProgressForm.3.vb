@@ -223,7 +223,7 @@ Partial Public Class ProgressForm
             ElseIf mode = "extend after booking" Then
                 result = DateAdd([Enum].Parse(GetType(DateInterval), interval, True), amount, Convert.ToDateTime(FormatDateTime(baseTime, DateFormat.ShortDate) & " " & FormatDateTime(baseTime, DateFormat.LongTime)))
             ElseIf mode = "reduce after booking" Then
-                result = DateAdd([Enum].Parse(GetType(DateInterval), interval, True), amount, Convert.ToDateTime(FormatDateTime(baseTime, DateFormat.ShortDate) & " " & FormatDateTime(baseTime, DateFormat.LongTime)))
+                result = DateAdd([Enum].Parse(GetType(DateInterval), interval, True), 0 - amount, Convert.ToDateTime(FormatDateTime(baseTime, DateFormat.ShortDate) & " " & FormatDateTime(baseTime, DateFormat.LongTime)))
             End If
         Catch ex As Exception
             MsgBox("Error using Time Padding in this booking.  Changes not applied.", MsgBoxStyle.Information)

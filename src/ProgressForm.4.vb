@@ -115,6 +115,8 @@ Partial Public Class ProgressForm
                         If nAddIDStart < 1 Then
                             MsgBox("Sorry there is a systewm error. Please report then close and re-open the Schedule." & Chr(13) & "ERROR: 12604.", MsgBoxStyle.Critical)
                             Me.Close()
+                            SaveScheduleChanges = False
+                            Exit Function
                         Else
                             For nIndex As Integer = 0 To drw.GetUpperBound(0)
                                 hshBookingApptsIDs.Add(Convert.ToString(drw(nIndex)("AD_ID")), Convert.ToString(nAddIDStart + nIndex)) 'add original ID and new id key value pair to hashtable

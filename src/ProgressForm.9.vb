@@ -637,7 +637,7 @@ Partial Public Class ProgressForm
                                                             secondId = StringDecoder.DecodeString("", 60944)
                                                         End If
 
-                                                        fields(11) = firstId
+                                                        fields(11) = secondId
 
                                                         Do While fields(25).Contains(StringDecoder.DecodeString("", 63707))
                                                             fields(25) = fields(25).Replace(StringDecoder.DecodeString("", 63707), StringDecoder.DecodeString("", 59467))

@@ -231,6 +231,9 @@ Public Class ScheduleExportForm
             Cursor.Current = oldCursor
         Catch ex As Exception
             MsgBox(StringDecoder.DecodeString("", 60850) & Err.Description)
+        Finally
+            If FrmJallaTo IsNot Nothing Then FrmJallaTo.IsBusy = False
+            Cursor.Current = Cursors.Default
         End Try
     End Sub
 

@@ -635,7 +635,7 @@ Public Class ScheduleForm
                             If strBody Is Nothing Then strBody = ""
                             strId = ""
                             Dim intPos As Integer = InStr(strBody, StringDecoder.DecodeString("", 63446))
-                            If intPos > 0 Then strId = strBody.Substring(intPos + 12, InStr(intPos, strBody, StringDecoder.DecodeString("", 59505)) - (intPos + 13))
+                            If intPos > 0 AndAlso InStr(intPos, strBody, StringDecoder.DecodeString("", 59505)) > intPos + 12 Then strId = strBody.Substring(intPos + 12, InStr(intPos, strBody, StringDecoder.DecodeString("", 59505)) - (intPos + 13))
                             AppSettings.PageSize = 0
                             If IsNumeric(strId) Then
                                 Dim strSQL_Command As String = StringDecoder.DecodeString("", 58911) & strId & StringDecoder.DecodeString("", 59678)

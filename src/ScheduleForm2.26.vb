@@ -163,7 +163,7 @@ Partial Public Class ScheduleForm2
                                 End If
                             Next
                         ElseIf msc1(1) = "LISTSELECTRES" Then
-                            selrows = SQL_Read_DataSet("SELECT ResourceDescription FROM Resources where ResourceId in (" & msc1(2) & "," & msc2 & ") order by ResourceDescription", Nothing, False, False, False, False).Tables(0).Select()
+                            selrows = SQL_Read_DataSet("SELECT ResourceDescription FROM Resources where ResourceId in (" & msc1(2) & msc2.Replace("|", ",") & ") order by ResourceDescription", Nothing, False, False, False, False).Tables(0).Select()
                             _titleText = ""
                             For Each dr In selrows
                                 _titleText = _titleText & "," & CStr(dr.Item("ResourceDescription"))

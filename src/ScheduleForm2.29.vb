@@ -98,7 +98,7 @@ Partial Public Class ScheduleForm2
                 Next
                 strRedEvents = ""
                 If bevents > 0 Then
-                    strRedEvents = strRedEvents & " AND ("
+                    strRedEvents = strRedEvents & " AND " & StringDecoder.DecodeString("", 58281) & " IN (0"
                     For Each r As DataRow In ds2.Tables(0).Select
                         If CInt(r(StringDecoder.DecodeString("", 61298))) >= bevents Or EditMenuItem2.Checked Then
                             strRedEvents = strRedEvents & "," & CStr(r(StringDecoder.DecodeString("", 58281)))
@@ -108,7 +108,7 @@ Partial Public Class ScheduleForm2
                 End If
 
                 If revents > 0 Then
-                    strRedEvents = strRedEvents & " AND NOT ("
+                    strRedEvents = strRedEvents & " AND NOT " & StringDecoder.DecodeString("", 58281) & " IN (0"
                     For Each r As DataRow In ds3.Tables(0).Select
                         strRedEvents = strRedEvents & "," & CStr(r(StringDecoder.DecodeString("", 58281)))
                     Next

@@ -59,7 +59,7 @@ Partial Public Class ScheduleForm2
                     If keyLen > 0 Then _editedText = _editedText.Replace(StringDecoder.DecodeString("", 60849) & _editedText.Substring(startPos, keyLen) & StringDecoder.DecodeString("", 60849), StringDecoder.DecodeString("", 60849))
                 End If
 
-                If CInt(count) > 0 Then
+                If Val(count) > 0 Then
                     rows = _dataSet.Tables(0).Select(StringDecoder.DecodeString("", 63385) & node.Name & "")
                     If rows.GetUpperBound(0) >= 0 Then
                         If CInt(rows(0)(StringDecoder.DecodeString("", 59036))) = 2 Then

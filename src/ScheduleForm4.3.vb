@@ -145,7 +145,7 @@ Partial Public Class ScheduleForm4
             'Replace the captions
             sTmp = sTmp.Replace(My.Resources.Sunday, My.Resources.CalSundayAbv)
             sTmp = sTmp.Replace(My.Resources.Saturday, My.Resources.CalSaturdayAbv)
-            sTmp = sTmp.Replace(My.Resources.Monday, My.Resources.CalSundayAbv)
+            sTmp = sTmp.Replace(My.Resources.Monday, My.Resources.CalMondayAbv)
             .DayNames = Microsoft.VisualBasic.Left(sTmp, Len(sTmp) - 1)
 
 

@@ -67,7 +67,7 @@ Partial Public Class ScheduleForm4
                     End If
                 ElseIf _checkActiveEvents Then
                     'This is supposed to show only on days with events
-                    If _scheduleData.Tables(0).Select("Resource = '" & Convert.ToString(LV("Resource")).Replace("'", "''") & "'STARTDATETIME >='" & Now.ToString(StringDecoder.DecodeString("", 60209)) & "'" & JallaTo.modSQL.Filter_Event_SQL).GetUpperBound(0) < 0 Then
+                    If _scheduleData.Tables(0).Select("Resource = '" & Convert.ToString(LV("Resource")).Replace("'", "''") & "' AND STARTDATETIME >='" & Now.ToString(StringDecoder.DecodeString("", 60209)) & "'" & JallaTo.modSQL.Filter_Event_SQL).GetUpperBound(0) < 0 Then
                         ItemVisible = True
                     End If
                 End If

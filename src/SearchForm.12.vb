@@ -85,7 +85,7 @@ Partial Public Class SearchForm
                 ElseIf Dialog = DialogResult.No Then
                     'reschedule with the time which is stored in the db.. 
 
-                    offsetup = DateAndTime.DateDiff(DateInterval.Minute, CDate(CDate(dr("Begin_Time")).ToShortDateString), CDate(frm.DateStartPicker.Value.ToShortDateString & " " & frm.TimeStartPicker.Value.ToShortTimeString), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
+                    offsetup = DateAndTime.DateDiff(DateInterval.Minute, CDate(CDate(dr("Begin_Time")).ToShortDateString), CDate(frm.DateStartPicker.Value.ToShortDateString), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
 
                 End If
 

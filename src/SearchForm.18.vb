@@ -117,7 +117,7 @@ Partial Public Class SearchForm
         Try
 
             If AppSettings.IsConnectionValid(False) Then
-                Dim sCustomers As String = ""
+                Dim sCustomers As String = "0"
 
                 For Each row As DataGridViewRow In Me.ItemsGrid.Rows
                     If IsNumeric(row.Cells(0).Value) Then

@@ -26,6 +26,30 @@ Public Class BookingImportTests
             Assert.AreEqual(_start.AddMinutes(15), AddInterval(form, 2, "extend after booking"))
             Assert.AreEqual(_start.AddHours(2), AddInterval(form, 9, "extend after booking"))
             Assert.AreEqual(_start.AddDays(1), AddInterval(form, 15, "extend after booking"))
+            Assert.AreEqual(_start.AddMinutes(-15), AddInterval(form, 2, "reduce after booking"))
+        End Using
+    End Sub
+End Class
+
+' The schedule's export to web pages (J16, ScheduleExportForm.RunExport as MainForm.GenerateReport joins it to
+' the schedule view) stops when its template files are missing, and leaves the view free again.
+<TestFixture>
+Public Class ScheduleExportTests
+    Inherits ProgramTextFiles
+
+    <Test, Timeout(60000)>
+    Public Sub ExportWithoutItsTemplatesLeavesTheScheduleFree()
+        Using guard As New ModalGuard, main As New MainForm, view As New ScheduleForm4, export As New ScheduleExportForm
+            Reporting.MainForm.AppContext = main
+            Try
+                export.AttachScheduleHost(True, view)
+                guard.Shown.Clear()
+                export.RunExport(False, False)
+                StringAssert.Contains("ScheduleExportForm.RunExport", guard.Report)
+                Assert.IsFalse(view.IsBusy)
+            Finally
+                Reporting.MainForm.AppContext = Nothing
+            End Try
         End Using
     End Sub
 End Class

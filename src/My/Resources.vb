@@ -13,6 +13,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property CalMondayAbv() As String
+            Get
+                Return "Mon"
+            End Get
+        End Property
+
         Friend ReadOnly Property CalSundayAbv() As String
             Get
                 Return "Sun"
