@@ -75,12 +75,15 @@ Public Class FilterTests
     ' The event types left out of the view become one bracketed condition of inequalities.
     <Test, Timeout(60000)>
     Public Sub HiddenEventTypesBecomeOneBracketedCondition()
-        JallaTo.modSQL.FilterEventList.AddRange({"4", "7"})
-        Try
-            GetType(ScheduleFilterForm).GetMethod("BuildFilterSql", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_form, Nothing)
-        Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is FormatException
-        End Try
-        Assert.AreEqual("AND (eventtype <> '4' AND eventtype <> '7')", JallaTo.modSQL.Filter_Event_SQL)
+        For Each hidden As String() In {New String() {"4", "7"}, New String() {"Holiday", "4", "7"}}   ' the holiday branch builds it alike
+            JallaTo.modSQL.FilterEventList.Clear()
+            JallaTo.modSQL.FilterEventList.AddRange(hidden)
+            Try
+                GetType(ScheduleFilterForm).GetMethod("BuildFilterSql", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(_form, Nothing)
+            Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is FormatException
+            End Try
+            Assert.AreEqual("AND (eventtype <> '4' AND eventtype <> '7')", JallaTo.modSQL.Filter_Event_SQL, hidden(0))
+        Next
     End Sub
 
     ' A resource whose read returns no table (here its query is a hidden text and fails) leaves the next
