@@ -195,7 +195,7 @@ Partial Public Class ScheduleForm2
             Dim sep As String = StringDecoder.DecodeString("5GCBJ++Y3lVNim0IYjQDOA==", 59908)
             For Each r In TempTable.Select
                 If InStr(sep & FolderCombo.Text & sep, sep & Convert.ToString(r(StringDecoder.DecodeString("", 63501))) & sep) = 0 Then 'Does this event contain our target?
-                    FolderCombo.Text = FolderCombo.Text & StringDecoder.DecodeString("5GCBJ++Y3lVNim0IYjQDOA==", 59908) & Convert.ToString(r(StringDecoder.DecodeString("", 63501)))
+                    FolderCombo.Text = FolderCombo.Text & sep & Convert.ToString(r(StringDecoder.DecodeString("", 63501)))
                 End If
             Next
 
